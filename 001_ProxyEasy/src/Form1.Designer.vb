@@ -1,0 +1,913 @@
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent() Handles Me.FormClosing, MyBase.Load
+        Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle5 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle6 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle7 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle8 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim DataGridViewCellStyle9 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
+        SaveFileDialog2 = New System.Windows.Forms.SaveFileDialog()
+        FormListenButt = New System.Windows.Forms.Button()
+        FormMainButt = New System.Windows.Forms.Button()
+        formListens = New System.Windows.Forms.DataGridView()
+        PidFListenTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        SourceFListenTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        FilterListenTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        TypeListenTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        ActivateFListenTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        mainTab = New System.Windows.Forms.DataGridView()
+        FormMainButtEdit = New System.Windows.Forms.Button()
+        FormMainButtDuplicate = New System.Windows.Forms.Button()
+        StripStatus = New System.Windows.Forms.StatusStrip()
+        statProx = New System.Windows.Forms.ToolStripStatusLabel()
+        statFw = New System.Windows.Forms.ToolStripStatusLabel()
+        firewallRulesGrid = New System.Windows.Forms.DataGridView()
+        nameTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        idListenTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        mainOptions = New System.Windows.Forms.TabControl()
+        TabProxy = New System.Windows.Forms.TabPage()
+        TabFirewall = New System.Windows.Forms.TabPage()
+        Button2 = New System.Windows.Forms.Button()
+        label6 = New System.Windows.Forms.Label()
+        Button1 = New System.Windows.Forms.Button()
+        TextBox1 = New System.Windows.Forms.TextBox()
+        label5 = New System.Windows.Forms.Label()
+        tabMainLists = New System.Windows.Forms.TabPage()
+        ResetAllFw = New System.Windows.Forms.CheckBox()
+        ClearRulesTab = New System.Windows.Forms.TabPage()
+        ClearRulesTrigger = New System.Windows.Forms.CheckBox()
+        groupBoxClr = New System.Windows.Forms.GroupBox()
+        clrlabel = New System.Windows.Forms.Label()
+        clrEden = New System.Windows.Forms.CheckBox()
+        clrIe = New System.Windows.Forms.CheckBox()
+        clrffox = New System.Windows.Forms.CheckBox()
+        groupBox19 = New System.Windows.Forms.GroupBox()
+        Label4 = New System.Windows.Forms.Label()
+        Button3 = New System.Windows.Forms.CheckBox()
+        checkBox19 = New System.Windows.Forms.CheckBox()
+        CheckBox22 = New System.Windows.Forms.CheckBox()
+        appsTabCtrl = New System.Windows.Forms.TabControl()
+        tabContextMenu = New System.Windows.Forms.TabPage()
+        TrayContextMenuEditRulesBut = New System.Windows.Forms.Button()
+        TrayContextMenuEditRulesLab = New System.Windows.Forms.Label()
+        TrayContextMenuShowHideBut = New System.Windows.Forms.Button()
+        FormMonitorTrigger = New System.Windows.Forms.CheckBox()
+        FormMonitorTriggerLab = New System.Windows.Forms.Button()
+        FormMainClose = New System.Windows.Forms.Label()
+        ContextMenuShow = New System.Windows.Forms.TextBox()
+        TextBox2 = New System.Windows.Forms.Button()
+        TabPage4 = New System.Windows.Forms.TabPage()
+        FastMenuExclude = New System.Windows.Forms.Button()
+        tabBasic = New System.Windows.Forms.TabPage()
+        tabFormRules = New System.Windows.Forms.TabPage()
+        tabLogs = New System.Windows.Forms.TabPage()
+        FormMainButtExtra = New System.Windows.Forms.Button()
+        OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
+        startTimeCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        SourceFwTabCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        directoryPath = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Column3 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Column4 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        typeMainCol = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Column2 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Column5 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        CType(formListens, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(mainTab, System.ComponentModel.ISupportInitialize).BeginInit()
+        StripStatus.SuspendLayout()
+        CType(firewallRulesGrid, System.ComponentModel.ISupportInitialize).BeginInit()
+        mainOptions.SuspendLayout()
+        TabProxy.SuspendLayout()
+        TabFirewall.SuspendLayout()
+        tabMainLists.SuspendLayout()
+        ClearRulesTab.SuspendLayout()
+        groupBoxClr.SuspendLayout()
+        groupBox19.SuspendLayout()
+        appsTabCtrl.SuspendLayout()
+        tabContextMenu.SuspendLayout()
+        TabPage4.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'FormListenButt
+        '
+        FormListenButt.Enabled = False
+        FormListenButt.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FormListenButt.Location = New System.Drawing.Point(733, 54)
+        FormListenButt.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        FormListenButt.Name = "FormListenButt"
+        FormListenButt.Size = New System.Drawing.Size(97, 43)
+        FormListenButt.TabIndex = 1
+        FormListenButt.Text = "Listen"
+        FormListenButt.UseVisualStyleBackColor = True
+        '
+        'FormMainButt
+        '
+        FormMainButt.Enabled = False
+        FormMainButt.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FormMainButt.Location = New System.Drawing.Point(733, 101)
+        FormMainButt.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        FormMainButt.Name = "FormMainButt"
+        FormMainButt.Size = New System.Drawing.Size(97, 43)
+        FormMainButt.TabIndex = 2
+        FormMainButt.Text = "Stop !"
+        FormMainButt.UseVisualStyleBackColor = True
+        '
+        'formListens
+        '
+        formListens.AllowUserToAddRows = False
+        formListens.AllowUserToDeleteRows = False
+        formListens.AllowUserToResizeRows = False
+        DataGridViewCellStyle1.SelectionBackColor = System.Drawing.Color.Navy
+        formListens.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
+        formListens.BackgroundColor = System.Drawing.Color.WhiteSmoke
+        formListens.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.Disable
+        formListens.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.Sunken
+        formListens.ColumnHeadersHeight = 30
+        formListens.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        formListens.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {PidFListenTabCol, SourceFListenTabCol, FilterListenTabCol, TypeListenTabCol, ActivateFListenTabCol})
+        DataGridViewCellStyle2.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle2.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle2.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle2.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle2.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        formListens.DefaultCellStyle = DataGridViewCellStyle2
+        formListens.Location = New System.Drawing.Point(4, 4)
+        formListens.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        formListens.MultiSelect = False
+        formListens.Name = "formListens"
+        formListens.ReadOnly = True
+        formListens.RowHeadersVisible = False
+        formListens.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        formListens.RowsDefaultCellStyle = DataGridViewCellStyle3
+        formListens.RowTemplate.DefaultCellStyle.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        formListens.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        formListens.RowTemplate.Height = 20
+        formListens.RowTemplate.ReadOnly = True
+        formListens.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        formListens.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        formListens.ShowCellErrors = False
+        formListens.ShowEditingIcon = False
+        formListens.ShowRowErrors = False
+        formListens.Size = New System.Drawing.Size(710, 209)
+        formListens.TabIndex = 6
+        '
+        'PidFListenTabCol
+        '
+        PidFListenTabCol.HeaderText = "Pid"
+        PidFListenTabCol.Name = "PidFListenTabCol"
+        PidFListenTabCol.ReadOnly = True
+        PidFListenTabCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        PidFListenTabCol.Visible = False
+        PidFListenTabCol.Width = 180
+        '
+        'SourceFListenTabCol
+        '
+        SourceFListenTabCol.HeaderText = "Source"
+        SourceFListenTabCol.Name = "SourceFListenTabCol"
+        SourceFListenTabCol.ReadOnly = True
+        SourceFListenTabCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        SourceFListenTabCol.Width = 340
+        '
+        'FilterListenTabCol
+        '
+        FilterListenTabCol.HeaderText = "Filter"
+        FilterListenTabCol.Name = "FilterListenTabCol"
+        FilterListenTabCol.ReadOnly = True
+        FilterListenTabCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'TypeListenTabCol
+        '
+        TypeListenTabCol.HeaderText = "Type"
+        TypeListenTabCol.Name = "TypeListenTabCol"
+        TypeListenTabCol.ReadOnly = True
+        TypeListenTabCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'ActivateFListenTabCol
+        '
+        ActivateFListenTabCol.HeaderText = "Activate"
+        ActivateFListenTabCol.Name = "ActivateFListenTabCol"
+        ActivateFListenTabCol.ReadOnly = True
+        ActivateFListenTabCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'mainTab
+        '
+        mainTab.AllowUserToAddRows = False
+        mainTab.AllowUserToDeleteRows = False
+        mainTab.AllowUserToResizeRows = False
+        DataGridViewCellStyle4.SelectionBackColor = System.Drawing.Color.Navy
+        mainTab.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle4
+        mainTab.BackgroundColor = System.Drawing.Color.WhiteSmoke
+        mainTab.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.Disable
+        mainTab.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.Sunken
+        mainTab.ColumnHeadersHeight = 30
+        mainTab.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        mainTab.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {startTimeCol, SourceFwTabCol, directoryPath, Column3, Column4, Column1, typeMainCol, Column2, Column5})
+        DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle5.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle5.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle5.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle5.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle5.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle5.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        mainTab.DefaultCellStyle = DataGridViewCellStyle5
+        mainTab.Location = New System.Drawing.Point(5, 279)
+        mainTab.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        mainTab.MultiSelect = False
+        mainTab.Name = "mainTab"
+        mainTab.ReadOnly = True
+        mainTab.RowHeadersVisible = False
+        mainTab.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        DataGridViewCellStyle6.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        mainTab.RowsDefaultCellStyle = DataGridViewCellStyle6
+        mainTab.RowTemplate.DefaultCellStyle.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        mainTab.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        mainTab.RowTemplate.Height = 20
+        mainTab.RowTemplate.ReadOnly = True
+        mainTab.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        mainTab.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        mainTab.ShowCellErrors = False
+        mainTab.ShowEditingIcon = False
+        mainTab.ShowRowErrors = False
+        mainTab.Size = New System.Drawing.Size(559, 205)
+        mainTab.TabIndex = 7
+        '
+        'FormMainButtEdit
+        '
+        FormMainButtEdit.Enabled = False
+        FormMainButtEdit.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FormMainButtEdit.Location = New System.Drawing.Point(733, 7)
+        FormMainButtEdit.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        FormMainButtEdit.Name = "FormMainButtEdit"
+        FormMainButtEdit.Size = New System.Drawing.Size(97, 43)
+        FormMainButtEdit.TabIndex = 0
+        FormMainButtEdit.Text = "Edit"
+        FormMainButtEdit.UseVisualStyleBackColor = True
+        '
+        'FormMainButtDuplicate
+        '
+        FormMainButtDuplicate.Enabled = False
+        FormMainButtDuplicate.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FormMainButtDuplicate.Location = New System.Drawing.Point(733, 174)
+        FormMainButtDuplicate.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        FormMainButtDuplicate.Name = "FormMainButtDuplicate"
+        FormMainButtDuplicate.Size = New System.Drawing.Size(97, 44)
+        FormMainButtDuplicate.TabIndex = 5
+        FormMainButtDuplicate.Text = "Duplicate"
+        FormMainButtDuplicate.UseVisualStyleBackColor = True
+        '
+        'StripStatus
+        '
+        StripStatus.Items.AddRange(New System.Windows.Forms.ToolStripItem() {statProx, statFw})
+        StripStatus.Location = New System.Drawing.Point(0, 488)
+        StripStatus.Name = "StripStatus"
+        StripStatus.Size = New System.Drawing.Size(834, 22)
+        StripStatus.SizingGrip = False
+        StripStatus.Stretch = False
+        StripStatus.TabIndex = 53
+        StripStatus.Text = "statusStrip1"
+        '
+        'statProx
+        '
+        statProx.AutoSize = False
+        statProx.BorderSides = System.Windows.Forms.ToolStripStatusLabelBorderSides.Right
+        statProx.Name = "statProx"
+        statProx.Size = New System.Drawing.Size(100, 17)
+        statProx.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'statFw
+        '
+        statFw.AutoSize = False
+        statFw.BorderSides = System.Windows.Forms.ToolStripStatusLabelBorderSides.Right
+        statFw.Name = "statFw"
+        statFw.Size = New System.Drawing.Size(150, 17)
+        statFw.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'firewallRulesGrid
+        '
+        firewallRulesGrid.AllowUserToAddRows = False
+        firewallRulesGrid.AllowUserToDeleteRows = False
+        firewallRulesGrid.AllowUserToResizeRows = False
+        DataGridViewCellStyle7.SelectionBackColor = System.Drawing.Color.Navy
+        firewallRulesGrid.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle7
+        firewallRulesGrid.BackgroundColor = System.Drawing.Color.WhiteSmoke
+        firewallRulesGrid.ClipboardCopyMode = System.Windows.Forms.DataGridViewClipboardCopyMode.Disable
+        firewallRulesGrid.ColumnHeadersBorderStyle = System.Windows.Forms.DataGridViewHeaderBorderStyle.Sunken
+        firewallRulesGrid.ColumnHeadersHeight = 30
+        firewallRulesGrid.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.DisableResizing
+        firewallRulesGrid.ColumnHeadersVisible = False
+        firewallRulesGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {nameTabCol, idListenTabCol})
+        DataGridViewCellStyle8.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
+        DataGridViewCellStyle8.BackColor = System.Drawing.SystemColors.Window
+        DataGridViewCellStyle8.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        DataGridViewCellStyle8.ForeColor = System.Drawing.SystemColors.ControlText
+        DataGridViewCellStyle8.SelectionBackColor = System.Drawing.SystemColors.Highlight
+        DataGridViewCellStyle8.SelectionForeColor = System.Drawing.SystemColors.HighlightText
+        DataGridViewCellStyle8.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        firewallRulesGrid.DefaultCellStyle = DataGridViewCellStyle8
+        firewallRulesGrid.Enabled = False
+        firewallRulesGrid.Location = New System.Drawing.Point(570, 279)
+        firewallRulesGrid.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        firewallRulesGrid.MultiSelect = False
+        firewallRulesGrid.Name = "firewallRulesGrid"
+        firewallRulesGrid.ReadOnly = True
+        firewallRulesGrid.RowHeadersVisible = False
+        firewallRulesGrid.RowHeadersWidthSizeMode = System.Windows.Forms.DataGridViewRowHeadersWidthSizeMode.DisableResizing
+        DataGridViewCellStyle9.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        firewallRulesGrid.RowsDefaultCellStyle = DataGridViewCellStyle9
+        firewallRulesGrid.RowTemplate.DefaultCellStyle.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        firewallRulesGrid.RowTemplate.DefaultCellStyle.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        firewallRulesGrid.RowTemplate.Height = 30
+        firewallRulesGrid.RowTemplate.ReadOnly = True
+        firewallRulesGrid.RowTemplate.Resizable = System.Windows.Forms.DataGridViewTriState.[False]
+        firewallRulesGrid.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
+        firewallRulesGrid.ShowCellErrors = False
+        firewallRulesGrid.ShowEditingIcon = False
+        firewallRulesGrid.ShowRowErrors = False
+        firewallRulesGrid.Size = New System.Drawing.Size(261, 205)
+        firewallRulesGrid.TabIndex = 54
+        '
+        'nameTabCol
+        '
+        nameTabCol.HeaderText = "Name"
+        nameTabCol.Name = "nameTabCol"
+        nameTabCol.ReadOnly = True
+        nameTabCol.Width = 110
+        '
+        'idListenTabCol
+        '
+        idListenTabCol.HeaderText = "Id"
+        idListenTabCol.Name = "idListenTabCol"
+        idListenTabCol.ReadOnly = True
+        idListenTabCol.Width = 170
+        '
+        'mainOptions
+        '
+        mainOptions.Controls.Add(TabProxy)
+        mainOptions.Controls.Add(TabFirewall)
+        mainOptions.Controls.Add(tabMainLists)
+        mainOptions.Controls.Add(ClearRulesTab)
+        mainOptions.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        mainOptions.ItemSize = New System.Drawing.Size(70, 40)
+        mainOptions.Location = New System.Drawing.Point(4, 4)
+        mainOptions.Name = "mainOptions"
+        mainOptions.SelectedIndex = 0
+        mainOptions.Size = New System.Drawing.Size(725, 268)
+        mainOptions.TabIndex = 55
+        '
+        'TabProxy
+        '
+        TabProxy.Controls.Add(formListens)
+        TabProxy.Location = New System.Drawing.Point(4, 44)
+        TabProxy.Name = "TabProxy"
+        TabProxy.Padding = New System.Windows.Forms.Padding(3)
+        TabProxy.Size = New System.Drawing.Size(717, 220)
+        TabProxy.TabIndex = 0
+        TabProxy.Text = "Proxy"
+        TabProxy.UseVisualStyleBackColor = True
+        '
+        'TabFirewall
+        '
+        TabFirewall.Controls.Add(Button2)
+        TabFirewall.Controls.Add(label6)
+        TabFirewall.Controls.Add(Button1)
+        TabFirewall.Controls.Add(TextBox1)
+        TabFirewall.Controls.Add(label5)
+        TabFirewall.Location = New System.Drawing.Point(4, 44)
+        TabFirewall.Name = "TabFirewall"
+        TabFirewall.Padding = New System.Windows.Forms.Padding(3)
+        TabFirewall.Size = New System.Drawing.Size(717, 220)
+        TabFirewall.TabIndex = 1
+        TabFirewall.Text = "Firewall"
+        TabFirewall.UseVisualStyleBackColor = True
+        '
+        'Button2
+        '
+        Button2.Font = New System.Drawing.Font("Tahoma", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Button2.Location = New System.Drawing.Point(638, 86)
+        Button2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Button2.Name = "Button2"
+        Button2.Size = New System.Drawing.Size(61, 28)
+        Button2.TabIndex = 53
+        Button2.Text = "browse"
+        Button2.UseVisualStyleBackColor = True
+        '
+        'label6
+        '
+        label6.BackColor = System.Drawing.Color.White
+        label6.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        label6.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        label6.ForeColor = System.Drawing.Color.Black
+        label6.Location = New System.Drawing.Point(56, 86)
+        label6.Name = "label6"
+        label6.Size = New System.Drawing.Size(521, 119)
+        label6.TabIndex = 52
+        label6.Text = resources.GetString("label6.Text")
+        '
+        'Button1
+        '
+        Button1.Font = New System.Drawing.Font("Tahoma", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Button1.Location = New System.Drawing.Point(638, 41)
+        Button1.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Button1.Name = "Button1"
+        Button1.Size = New System.Drawing.Size(61, 28)
+        Button1.TabIndex = 12
+        Button1.Text = "browse"
+        Button1.UseVisualStyleBackColor = True
+        '
+        'TextBox1
+        '
+        TextBox1.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        TextBox1.Location = New System.Drawing.Point(56, 25)
+        TextBox1.Multiline = True
+        TextBox1.Name = "TextBox1"
+        TextBox1.Size = New System.Drawing.Size(563, 44)
+        TextBox1.TabIndex = 11
+        '
+        'label5
+        '
+        label5.AutoSize = True
+        label5.Location = New System.Drawing.Point(10, 26)
+        label5.Name = "label5"
+        label5.Size = New System.Drawing.Size(40, 18)
+        label5.TabIndex = 1
+        label5.Text = "Name"
+        '
+        'tabMainLists
+        '
+        tabMainLists.Controls.Add(ResetAllFw)
+        tabMainLists.ForeColor = System.Drawing.SystemColors.ControlText
+        tabMainLists.Location = New System.Drawing.Point(4, 44)
+        tabMainLists.Name = "tabMainLists"
+        tabMainLists.Size = New System.Drawing.Size(717, 220)
+        tabMainLists.TabIndex = 2
+        tabMainLists.Text = "Main Lists"
+        tabMainLists.UseVisualStyleBackColor = True
+        '
+        'ResetAllFw
+        '
+        ResetAllFw.AutoSize = True
+        ResetAllFw.Location = New System.Drawing.Point(61, 44)
+        ResetAllFw.Name = "ResetAllFw"
+        ResetAllFw.Size = New System.Drawing.Size(192, 22)
+        ResetAllFw.TabIndex = 0
+        ResetAllFw.Text = "Reset Firewall Lists"
+        ResetAllFw.UseVisualStyleBackColor = True
+        '
+        'ClearRulesTab
+        '
+        ClearRulesTab.Controls.Add(ClearRulesTrigger)
+        ClearRulesTab.Controls.Add(groupBoxClr)
+        ClearRulesTab.Controls.Add(groupBox19)
+        ClearRulesTab.Controls.Add(appsTabCtrl)
+        ClearRulesTab.Location = New System.Drawing.Point(4, 44)
+        ClearRulesTab.Name = "ClearRulesTab"
+        ClearRulesTab.Padding = New System.Windows.Forms.Padding(3)
+        ClearRulesTab.Size = New System.Drawing.Size(717, 220)
+        ClearRulesTab.TabIndex = 3
+        ClearRulesTab.Text = "Clean rules"
+        ClearRulesTab.UseVisualStyleBackColor = True
+        '
+        'ClearRulesTrigger
+        '
+        ClearRulesTrigger.AutoSize = True
+        ClearRulesTrigger.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        ClearRulesTrigger.Location = New System.Drawing.Point(506, 82)
+        ClearRulesTrigger.Name = "ClearRulesTrigger"
+        ClearRulesTrigger.Size = New System.Drawing.Size(202, 20)
+        ClearRulesTrigger.TabIndex = 15
+        ClearRulesTrigger.Text = "Clear rules after Programm is closed"
+        ClearRulesTrigger.UseVisualStyleBackColor = True
+        '
+        'groupBoxClr
+        '
+        groupBoxClr.Controls.Add(clrlabel)
+        groupBoxClr.Controls.Add(clrEden)
+        groupBoxClr.Controls.Add(clrIe)
+        groupBoxClr.Controls.Add(clrffox)
+        groupBoxClr.Location = New System.Drawing.Point(427, 7)
+        groupBoxClr.Name = "groupBoxClr"
+        groupBoxClr.Size = New System.Drawing.Size(281, 67)
+        groupBoxClr.TabIndex = 9
+        groupBoxClr.TabStop = False
+        groupBoxClr.Text = "Delete lastest PsExec Firewall Rules on start for :"
+        '
+        'clrlabel
+        '
+        clrlabel.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        clrlabel.ForeColor = System.Drawing.Color.Green
+        clrlabel.Location = New System.Drawing.Point(9, 31)
+        clrlabel.Name = "clrlabel"
+        clrlabel.Size = New System.Drawing.Size(249, 23)
+        clrlabel.TabIndex = 15
+        clrlabel.Text = "Firewall Rules Cleaned !"
+        clrlabel.Visible = False
+        '
+        'clrEden
+        '
+        clrEden.AutoSize = True
+        clrEden.Checked = True
+        clrEden.CheckState = System.Windows.Forms.CheckState.Checked
+        clrEden.Location = New System.Drawing.Point(209, 32)
+        clrEden.Name = "clrEden"
+        clrEden.Size = New System.Drawing.Size(58, 22)
+        clrEden.TabIndex = 2
+        clrEden.Text = "Eden"
+        clrEden.UseVisualStyleBackColor = True
+        '
+        'clrIe
+        '
+        clrIe.AutoSize = True
+        clrIe.Checked = True
+        clrIe.CheckState = System.Windows.Forms.CheckState.Checked
+        clrIe.Location = New System.Drawing.Point(108, 32)
+        clrIe.Name = "clrIe"
+        clrIe.Size = New System.Drawing.Size(83, 22)
+        clrIe.TabIndex = 1
+        clrIe.Text = "Explorer"
+        clrIe.UseVisualStyleBackColor = True
+        '
+        'clrffox
+        '
+        clrffox.AutoSize = True
+        clrffox.Location = New System.Drawing.Point(19, 32)
+        clrffox.Name = "clrffox"
+        clrffox.Size = New System.Drawing.Size(61, 22)
+        clrffox.TabIndex = 0
+        clrffox.Text = "Firefox"
+        clrffox.UseVisualStyleBackColor = True
+        '
+        'groupBox19
+        '
+        groupBox19.Controls.Add(Label4)
+        groupBox19.Controls.Add(Button3)
+        groupBox19.Controls.Add(checkBox19)
+        groupBox19.Controls.Add(CheckBox22)
+        groupBox19.Location = New System.Drawing.Point(4, 7)
+        groupBox19.Name = "groupBox19"
+        groupBox19.Size = New System.Drawing.Size(417, 67)
+        groupBox19.TabIndex = 8
+        groupBox19.TabStop = False
+        groupBox19.Text = "Delete lastest PsExec Firewall Proxy rules on start for :"
+        '
+        'Label4
+        '
+        Label4.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Label4.ForeColor = System.Drawing.Color.Green
+        Label4.Location = New System.Drawing.Point(16, 31)
+        Label4.Name = "Label4"
+        Label4.Size = New System.Drawing.Size(354, 23)
+        Label4.TabIndex = 14
+        Label4.Text = "Firewall Rules Cleaned !"
+        Label4.Visible = False
+        '
+        'Button3
+        '
+        Button3.AutoSize = True
+        Button3.Checked = True
+        Button3.CheckState = System.Windows.Forms.CheckState.Checked
+        Button3.Location = New System.Drawing.Point(312, 32)
+        Button3.Name = "Button3"
+        Button3.Size = New System.Drawing.Size(58, 22)
+        Button3.TabIndex = 2
+        Button3.Text = "Eden"
+        Button3.UseVisualStyleBackColor = True
+        '
+        'checkBox19
+        '
+        checkBox19.AutoSize = True
+        checkBox19.Checked = True
+        checkBox19.CheckState = System.Windows.Forms.CheckState.Checked
+        checkBox19.Location = New System.Drawing.Point(170, 32)
+        checkBox19.Name = "checkBox19"
+        checkBox19.Size = New System.Drawing.Size(108, 22)
+        checkBox19.TabIndex = 1
+        checkBox19.Text = "Explorer/Edge"
+        checkBox19.UseVisualStyleBackColor = True
+        '
+        'CheckBox22
+        '
+        CheckBox22.AutoSize = True
+        CheckBox22.Location = New System.Drawing.Point(15, 32)
+        CheckBox22.Name = "CheckBox22"
+        CheckBox22.Size = New System.Drawing.Size(110, 22)
+        CheckBox22.TabIndex = 0
+        CheckBox22.Text = "Freefox/Ie/Ns"
+        CheckBox22.UseVisualStyleBackColor = True
+        '
+        'appsTabCtrl
+        '
+        appsTabCtrl.Controls.Add(tabContextMenu)
+        appsTabCtrl.Controls.Add(TabPage4)
+        appsTabCtrl.Controls.Add(tabBasic)
+        appsTabCtrl.Controls.Add(tabFormRules)
+        appsTabCtrl.Controls.Add(tabLogs)
+        appsTabCtrl.Dock = System.Windows.Forms.DockStyle.Bottom
+        appsTabCtrl.Location = New System.Drawing.Point(3, 80)
+        appsTabCtrl.Name = "appsTabCtrl"
+        appsTabCtrl.SelectedIndex = 0
+        appsTabCtrl.Size = New System.Drawing.Size(711, 137)
+        appsTabCtrl.TabIndex = 7
+        '
+        'tabContextMenu
+        '
+        tabContextMenu.Controls.Add(TrayContextMenuEditRulesBut)
+        tabContextMenu.Controls.Add(TrayContextMenuEditRulesLab)
+        tabContextMenu.Controls.Add(TrayContextMenuShowHideBut)
+        tabContextMenu.Controls.Add(FormMonitorTrigger)
+        tabContextMenu.Controls.Add(FormMonitorTriggerLab)
+        tabContextMenu.Controls.Add(FormMainClose)
+        tabContextMenu.Controls.Add(ContextMenuShow)
+        tabContextMenu.Controls.Add(TextBox2)
+        tabContextMenu.Location = New System.Drawing.Point(4, 27)
+        tabContextMenu.Name = "tabContextMenu"
+        tabContextMenu.Padding = New System.Windows.Forms.Padding(3)
+        tabContextMenu.Size = New System.Drawing.Size(703, 106)
+        tabContextMenu.TabIndex = 0
+        tabContextMenu.Text = "MonoFirwall"
+        tabContextMenu.UseVisualStyleBackColor = True
+        '
+        'TrayContextMenuEditRulesBut
+        '
+        TrayContextMenuEditRulesBut.Font = New System.Drawing.Font("Tahoma", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        TrayContextMenuEditRulesBut.Location = New System.Drawing.Point(529, 67)
+        TrayContextMenuEditRulesBut.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        TrayContextMenuEditRulesBut.Name = "TrayContextMenuEditRulesBut"
+        TrayContextMenuEditRulesBut.Size = New System.Drawing.Size(168, 32)
+        TrayContextMenuEditRulesBut.TabIndex = 14
+        TrayContextMenuEditRulesBut.Text = "Edit Rules"
+        TrayContextMenuEditRulesBut.UseVisualStyleBackColor = True
+        '
+        'TrayContextMenuEditRulesLab
+        '
+        TrayContextMenuEditRulesLab.Font = New System.Drawing.Font("Tahoma", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        TrayContextMenuEditRulesLab.ForeColor = System.Drawing.Color.Green
+        TrayContextMenuEditRulesLab.Location = New System.Drawing.Point(59, 66)
+        TrayContextMenuEditRulesLab.Name = "TrayContextMenuEditRulesLab"
+        TrayContextMenuEditRulesLab.Size = New System.Drawing.Size(462, 34)
+        TrayContextMenuEditRulesLab.TabIndex = 13
+        TrayContextMenuEditRulesLab.Text = "You can access to monofirewall by click on the passive icon for quick rule"
+        TrayContextMenuEditRulesLab.Visible = False
+        '
+        'TrayContextMenuShowHideBut
+        '
+        TrayContextMenuShowHideBut.Font = New System.Drawing.Font("Tahoma", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        TrayContextMenuShowHideBut.Location = New System.Drawing.Point(643, 12)
+        TrayContextMenuShowHideBut.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        TrayContextMenuShowHideBut.Name = "TrayContextMenuShowHideBut"
+        TrayContextMenuShowHideBut.Size = New System.Drawing.Size(54, 28)
+        TrayContextMenuShowHideBut.TabIndex = 12
+        TrayContextMenuShowHideBut.Text = "Official"
+        TrayContextMenuShowHideBut.UseVisualStyleBackColor = True
+        '
+        'FormMonitorTrigger
+        '
+        FormMonitorTrigger.AutoSize = True
+        FormMonitorTrigger.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FormMonitorTrigger.Location = New System.Drawing.Point(16, 50)
+        FormMonitorTrigger.Name = "FormMonitorTrigger"
+        FormMonitorTrigger.Size = New System.Drawing.Size(146, 20)
+        FormMonitorTrigger.TabIndex = 11
+        FormMonitorTrigger.Text = "Show Default State"
+        FormMonitorTrigger.UseVisualStyleBackColor = True
+        FormMonitorTrigger.Visible = False
+        '
+        'FormMonitorTriggerLab
+        '
+        FormMonitorTriggerLab.Font = New System.Drawing.Font("Tahoma", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FormMonitorTriggerLab.Location = New System.Drawing.Point(529, 12)
+        FormMonitorTriggerLab.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        FormMonitorTriggerLab.Name = "FormMonitorTriggerLab"
+        FormMonitorTriggerLab.Size = New System.Drawing.Size(49, 28)
+        FormMonitorTriggerLab.TabIndex = 10
+        FormMonitorTriggerLab.Text = "Classic"
+        FormMonitorTriggerLab.UseVisualStyleBackColor = True
+        '
+        'FormMainClose
+        '
+        FormMainClose.AutoSize = True
+        FormMainClose.Location = New System.Drawing.Point(13, 16)
+        FormMainClose.Name = "FormMainClose"
+        FormMainClose.Size = New System.Drawing.Size(40, 18)
+        FormMainClose.TabIndex = 9
+        FormMainClose.Text = "Name"
+        '
+        'ContextMenuShow
+        '
+        ContextMenuShow.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        ContextMenuShow.Location = New System.Drawing.Point(59, 13)
+        ContextMenuShow.Multiline = True
+        ContextMenuShow.Name = "ContextMenuShow"
+        ContextMenuShow.Size = New System.Drawing.Size(462, 44)
+        ContextMenuShow.TabIndex = 8
+        '
+        'TextBox2
+        '
+        TextBox2.Font = New System.Drawing.Font("Tahoma", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        TextBox2.Location = New System.Drawing.Point(584, 12)
+        TextBox2.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        TextBox2.Name = "TextBox2"
+        TextBox2.Size = New System.Drawing.Size(53, 28)
+        TextBox2.TabIndex = 7
+        TextBox2.Text = "browse"
+        TextBox2.UseVisualStyleBackColor = True
+        '
+        'TabPage4
+        '
+        TabPage4.Controls.Add(FastMenuExclude)
+        TabPage4.Location = New System.Drawing.Point(4, 27)
+        TabPage4.Name = "TabPage4"
+        TabPage4.Padding = New System.Windows.Forms.Padding(3)
+        TabPage4.Size = New System.Drawing.Size(703, 106)
+        TabPage4.TabIndex = 4
+        TabPage4.Text = "Fast Menu"
+        TabPage4.UseVisualStyleBackColor = True
+        '
+        'FastMenuExclude
+        '
+        FastMenuExclude.Font = New System.Drawing.Font("Tahoma", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FastMenuExclude.Location = New System.Drawing.Point(12, 26)
+        FastMenuExclude.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        FastMenuExclude.Name = "FastMenuExclude"
+        FastMenuExclude.Size = New System.Drawing.Size(168, 33)
+        FastMenuExclude.TabIndex = 8
+        FastMenuExclude.Text = "Prepare Firewall Rules"
+        FastMenuExclude.UseVisualStyleBackColor = True
+        '
+        'tabBasic
+        '
+        tabBasic.Location = New System.Drawing.Point(4, 27)
+        tabBasic.Name = "tabBasic"
+        tabBasic.Padding = New System.Windows.Forms.Padding(3)
+        tabBasic.Size = New System.Drawing.Size(703, 106)
+        tabBasic.TabIndex = 1
+        tabBasic.Text = "Tab Basic"
+        tabBasic.UseVisualStyleBackColor = True
+        '
+        'tabFormRules
+        '
+        tabFormRules.Location = New System.Drawing.Point(4, 27)
+        tabFormRules.Name = "tabFormRules"
+        tabFormRules.Size = New System.Drawing.Size(703, 106)
+        tabFormRules.TabIndex = 2
+        tabFormRules.Text = "Form Rules"
+        tabFormRules.UseVisualStyleBackColor = True
+        '
+        'tabLogs
+        '
+        tabLogs.Location = New System.Drawing.Point(4, 27)
+        tabLogs.Name = "tabLogs"
+        tabLogs.Size = New System.Drawing.Size(703, 106)
+        tabLogs.TabIndex = 3
+        tabLogs.Text = "Logs"
+        tabLogs.UseVisualStyleBackColor = True
+        '
+        'FormMainButtExtra
+        '
+        FormMainButtExtra.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        FormMainButtExtra.Location = New System.Drawing.Point(733, 222)
+        FormMainButtExtra.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        FormMainButtExtra.Name = "FormMainButtExtra"
+        FormMainButtExtra.Size = New System.Drawing.Size(97, 50)
+        FormMainButtExtra.TabIndex = 56
+        FormMainButtExtra.Text = ""
+        FormMainButtExtra.UseVisualStyleBackColor = True
+        '
+        'OpenFileDialog1
+        '
+        OpenFileDialog1.FileName = ""
+        '
+        'startTimeCol
+        '
+        startTimeCol.HeaderText = "Start time"
+        startTimeCol.Name = "name"
+        startTimeCol.ReadOnly = True
+        startTimeCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        '
+        'SourceFwTabCol
+        '
+        SourceFwTabCol.HeaderText = "Source"
+        SourceFwTabCol.Name = "SourceFwTabCol"
+        SourceFwTabCol.ReadOnly = True
+        SourceFwTabCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        SourceFwTabCol.Width = 60
+        '
+        'directoryPath
+        '
+        directoryPath.HeaderText = "Delete Frequency"
+        directoryPath.Name = "directoryPath"
+        directoryPath.ReadOnly = True
+        directoryPath.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        directoryPath.Visible = False
+        '
+        'Column3
+        '
+        Column3.HeaderText = "AD"
+        Column3.Name = "Column3"
+        Column3.ReadOnly = True
+        Column3.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Column3.Visible = False
+        '
+        'Column4
+        '
+        Column4.HeaderText = "Date Format"
+        Column4.Name = "Column4"
+        Column4.ReadOnly = True
+        Column4.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Column4.Visible = False
+        '
+        'Column1
+        '
+        Column1.HeaderText = "Health"
+        Column1.Name = "Column1"
+        Column1.ReadOnly = True
+        Column1.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Column1.Visible = False
+        '
+        'typeMainCol
+        '
+        typeMainCol.HeaderText = "Type"
+        typeMainCol.Name = "typeMainCol"
+        typeMainCol.ReadOnly = True
+        typeMainCol.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        typeMainCol.Visible = False
+        '
+        'Column2
+        '
+        Column2.HeaderText = "Frequency"
+        Column2.Name = "Column2"
+        Column2.ReadOnly = True
+        Column2.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Column2.Visible = False
+        Column2.Width = 90
+        '
+        'Column5
+        '
+        Column5.HeaderText = "Offset"
+        Column5.Name = "Column5"
+        Column5.ReadOnly = True
+        Column5.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
+        Column5.Visible = False
+        Column5.Width = 70
+        '
+        'Form1
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(834, 510)
+        Me.Controls.Add(FormMainButtExtra)
+        Me.Controls.Add(FormListenButt)
+        Me.Controls.Add(FormMainButtEdit)
+        Me.Controls.Add(mainOptions)
+        Me.Controls.Add(firewallRulesGrid)
+        Me.Controls.Add(StripStatus)
+        Me.Controls.Add(FormMainButtDuplicate)
+        Me.Controls.Add(mainTab)
+        Me.Controls.Add(FormMainButt)
+        Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
+        Me.MaximizeBox = False
+        Me.Name = "Form1"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "___ProxyEasy"
+        CType(formListens, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(mainTab, System.ComponentModel.ISupportInitialize).EndInit()
+        StripStatus.ResumeLayout(False)
+        StripStatus.PerformLayout()
+        CType(firewallRulesGrid, System.ComponentModel.ISupportInitialize).EndInit()
+        mainOptions.ResumeLayout(False)
+        TabProxy.ResumeLayout(False)
+        TabFirewall.ResumeLayout(False)
+        TabFirewall.PerformLayout()
+        tabMainLists.ResumeLayout(False)
+        tabMainLists.PerformLayout()
+        ClearRulesTab.ResumeLayout(False)
+        ClearRulesTab.PerformLayout()
+        groupBoxClr.ResumeLayout(False)
+        groupBoxClr.PerformLayout()
+        groupBox19.ResumeLayout(False)
+        groupBox19.PerformLayout()
+        appsTabCtrl.ResumeLayout(False)
+        tabContextMenu.ResumeLayout(False)
+        tabContextMenu.PerformLayout()
+        TabPage4.ResumeLayout(False)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+End Class

@@ -1,0 +1,54 @@
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents FOINo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TypeNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents OperatorNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SectionNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents JobNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LineDateAndTime As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents IssueNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FitNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Shift As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FaultTypeNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FaultValue As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Quantity As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FaultReason As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents AreaNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents MachineNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TimeLost As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Stamping As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DefectiveQty As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ProductNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SupplierNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ShiftNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents StatusNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Remarks As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnFilter As System.Windows.Forms.Button
+    Friend WithEvents btnSaveFilter As System.Windows.Forms.Button
+    Friend WithEvents ts As System.Windows.Forms.ToolTip
+    Friend WithEvents btnRefresh As System.Windows.Forms.Button
+    Friend WithEvents ProductName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SupplierName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents OperatorName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents MachineName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents JobDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents IssueDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FitDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TypeDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FaultDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents StampingDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DefectDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents LineDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents StatusDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents cmbFilterList As System.Windows.Forms.ComboBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents ShiftName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents AreaDescription As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SectionName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ReportEntryNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents JobAllocationNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FaultTypeName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ProductionQty As System.Windows.Forms.DataGridViewTextBoxColumn
+End Class
