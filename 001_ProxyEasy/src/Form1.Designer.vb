@@ -5,7 +5,7 @@ Partial Public Class Form1
     'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
     'Ne la modifiez pas à l'aide de l'éditeur de code.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent() Handles Me.FormClosing, MyBase.Load
+    Private Sub InitializeComponent()
         Dim DataGridViewCellStyle1 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
@@ -909,5 +909,72 @@ Partial Public Class Form1
         Me.PerformLayout()
 
     End Sub
+
+    Friend WithEvents SaveFileDialog2 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents FormListenButt As System.Windows.Forms.Button
+    Friend WithEvents FormMainButt As System.Windows.Forms.Button
+    Friend WithEvents formListens As System.Windows.Forms.DataGridView
+    Friend WithEvents PidFListenTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SourceFListenTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents FilterListenTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents TypeListenTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents ActivateFListenTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents mainTab As System.Windows.Forms.DataGridView
+    Friend WithEvents FormMainButtEdit As System.Windows.Forms.Button
+    Friend WithEvents FormMainButtDuplicate As System.Windows.Forms.Button
+    Friend WithEvents StripStatus As System.Windows.Forms.StatusStrip
+    Friend WithEvents statProx As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents statFw As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents firewallRulesGrid As System.Windows.Forms.DataGridView
+    Friend WithEvents nameTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents idListenTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents mainOptions As System.Windows.Forms.TabControl
+    Friend WithEvents TabProxy As System.Windows.Forms.TabPage
+    Friend WithEvents TabFirewall As System.Windows.Forms.TabPage
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents label6 As System.Windows.Forms.Label
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents label5 As System.Windows.Forms.Label
+    Friend WithEvents tabMainLists As System.Windows.Forms.TabPage
+    Friend WithEvents ResetAllFw As System.Windows.Forms.CheckBox
+    Friend WithEvents ClearRulesTab As System.Windows.Forms.TabPage
+    Friend WithEvents ClearRulesTrigger As System.Windows.Forms.CheckBox
+    Friend WithEvents groupBoxClr As System.Windows.Forms.GroupBox
+    Friend WithEvents clrlabel As System.Windows.Forms.Label
+    Friend WithEvents clrEden As System.Windows.Forms.CheckBox
+    Friend WithEvents clrIe As System.Windows.Forms.CheckBox
+    Friend WithEvents clrffox As System.Windows.Forms.CheckBox
+    Friend WithEvents groupBox19 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Button3 As System.Windows.Forms.CheckBox
+    Friend WithEvents checkBox19 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox22 As System.Windows.Forms.CheckBox
+    Friend WithEvents appsTabCtrl As System.Windows.Forms.TabControl
+    Friend WithEvents tabContextMenu As System.Windows.Forms.TabPage
+    Friend WithEvents TrayContextMenuEditRulesBut As System.Windows.Forms.Button
+    Friend WithEvents TrayContextMenuEditRulesLab As System.Windows.Forms.Label
+    Friend WithEvents TrayContextMenuShowHideBut As System.Windows.Forms.Button
+    Friend WithEvents FormMonitorTrigger As System.Windows.Forms.CheckBox
+    Friend WithEvents FormMonitorTriggerLab As System.Windows.Forms.Button
+    Friend WithEvents FormMainClose As System.Windows.Forms.Label
+    Friend WithEvents ContextMenuShow As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.Button
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents FastMenuExclude As System.Windows.Forms.Button
+    Friend WithEvents tabBasic As System.Windows.Forms.TabPage
+    Friend WithEvents tabFormRules As System.Windows.Forms.TabPage
+    Friend WithEvents tabLogs As System.Windows.Forms.TabPage
+    Friend WithEvents FormMainButtExtra As System.Windows.Forms.Button
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents startTimeCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents SourceFwTabCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents directoryPath As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column3 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents typeMainCol As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
 
 End Class

@@ -2,6 +2,8 @@ Imports System.Threading
 Imports System.Web
 Imports Microsoft.Win32
 Imports System.Drawing.Text
+Imports ProxyCheckerClass = ProxyEasy.HTTPProxyChecker
+Imports ProxyScraperClass = ProxyEasy.ProxyEasyItnernetBrowser
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Form1

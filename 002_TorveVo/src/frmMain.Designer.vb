@@ -5,7 +5,7 @@ Partial Class frmMain
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent() Handles Me.FormClosing, MyBase.Load
+    Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim d31 As DataGridViewCellStyle = New DataGridViewCellStyle()
         Dim d32 As DataGridViewCellStyle = New DataGridViewCellStyle()
@@ -1199,4 +1199,110 @@ Partial Class frmMain
         Me.PerformLayout()
 
     End Sub
+    Friend WithEvents txtStatusMessage As System.Windows.Forms.TextBox
+    Friend WithEvents btnExit As System.Windows.Forms.Button
+    Friend WithEvents ss0 As System.Windows.Forms.StatusStrip
+    Friend WithEvents lblexec As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblLogin As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblDate As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblTime As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents btnCloseStats As System.Windows.Forms.Button
+    Friend WithEvents btnEditDetails As System.Windows.Forms.Button
+    Friend WithEvents dgvChildcId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildStdClass As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildDoB As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildPrevClass As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildStudent As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildParent As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvEnrDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildEnrollmentDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildYears As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildMonths As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildDays As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvChildStatus As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnDeleteStud As System.Windows.Forms.Button
+    Friend WithEvents txtDeleteChildID As System.Windows.Forms.TextBox
+    Friend WithEvents btnEditChild As System.Windows.Forms.Button
+    Friend WithEvents btnAddChild As System.Windows.Forms.Button
+    Friend WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents btnEditParent As System.Windows.Forms.Button
+    Friend WithEvents btnAddParent As System.Windows.Forms.Button
+    Friend WithEvents btnCheckinout As System.Windows.Forms.Button
+    Friend WithEvents tabTabs As System.Windows.Forms.TabControl
+    Friend WithEvents tabStudents As System.Windows.Forms.TabPage
+    Friend WithEvents dgvStudent As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvStudentName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentClass As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentPP As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentDoB As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentEnrolDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentContact As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentGrade As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvCarID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvCarRego As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvCarModel As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvCarColour As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentPostal As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentAddress As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentPhone As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentEmail As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentEnrolDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentCardNo As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentLastPaymentDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentPayRemainDate As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentCheckedIn As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentCarsHere As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentStatus As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvFatherFirst As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvFatherLast As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvMotherFirst As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvMotherLast As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvParentSalut As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentCol31 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentCol32 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentCol33 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentCol34 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStudentCol35 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents tabStaff As System.Windows.Forms.TabPage
+    Friend WithEvents tabTiers As System.Windows.Forms.TabPage
+    Friend WithEvents lblTier As System.Windows.Forms.Label
+    Friend WithEvents btnTierSelection As System.Windows.Forms.ComboBox
+    Friend WithEvents lblTierTitle As System.Windows.Forms.Label
+    Friend WithEvents btnTierDelete As System.Windows.Forms.Button
+    Friend WithEvents btnTierEdit As System.Windows.Forms.Button
+    Friend WithEvents btnTierAdd As System.Windows.Forms.Button
+    Friend WithEvents btnTierViewStudents As System.Windows.Forms.Button
+    Friend WithEvents txtStaffEmail As System.Windows.Forms.TextBox
+    Friend WithEvents lblStaffEmail As System.Windows.Forms.Label
+    Friend WithEvents txtTierName As System.Windows.Forms.Button
+    Friend WithEvents lblTierName As System.Windows.Forms.Button
+    Friend WithEvents btnTierID As System.Windows.Forms.Button
+    Friend WithEvents btnTierNew As System.Windows.Forms.Button
+    Friend WithEvents txtTierID As System.Windows.Forms.TextBox
+    Friend WithEvents lblTierDetailsReq As System.Windows.Forms.Label
+    Friend WithEvents txtTierStat1 As System.Windows.Forms.TextBox
+    Friend WithEvents lblTierStat1 As System.Windows.Forms.Label
+    Friend WithEvents lblTierLegend As System.Windows.Forms.Label
+    Friend WithEvents pbTier As System.Windows.Forms.PictureBox
+    Friend WithEvents txtTierStat3 As System.Windows.Forms.TextBox
+    Friend WithEvents lblTierStat3 As System.Windows.Forms.Label
+    Friend WithEvents txtTierStat2 As System.Windows.Forms.TextBox
+    Friend WithEvents lblTierStat2 As System.Windows.Forms.Label
+    Friend WithEvents dgvStaff As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvStaffID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStaffName As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStaffSurname As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStaffTier As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStaffSignOfficer As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStaffContact As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvStaffDaysLeft As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnGenerateReport As System.Windows.Forms.Button
+    Friend WithEvents opfTierImage As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents pbMain As System.Windows.Forms.PictureBox
+    Friend WithEvents tttStaff As System.Windows.Forms.ToolTip
+
 End Class
