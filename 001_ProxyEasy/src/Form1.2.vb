@@ -21,6 +21,9 @@ Imports System.Reflection
 
 Imports System.Runtime
 Imports System.Runtime.InteropServices.Marshal
+Imports aType = ProxyEasy.TYPE_PROXY_ANONYMITY_LEVEL
+Imports sSpeed = ProxyEasy.TYPE_PROXY_SPEED_RATING
+Imports cStatus = ProxyEasy.TYPE_PROXY_CHECK_STATUS
 
 #End Region
 
@@ -378,7 +381,7 @@ SB0:
     ''' When called from a worker thread this re-invokes itself on the UI thread. Switching to a
     ''' Hidden class type pauses every VOpenerWebUrl loop until the type changes back.
     ''' </summary>
-    Private Sub FShowForm() Handles Me.Shown
+    Private Sub FShowForm()
         If Me.InvokeRequired Then
             Me.Invoke(New ShowForm(AddressOf FShowForm))
             Exit Sub

@@ -1,12 +1,10 @@
 Imports System.Threading
 Imports System.Text.RegularExpressions
+Imports EProxyLevel = ProxyEasy.TYPE_PROXY_ANONYMITY_LEVEL
+Imports EChecked = ProxyEasy.TYPE_PROXY_CHECK_STATUS
 
 Partial Public Class Form1
    Inherits Form
-
-   Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal p0 As Int32, ByVal p1 As Int32, ByVal p2 As Int32) As Int32
-   Private Declare Function CloseHandle Lib "kernel32" (ByVal p0 As Int32) As Int32
-   Private Declare Function TerminateProcess Lib "kernel32" (ByVal p0 As Int32, ByVal p1 As Int32) As Int32
 
    Private t_checkAnon As Thread
    Private theShellerProxy() As Thread

@@ -22,10 +22,6 @@ Partial Public Class Form1
     Private m_HttpClientCheck As frmOptions
     '!PI: 2.
 
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
-    Private Declare Function TerminateProcess Lib "kernel32" (ByVal hProcess As Integer, ByVal uExitCode As Integer) As Integer
-
     'PI: 4. APP_EVENTS:
     Private Sub btn_ClickStartStop(ByVal sender As Object, ByVal e As System.EventArgs)
 
@@ -424,7 +420,11 @@ Partial Public Class Form1
 
         ' Shell is called with Wait = False, so it returns the process id at once. The reply has
         ' to come back through the m_ResponseDataEvent fields.
-        nProcessId = Shell(System.Windows.Forms.Application.StartupPath & SYS_STR_CLIENT_CHECK_HELPER_EXE & g_ApplicationInstanceId & SYS_STR_LINE_BREAK & 1001 & SYS_STR_LINE_BREAK & strUrl & SYS_STR_CLIENT_CHECK_ARG_SEPARATOR & strPostData & SYS_STR_LINE_BREAK & IIf(bUseProxy, SYS_STR_CLIENT_CHECK_ARG_USE_PROXY, SYS_STR_NONE) & SYS_STR_CLIENT_CHECK_ARG_PROXY & strProxy, AppWinStyle.MinimizedNoFocus, False, -1)
+        ' The helper may be missing (it is not shipped with this build): then no reply comes.
+        Try
+            nProcessId = Shell(System.Windows.Forms.Application.StartupPath & SYS_STR_CLIENT_CHECK_HELPER_EXE & g_ApplicationInstanceId & SYS_STR_LINE_BREAK & 1001 & SYS_STR_LINE_BREAK & strUrl & SYS_STR_CLIENT_CHECK_ARG_SEPARATOR & strPostData & SYS_STR_LINE_BREAK & IIf(bUseProxy, SYS_STR_CLIENT_CHECK_ARG_USE_PROXY, SYS_STR_NONE) & SYS_STR_CLIENT_CHECK_ARG_PROXY & strProxy, AppWinStyle.MinimizedNoFocus, False, -1)
+        Catch ex As IO.FileNotFoundException
+        End Try
 
         ' Waits at most 30 seconds. On timeout the status is whatever was stored by then, which is
         ' UNDEFINED if nothing arrived, and the method then fails.

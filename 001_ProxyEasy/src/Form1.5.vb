@@ -1,13 +1,10 @@
 Imports System.IO
+Imports eProxyStatus = ProxyEasy.TYPE_PROXY_CHECK_STATUS
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private li As frmLicense
-
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal ByVal1 As Integer, ByVal ByVal2 As Integer, ByVal ByVal3 As Integer) As Integer
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal vHandle As Integer) As Integer
-    Private Declare Function TerminateProcess Lib "kernel32" (ByVal ApphProcess As Integer, ByVal uExitCode As Integer) As Integer
 
 #Region " DELEGATES "
 

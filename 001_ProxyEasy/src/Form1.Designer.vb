@@ -862,20 +862,521 @@ Partial Public Class Form1
         Column5.Visible = False
         Column5.Width = 70
         '
+        'Job controls: the scraper, checker, load and export pages (tabMain), the buttons and the
+        'info grid. Where pieces name one control differently, the second name is set to it.
+        '
+        tabMain = New System.Windows.Forms.TabControl()
+        tabMain.Name = "tabMain"
+        tabMain.Location = New System.Drawing.Point(4, 40)
+        tabMain.Size = New System.Drawing.Size(840, 610)
+        Me.Controls.Add(tabMain)
+        tpgScraper = New System.Windows.Forms.TabPage()
+        tpgScraper.Name = "tpgScraper"
+        tpgScraper.Text = "Scrape"
+        tabMain.TabPages.Add(tpgScraper)
+        tpgChecker = New System.Windows.Forms.TabPage()
+        tpgChecker.Name = "tpgChecker"
+        tpgChecker.Text = "Load and check"
+        tabMain.TabPages.Add(tpgChecker)
+        tabPageResults = New System.Windows.Forms.TabPage()
+        tabPageResults.Name = "tabPageResults"
+        tabPageResults.Text = "Results"
+        tabMain.TabPages.Add(tabPageResults)
+        tpgExport = New System.Windows.Forms.TabPage()
+        tpgExport.Name = "tpgExport"
+        tpgExport.Text = "Export"
+        tabMain.TabPages.Add(tpgExport)
+        tpgFirewall = New System.Windows.Forms.TabPage()
+        tpgFirewall.Name = "tpgFirewall"
+        tpgFirewall.Text = "Firewall"
+        tabMain.TabPages.Add(tpgFirewall)
+        tcProxyManagerTab = New System.Windows.Forms.TabPage()
+        tcProxyManagerTab.Name = "tcProxyManagerTab"
+        tcProxyManagerTab.Text = "Proxy manager"
+        tabMain.TabPages.Add(tcProxyManagerTab)
+        tcProxyOpenerTab = New System.Windows.Forms.TabPage()
+        tcProxyOpenerTab.Name = "tcProxyOpenerTab"
+        tcProxyOpenerTab.Text = "Proxy opener"
+        tabMain.TabPages.Add(tcProxyOpenerTab)
+        cmdStart = New System.Windows.Forms.Button()
+        cmdStart.Name = "cmdStart"
+        cmdStart.Location = New System.Drawing.Point(4, 6)
+        cmdStart.Size = New System.Drawing.Size(88, 28)
+        cmdStart.Text = "START"
+        Me.Controls.Add(cmdStart)
+        cmdReset = New System.Windows.Forms.Button()
+        cmdReset.Name = "cmdReset"
+        cmdReset.Location = New System.Drawing.Point(96, 6)
+        cmdReset.Size = New System.Drawing.Size(88, 28)
+        cmdReset.Text = "Reset"
+        Me.Controls.Add(cmdReset)
+        cmdOptions = New System.Windows.Forms.Button()
+        cmdOptions.Name = "cmdOptions"
+        cmdOptions.Location = New System.Drawing.Point(188, 6)
+        cmdOptions.Size = New System.Drawing.Size(88, 28)
+        cmdOptions.Text = "Options"
+        Me.Controls.Add(cmdOptions)
+        cmdLicense = New System.Windows.Forms.Button()
+        cmdLicense.Name = "cmdLicense"
+        cmdLicense.Location = New System.Drawing.Point(280, 6)
+        cmdLicense.Size = New System.Drawing.Size(88, 28)
+        cmdLicense.Text = "License"
+        Me.Controls.Add(cmdLicense)
+        cmdHelp = New System.Windows.Forms.Button()
+        cmdHelp.Name = "cmdHelp"
+        cmdHelp.Location = New System.Drawing.Point(372, 6)
+        cmdHelp.Size = New System.Drawing.Size(88, 28)
+        cmdHelp.Text = "Help"
+        Me.Controls.Add(cmdHelp)
+        btbVnCoder = New System.Windows.Forms.Button()
+        btbVnCoder.Name = "btbVnCoder"
+        btbVnCoder.Location = New System.Drawing.Point(464, 6)
+        btbVnCoder.Size = New System.Drawing.Size(88, 28)
+        btbVnCoder.Text = "VnCoder"
+        Me.Controls.Add(btbVnCoder)
+        btnStop_ScrapeOnly = New System.Windows.Forms.Button()
+        btnStop_ScrapeOnly.Name = "btnStop_ScrapeOnly"
+        btnStop_ScrapeOnly.Location = New System.Drawing.Point(556, 6)
+        btnStop_ScrapeOnly.Size = New System.Drawing.Size(104, 28)
+        btnStop_ScrapeOnly.Text = "Stop scrape"
+        Me.Controls.Add(btnStop_ScrapeOnly)
+        btnStop_CheckOnly = New System.Windows.Forms.Button()
+        btnStop_CheckOnly.Name = "btnStop_CheckOnly"
+        btnStop_CheckOnly.Location = New System.Drawing.Point(664, 6)
+        btnStop_CheckOnly.Size = New System.Drawing.Size(104, 28)
+        btnStop_CheckOnly.Text = "Stop check"
+        Me.Controls.Add(btnStop_CheckOnly)
+        btnSaveAll = New System.Windows.Forms.Button()
+        btnSaveAll.Name = "btnSaveAll"
+        btnSaveAll.Location = New System.Drawing.Point(772, 6)
+        btnSaveAll.Size = New System.Drawing.Size(88, 28)
+        btnSaveAll.Text = "Save all"
+        Me.Controls.Add(btnSaveAll)
+        btnRemove_Source = New System.Windows.Forms.Button()
+        btnRemove_Source.Name = "btnRemove_Source"
+        btnRemove_Source.Location = New System.Drawing.Point(864, 6)
+        btnRemove_Source.Size = New System.Drawing.Size(104, 28)
+        btnRemove_Source.Text = "Remove source"
+        Me.Controls.Add(btnRemove_Source)
+        btnSaveSourceList = New System.Windows.Forms.Button()
+        btnSaveSourceList.Name = "btnSaveSourceList"
+        btnSaveSourceList.Location = New System.Drawing.Point(972, 6)
+        btnSaveSourceList.Size = New System.Drawing.Size(104, 28)
+        btnSaveSourceList.Text = "Save sources"
+        Me.Controls.Add(btnSaveSourceList)
+        slbDownloadUrl = New System.Windows.Forms.Label()
+        slbDownloadUrl.Name = "slbDownloadUrl"
+        slbDownloadUrl.Location = New System.Drawing.Point(850, 412)
+        slbDownloadUrl.Size = New System.Drawing.Size(244, 60)
+        slbDownloadUrl.Text = ""
+        Me.Controls.Add(slbDownloadUrl)
+        dgvProxyPage = New System.Windows.Forms.DataGridView()
+        dgvProxyPage.Name = "dgvProxyPage"
+        dgvProxyPage.Location = New System.Drawing.Point(4, 4)
+        dgvProxyPage.Size = New System.Drawing.Size(820, 200)
+        dgvProxyPage.AllowUserToAddRows = False
+        dgvProxyPage.RowHeadersVisible = False
+        dgvProxyPage.ReadOnly = True
+        dgvProxyPage.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        tpgScraper.Controls.Add(dgvProxyPage)
+        colDomain = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colDomain.Name = "colDomain"
+        colDomain.HeaderText = "Domain"
+        dgvProxyPage.Columns.Add(colDomain)
+        colUrlProxySource = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colUrlProxySource.Name = "colUrlProxySource"
+        colUrlProxySource.HeaderText = "Source"
+        dgvProxyPage.Columns.Add(colUrlProxySource)
+        colChildPageCount = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colChildPageCount.Name = "colChildPageCount"
+        colChildPageCount.HeaderText = "Pages"
+        dgvProxyPage.Columns.Add(colChildPageCount)
+        colProxySourceStatus = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colProxySourceStatus.Name = "colProxySourceStatus"
+        colProxySourceStatus.HeaderText = "Status"
+        dgvProxyPage.Columns.Add(colProxySourceStatus)
+        dgvProxyPage.Columns.Add("prl_c_proxyPort-c", "Proxies")
+        colProxyCount = dgvProxyPage.Columns(4)
+        dgv_proxyPort = New System.Windows.Forms.DataGridView()
+        dgv_proxyPort.Name = "dgv_proxyPort"
+        dgv_proxyPort.Location = New System.Drawing.Point(4, 210)
+        dgv_proxyPort.Size = New System.Drawing.Size(600, 360)
+        dgv_proxyPort.AllowUserToAddRows = False
+        dgv_proxyPort.RowHeadersVisible = False
+        dgv_proxyPort.ReadOnly = True
+        dgv_proxyPort.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        tpgScraper.Controls.Add(dgv_proxyPort)
+        dgv_proxyPort.Columns.Add("prt_c_ip_port", "ip:port")
+        dgv_proxyPort.Columns.Add("prt_c_port", "Port")
+        dgv_proxyPort.Columns.Add("prt_c_hostok", "Host OK")
+        dgv_proxyPort.Columns.Add("prt_c_checkcount", "Checks")
+        dgv_proxyPort.Columns.Add("prt_c_ip", "Level")
+        dgv_proxyPort.Columns.Add("prt_c_myip", "My IP")
+        dgv_proxyPort.Columns.Add("prt_c_checked", "Checked")
+        dgv_proxyPort.Columns.Add("prt_c_reason", "Connection")
+        dgv_proxyInfo = New System.Windows.Forms.DataGridView()
+        dgv_proxyInfo.Name = "dgv_proxyInfo"
+        dgv_proxyInfo.Location = New System.Drawing.Point(610, 210)
+        dgv_proxyInfo.Size = New System.Drawing.Size(214, 360)
+        dgv_proxyInfo.AllowUserToAddRows = False
+        dgv_proxyInfo.RowHeadersVisible = False
+        dgv_proxyInfo.ReadOnly = True
+        dgv_proxyInfo.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        tpgScraper.Controls.Add(dgv_proxyInfo)
+        dgv_proxyInfo.Columns.Add("prf_c_name", "Info")
+        dgv_proxyInfo.Columns.Add("prf_c_value", "Value")
+        dgv_proxyInfo.Rows.Add(String.Empty, "0")
+        lblProxyListFormat = New System.Windows.Forms.Label()
+        lblProxyListFormat.Name = "lblProxyListFormat"
+        lblProxyListFormat.Location = New System.Drawing.Point(4, 8)
+        lblProxyListFormat.Size = New System.Drawing.Size(300, 20)
+        lblProxyListFormat.Text = "ip:port or ip:port:user:pass"
+        tpgChecker.Controls.Add(lblProxyListFormat)
+        txtCheckerFilePath = New System.Windows.Forms.TextBox()
+        txtCheckerFilePath.Name = "txtCheckerFilePath"
+        txtCheckerFilePath.Location = New System.Drawing.Point(4, 30)
+        txtCheckerFilePath.Size = New System.Drawing.Size(500, 24)
+        tpgChecker.Controls.Add(txtCheckerFilePath)
+        cmdCheckerFilePath = New System.Windows.Forms.Button()
+        cmdCheckerFilePath.Name = "cmdCheckerFilePath"
+        cmdCheckerFilePath.Location = New System.Drawing.Point(510, 28)
+        cmdCheckerFilePath.Size = New System.Drawing.Size(40, 28)
+        cmdCheckerFilePath.Text = "..."
+        tpgChecker.Controls.Add(cmdCheckerFilePath)
+        cmdCheckerFileClear = New System.Windows.Forms.Button()
+        cmdCheckerFileClear.Name = "cmdCheckerFileClear"
+        cmdCheckerFileClear.Location = New System.Drawing.Point(556, 28)
+        cmdCheckerFileClear.Size = New System.Drawing.Size(70, 28)
+        cmdCheckerFileClear.Text = "Clear"
+        tpgChecker.Controls.Add(cmdCheckerFileClear)
+        cbHttpReadableBrowserCookie = New System.Windows.Forms.CheckBox()
+        cbHttpReadableBrowserCookie.Name = "cbHttpReadableBrowserCookie"
+        cbHttpReadableBrowserCookie.Location = New System.Drawing.Point(640, 30)
+        cbHttpReadableBrowserCookie.Size = New System.Drawing.Size(180, 24)
+        cbHttpReadableBrowserCookie.Text = "Readable browser cookie"
+        tpgChecker.Controls.Add(cbHttpReadableBrowserCookie)
+        cboLoadOption = New System.Windows.Forms.ComboBox()
+        cboLoadOption.Name = "cboLoadOption"
+        cboLoadOption.Location = New System.Drawing.Point(4, 62)
+        cboLoadOption.Size = New System.Drawing.Size(200, 24)
+        cboLoadOption.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        cboLoadOption.Items.AddRange(New Object() {"Both", "File only", "List only", "List first", "Shuffle"})
+        tpgChecker.Controls.Add(cboLoadOption)
+        txtProxyInput = New System.Windows.Forms.TextBox()
+        txtProxyInput.Name = "txtProxyInput"
+        txtProxyInput.Location = New System.Drawing.Point(4, 92)
+        txtProxyInput.Size = New System.Drawing.Size(200, 270)
+        txtProxyInput.Multiline = True
+        txtProxyInput.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        tpgChecker.Controls.Add(txtProxyInput)
+        dgvProxyList = New System.Windows.Forms.DataGridView()
+        dgvProxyList.Name = "dgvProxyList"
+        dgvProxyList.Location = New System.Drawing.Point(210, 62)
+        dgvProxyList.Size = New System.Drawing.Size(614, 300)
+        dgvProxyList.AllowUserToAddRows = False
+        dgvProxyList.RowHeadersVisible = False
+        dgvProxyList.ReadOnly = True
+        dgvProxyList.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        tpgChecker.Controls.Add(dgvProxyList)
+        colIpAddress = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colIpAddress.Name = "colIpAddress"
+        colIpAddress.HeaderText = "IP address"
+        dgvProxyList.Columns.Add(colIpAddress)
+        colPort = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colPort.Name = "colPort"
+        colPort.HeaderText = "Port"
+        dgvProxyList.Columns.Add(colPort)
+        colUsername = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colUsername.Name = "colUsername"
+        colUsername.HeaderText = "User"
+        dgvProxyList.Columns.Add(colUsername)
+        colPassword = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colPassword.Name = "colPassword"
+        colPassword.HeaderText = "Password"
+        dgvProxyList.Columns.Add(colPassword)
+        colAnonymity = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colAnonymity.Name = "colAnonymity"
+        colAnonymity.HeaderText = "Anonymity"
+        dgvProxyList.Columns.Add(colAnonymity)
+        colCountry = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colCountry.Name = "colCountry"
+        colCountry.HeaderText = "Country"
+        dgvProxyList.Columns.Add(colCountry)
+        colStatus = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colStatus.Name = "colStatus"
+        colStatus.HeaderText = "Status"
+        dgvProxyList.Columns.Add(colStatus)
+        colCheckTime = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colCheckTime.Name = "colCheckTime"
+        colCheckTime.HeaderText = "Time (ms)"
+        dgvProxyList.Columns.Add(colCheckTime)
+        colSpeed = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colSpeed.Name = "colSpeed"
+        colSpeed.HeaderText = "Speed"
+        dgvProxyList.Columns.Add(colSpeed)
+        tsProxyListData = New System.Windows.Forms.DataGridView()
+        tsProxyListData.Name = "tsProxyListData"
+        tsProxyListData.Location = New System.Drawing.Point(4, 368)
+        tsProxyListData.Size = New System.Drawing.Size(820, 200)
+        tsProxyListData.AllowUserToAddRows = False
+        tsProxyListData.RowHeadersVisible = False
+        tsProxyListData.ReadOnly = True
+        tsProxyListData.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        tpgChecker.Controls.Add(tsProxyListData)
+        tsProxyListData.Columns.Add("tpl_c_country", "Country")
+        tsProxyListData.Columns.Add("tpl_c_proxy", "Proxy")
+        tsProxyListData.Columns.Add("tpl_c_time", "Time")
+        tsProxyListData.Columns.Add("tpl_c_status", "Status")
+        tsProxyListData.Columns.Add("tpl_c_speed", "Speed")
+        tcValdension = New System.Windows.Forms.TabControl()
+        tcValdension.Name = "tcValdension"
+        tcValdension.Location = New System.Drawing.Point(4, 4)
+        tcValdension.Size = New System.Drawing.Size(820, 560)
+        tabPageResults.Controls.Add(tcValdension)
+        tpEM = New System.Windows.Forms.TabPage()
+        tpEM.Name = "tpEM"
+        tpEM.Text = "tpEM"
+        tcValdension.TabPages.Add(tpEM)
+        tpGM = New System.Windows.Forms.TabPage()
+        tpGM.Name = "tpGM"
+        tpGM.Text = "tpGM"
+        tcValdension.TabPages.Add(tpGM)
+        tpSRC = New System.Windows.Forms.TabPage()
+        tpSRC.Name = "tpSRC"
+        tpSRC.Text = "tpSRC"
+        tcValdension.TabPages.Add(tpSRC)
+        tpMM = New System.Windows.Forms.TabPage()
+        tpMM.Name = "tpMM"
+        tpMM.Text = "tpMM"
+        tcValdension.TabPages.Add(tpMM)
+        gpExportProxyType = New System.Windows.Forms.GroupBox()
+        gpExportProxyType.Name = "gpExportProxyType"
+        gpExportProxyType.Location = New System.Drawing.Point(4, 4)
+        gpExportProxyType.Size = New System.Drawing.Size(260, 110)
+        gpExportProxyType.Text = "Proxy type"
+        tpgExport.Controls.Add(gpExportProxyType)
+        chkExportTransparent = New System.Windows.Forms.CheckBox()
+        chkExportTransparent.Name = "chkExportTransparent"
+        chkExportTransparent.Location = New System.Drawing.Point(10, 22)
+        chkExportTransparent.Size = New System.Drawing.Size(200, 24)
+        chkExportTransparent.Text = "Transparent"
+        gpExportProxyType.Controls.Add(chkExportTransparent)
+        chkExportAnonymous = New System.Windows.Forms.CheckBox()
+        chkExportAnonymous.Name = "chkExportAnonymous"
+        chkExportAnonymous.Location = New System.Drawing.Point(10, 48)
+        chkExportAnonymous.Size = New System.Drawing.Size(200, 24)
+        chkExportAnonymous.Text = "Anonymous"
+        gpExportProxyType.Controls.Add(chkExportAnonymous)
+        chkExportElite = New System.Windows.Forms.CheckBox()
+        chkExportElite.Name = "chkExportElite"
+        chkExportElite.Location = New System.Drawing.Point(10, 74)
+        chkExportElite.Size = New System.Drawing.Size(200, 24)
+        chkExportElite.Text = "Elite"
+        gpExportProxyType.Controls.Add(chkExportElite)
+        gpExportProxySpeed = New System.Windows.Forms.GroupBox()
+        gpExportProxySpeed.Name = "gpExportProxySpeed"
+        gpExportProxySpeed.Location = New System.Drawing.Point(270, 4)
+        gpExportProxySpeed.Size = New System.Drawing.Size(260, 110)
+        gpExportProxySpeed.Text = "Proxy speed"
+        tpgExport.Controls.Add(gpExportProxySpeed)
+        chkExportFast = New System.Windows.Forms.CheckBox()
+        chkExportFast.Name = "chkExportFast"
+        chkExportFast.Location = New System.Drawing.Point(10, 22)
+        chkExportFast.Size = New System.Drawing.Size(200, 24)
+        chkExportFast.Text = "Fast"
+        gpExportProxySpeed.Controls.Add(chkExportFast)
+        chkExportMedium = New System.Windows.Forms.CheckBox()
+        chkExportMedium.Name = "chkExportMedium"
+        chkExportMedium.Location = New System.Drawing.Point(10, 48)
+        chkExportMedium.Size = New System.Drawing.Size(200, 24)
+        chkExportMedium.Text = "Medium"
+        gpExportProxySpeed.Controls.Add(chkExportMedium)
+        chkExportSlow = New System.Windows.Forms.CheckBox()
+        chkExportSlow.Name = "chkExportSlow"
+        chkExportSlow.Location = New System.Drawing.Point(10, 74)
+        chkExportSlow.Size = New System.Drawing.Size(200, 24)
+        chkExportSlow.Text = "Slow"
+        gpExportProxySpeed.Controls.Add(chkExportSlow)
+        tabExport = New System.Windows.Forms.TabControl()
+        tabExport.Name = "tabExport"
+        tabExport.Location = New System.Drawing.Point(4, 120)
+        tabExport.Size = New System.Drawing.Size(820, 200)
+        tpgExport.Controls.Add(tabExport)
+        tpgExportFile = New System.Windows.Forms.TabPage()
+        tpgExportFile.Name = "tpgExportFile"
+        tpgExportFile.Text = "File"
+        tabExport.TabPages.Add(tpgExportFile)
+        tpgClipboard = New System.Windows.Forms.TabPage()
+        tpgClipboard.Name = "tpgClipboard"
+        tpgClipboard.Text = "Clipboard"
+        tabExport.TabPages.Add(tpgClipboard)
+        txtExportFilePath = New System.Windows.Forms.TextBox()
+        txtExportFilePath.Name = "txtExportFilePath"
+        txtExportFilePath.Location = New System.Drawing.Point(4, 10)
+        txtExportFilePath.Size = New System.Drawing.Size(560, 24)
+        tpgExportFile.Controls.Add(txtExportFilePath)
+        cmdExportFilePath = New System.Windows.Forms.Button()
+        cmdExportFilePath.Name = "cmdExportFilePath"
+        cmdExportFilePath.Location = New System.Drawing.Point(570, 8)
+        cmdExportFilePath.Size = New System.Drawing.Size(40, 28)
+        cmdExportFilePath.Text = "..."
+        tpgExportFile.Controls.Add(cmdExportFilePath)
+        cmdExportFilePathSave = New System.Windows.Forms.Button()
+        cmdExportFilePathSave.Name = "cmdExportFilePathSave"
+        cmdExportFilePathSave.Location = New System.Drawing.Point(616, 8)
+        cmdExportFilePathSave.Size = New System.Drawing.Size(70, 28)
+        cmdExportFilePathSave.Text = "Save"
+        tpgExportFile.Controls.Add(cmdExportFilePathSave)
+        cmdExportFilePathView = New System.Windows.Forms.Button()
+        cmdExportFilePathView.Name = "cmdExportFilePathView"
+        cmdExportFilePathView.Location = New System.Drawing.Point(692, 8)
+        cmdExportFilePathView.Size = New System.Drawing.Size(70, 28)
+        cmdExportFilePathView.Text = "View"
+        tpgExportFile.Controls.Add(cmdExportFilePathView)
+        chkExportFileShuffle = New System.Windows.Forms.CheckBox()
+        chkExportFileShuffle.Name = "chkExportFileShuffle"
+        chkExportFileShuffle.Location = New System.Drawing.Point(4, 44)
+        chkExportFileShuffle.Size = New System.Drawing.Size(200, 24)
+        chkExportFileShuffle.Text = "Shuffle"
+        tpgExportFile.Controls.Add(chkExportFileShuffle)
+        lblExportFileLiteModeMsg = New System.Windows.Forms.Label()
+        lblExportFileLiteModeMsg.Name = "lblExportFileLiteModeMsg"
+        lblExportFileLiteModeMsg.Location = New System.Drawing.Point(4, 76)
+        lblExportFileLiteModeMsg.Size = New System.Drawing.Size(560, 24)
+        lblExportFileLiteModeMsg.Text = ""
+        tpgExportFile.Controls.Add(lblExportFileLiteModeMsg)
+        cmdUpdatePathToHost = New System.Windows.Forms.Button()
+        cmdUpdatePathToHost.Name = "cmdUpdatePathToHost"
+        cmdUpdatePathToHost.Location = New System.Drawing.Point(4, 106)
+        cmdUpdatePathToHost.Size = New System.Drawing.Size(200, 28)
+        cmdUpdatePathToHost.Text = "Hand the list on"
+        tpgExportFile.Controls.Add(cmdUpdatePathToHost)
+        cmdExportClipboardCopy = New System.Windows.Forms.Button()
+        cmdExportClipboardCopy.Name = "cmdExportClipboardCopy"
+        cmdExportClipboardCopy.Location = New System.Drawing.Point(4, 10)
+        cmdExportClipboardCopy.Size = New System.Drawing.Size(200, 28)
+        cmdExportClipboardCopy.Text = "Copy to clipboard"
+        tpgClipboard.Controls.Add(cmdExportClipboardCopy)
+        dgvSysParam = New System.Windows.Forms.DataGridView()
+        dgvSysParam.Name = "dgvSysParam"
+        dgvSysParam.Location = New System.Drawing.Point(850, 40)
+        dgvSysParam.Size = New System.Drawing.Size(244, 300)
+        dgvSysParam.AllowUserToAddRows = False
+        dgvSysParam.RowHeadersVisible = False
+        dgvSysParam.ReadOnly = True
+        dgvSysParam.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
+        Me.Controls.Add(dgvSysParam)
+        colSysParamName = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colSysParamName.Name = "colSysParamName"
+        colSysParamName.HeaderText = "Name"
+        dgvSysParam.Columns.Add(colSysParamName)
+        colSysParamValue = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        colSysParamValue.Name = "colSysParamValue"
+        colSysParamValue.HeaderText = "Value"
+        dgvSysParam.Columns.Add(colSysParamValue)
+        lblAccountLimit = New System.Windows.Forms.Label()
+        lblAccountLimit.Name = "lblAccountLimit"
+        lblAccountLimit.Location = New System.Drawing.Point(850, 346)
+        lblAccountLimit.Size = New System.Drawing.Size(244, 60)
+        lblAccountLimit.Text = ""
+        Me.Controls.Add(lblAccountLimit)
+        cmsResults = New System.Windows.Forms.ContextMenuStrip()
+        FastProxySwitchToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        FastProxySwitchToolStripMenuItem.Name = "FastProxySwitchToolStripMenuItem"
+        FastProxySwitchToolStripMenuItem.Text = "Fast proxy switch"
+        cmsResults.Items.Add(FastProxySwitchToolStripMenuItem)
+        tsCR = New System.Windows.Forms.ToolStripMenuItem()
+        tsCR.Name = "tsCR"
+        tsCR.Text = "Anonymity"
+        cmsResults.Items.Add(tsCR)
+        tsCC = New System.Windows.Forms.ToolStripMenuItem()
+        tsCC.Name = "tsCC"
+        tsCC.Text = "Transparent"
+        cmsResults.Items.Add(tsCC)
+        tsCS = New System.Windows.Forms.ToolStripMenuItem()
+        tsCS.Name = "tsCS"
+        tsCS.Text = "Dead proxy"
+        cmsResults.Items.Add(tsCS)
+        tsCP = New System.Windows.Forms.ToolStripMenuItem()
+        tsCP.Name = "tsCP"
+        tsCP.Text = "Time out"
+        cmsResults.Items.Add(tsCP)
+        tsCT = New System.Windows.Forms.ToolStripMenuItem()
+        tsCT.Name = "tsCT"
+        tsCT.Text = "Cut off"
+        cmsResults.Items.Add(tsCT)
+        tsMDCAT = New System.Windows.Forms.ToolStripMenuItem()
+        tsMDCAT.Name = "tsMDCAT"
+        tsMDCAT.Text = "Check all (rating needs an account)"
+        cmsResults.Items.Add(tsMDCAT)
+        tsMFPACI = New System.Windows.Forms.ToolStripMenuItem()
+        tsMFPACI.Name = "tsMFPACI"
+        tsMFPACI.Text = "Fast proxy (rating needs an account)"
+        cmsResults.Items.Add(tsMFPACI)
+        tsCX = New System.Windows.Forms.ToolStripMenuItem()
+        tsCX.Name = "tsCX"
+        tsCX.Text = "Change browser proxy"
+        cmsResults.Items.Add(tsCX)
+        dgvProxyList.ContextMenuStrip = cmsResults
+        sfdMain = New System.Windows.Forms.SaveFileDialog()
+        '
+        'One control, several names
+        '
+        stsMain = StripStatus
+        slbMain = statProx
+        lblStatus = statProx
+        tsMV = statProx
+        slbMode = statFw
+        lblMode = statFw
+        tsCV = statFw
+        tcMainTab = tabMain
+        cmbSelectMode = tabMain
+        tabControlResults = tabMain
+        tabPageScrape = tpgScraper
+        tabPageLoad = tpgChecker
+        tabPageExport = tpgExport
+        tp_OtherChecker = tpgScraper
+        tp_MYIPChecker = tpgChecker
+        btnStartStop = cmdStart
+        btn_action = cmdStart
+        btnClearResults = cmdReset
+        btnAdd_Source = cmdOptions
+        btnAdd_Load = cmdCheckerFilePath
+        btnRemove_Load = cmdCheckerFileClear
+        btnLoadFileBrowse = cmdUpdatePathToHost
+        btnSaveLoadList = cmdExportFilePath
+        dgv_proxyList = dgvProxyPage
+        dgvSource = dgvProxyPage
+        tcSItems = dgvProxyList
+        gridMain = dgvProxyList
+        dgvLoad = dgvProxyList
+        lvPInfo = dgvSysParam
+        txtInputFile = txtCheckerFilePath
+        ofdMain = OpenFileDialog1
+        dlgSingleFilePick = sfdMain
+        txtLoadFilepath = txtExportFilePath
+        chkLoadListTransparent = chkExportTransparent
+        chkLoadListAnonymous = chkExportAnonymous
+        chkLoadListElite = chkExportElite
+        chkLoadListSpeedFast = chkExportFast
+        chkLoadListSpeedMedium = chkExportMedium
+        chkLoadListSpeedSlow = chkExportSlow
+        chkOrderLoadList = chkExportFileShuffle
+        '
         'Form1
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(834, 510)
-        Me.Controls.Add(FormMainButtExtra)
-        Me.Controls.Add(FormListenButt)
-        Me.Controls.Add(FormMainButtEdit)
-        Me.Controls.Add(mainOptions)
-        Me.Controls.Add(firewallRulesGrid)
+        Me.ClientSize = New System.Drawing.Size(1100, 680)
+        tpgFirewall.Controls.Add(FormMainButtExtra)
+        tpgFirewall.Controls.Add(FormListenButt)
+        tpgFirewall.Controls.Add(FormMainButtEdit)
+        tpgFirewall.Controls.Add(mainOptions)
+        tpgFirewall.Controls.Add(firewallRulesGrid)
         Me.Controls.Add(StripStatus)
-        Me.Controls.Add(FormMainButtDuplicate)
-        Me.Controls.Add(mainTab)
-        Me.Controls.Add(FormMainButt)
+        tpgFirewall.Controls.Add(FormMainButtDuplicate)
+        tpgFirewall.Controls.Add(mainTab)
+        tpgFirewall.Controls.Add(FormMainButt)
         Me.Font = New System.Drawing.Font("Tahoma", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -976,5 +1477,74 @@ Partial Public Class Form1
     Friend WithEvents typeMainCol As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents tabPageResults As System.Windows.Forms.TabPage
+    Friend WithEvents tpgFirewall As System.Windows.Forms.TabPage
+    Friend WithEvents tcProxyManagerTab As System.Windows.Forms.TabPage
+    Friend WithEvents tcProxyOpenerTab As System.Windows.Forms.TabPage
+    Friend WithEvents btbVnCoder As System.Windows.Forms.Button
+    Friend WithEvents btnStop_ScrapeOnly As System.Windows.Forms.Button
+    Friend WithEvents btnStop_CheckOnly As System.Windows.Forms.Button
+    Friend WithEvents btnSaveAll As System.Windows.Forms.Button
+    Friend WithEvents btnRemove_Source As System.Windows.Forms.Button
+    Friend WithEvents btnSaveSourceList As System.Windows.Forms.Button
+    Friend WithEvents slbDownloadUrl As System.Windows.Forms.Label
+    Friend WithEvents dgv_proxyPort As System.Windows.Forms.DataGridView
+    Friend WithEvents dgv_proxyInfo As System.Windows.Forms.DataGridView
+    Friend WithEvents cbHttpReadableBrowserCookie As System.Windows.Forms.CheckBox
+    Friend WithEvents cboLoadOption As System.Windows.Forms.ComboBox
+    Friend WithEvents txtProxyInput As System.Windows.Forms.TextBox
+    Friend WithEvents tsProxyListData As System.Windows.Forms.DataGridView
+    Friend WithEvents tcValdension As System.Windows.Forms.TabControl
+    Friend WithEvents tpEM As System.Windows.Forms.TabPage
+    Friend WithEvents tpGM As System.Windows.Forms.TabPage
+    Friend WithEvents tpSRC As System.Windows.Forms.TabPage
+    Friend WithEvents tpMM As System.Windows.Forms.TabPage
+    Friend WithEvents lblAccountLimit As System.Windows.Forms.Label
+    Friend WithEvents cmsResults As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents FastProxySwitchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsCR As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsCC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsCS As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsCP As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsCT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsMDCAT As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsMFPACI As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsCX As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblStatus As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsMV As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblMode As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsCV As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tcMainTab As System.Windows.Forms.TabControl
+    Friend WithEvents cmbSelectMode As System.Windows.Forms.TabControl
+    Friend WithEvents tabControlResults As System.Windows.Forms.TabControl
+    Friend WithEvents tabPageScrape As System.Windows.Forms.TabPage
+    Friend WithEvents tabPageLoad As System.Windows.Forms.TabPage
+    Friend WithEvents tabPageExport As System.Windows.Forms.TabPage
+    Friend WithEvents tp_OtherChecker As System.Windows.Forms.TabPage
+    Friend WithEvents tp_MYIPChecker As System.Windows.Forms.TabPage
+    Friend WithEvents btnStartStop As System.Windows.Forms.Button
+    Friend WithEvents btn_action As System.Windows.Forms.Button
+    Friend WithEvents btnClearResults As System.Windows.Forms.Button
+    Friend WithEvents btnAdd_Source As System.Windows.Forms.Button
+    Friend WithEvents btnAdd_Load As System.Windows.Forms.Button
+    Friend WithEvents btnRemove_Load As System.Windows.Forms.Button
+    Friend WithEvents btnLoadFileBrowse As System.Windows.Forms.Button
+    Friend WithEvents btnSaveLoadList As System.Windows.Forms.Button
+    Friend WithEvents dgv_proxyList As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvSource As System.Windows.Forms.DataGridView
+    Friend WithEvents tcSItems As System.Windows.Forms.DataGridView
+    Friend WithEvents gridMain As System.Windows.Forms.DataGridView
+    Friend WithEvents dgvLoad As System.Windows.Forms.DataGridView
+    Friend WithEvents lvPInfo As System.Windows.Forms.DataGridView
+    Friend WithEvents txtInputFile As System.Windows.Forms.TextBox
+    Friend WithEvents dlgSingleFilePick As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents txtLoadFilepath As System.Windows.Forms.TextBox
+    Friend WithEvents chkLoadListTransparent As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLoadListAnonymous As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLoadListElite As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLoadListSpeedFast As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLoadListSpeedMedium As System.Windows.Forms.CheckBox
+    Friend WithEvents chkLoadListSpeedSlow As System.Windows.Forms.CheckBox
+    Friend WithEvents chkOrderLoadList As System.Windows.Forms.CheckBox
 
 End Class

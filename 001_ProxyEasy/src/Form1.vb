@@ -114,25 +114,6 @@ Partial Public Class Form1
     Private licenseForm As frmLicense
 #End Region
 
-#Region "System Controls"
-    ''' <summary>
-    ''' Kernel32 entry points bound with Declare, so every parameter and return value here is
-    ''' marshalled as a 32-bit Integer. A handle returned by OpenProcess stays open until it is
-    ''' passed to CloseHandle.
-    ''' </summary>
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal p0 As Integer, _
-                                                             ByVal p1 As Integer, _
-                                                             ByVal p2 As Integer) As Integer
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal p0 As Integer) As Integer
-    ''' <summary>
-    ''' TerminateProcess ends the process whose handle is passed first, with the second argument as
-    ''' its exit code. The handle must have been opened with terminate access for the call to
-    ''' succeed.
-    ''' </summary>
-    Private Declare Function TerminateProcess Lib "kernel32" (ByVal p0 As Integer, _
-                                                              ByVal p1 As Integer) As Integer
-#End Region
-
 #Region "Constructor"
 
     ''' <summary>
@@ -143,6 +124,7 @@ Partial Public Class Form1
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
+        LoadAppSettings()
 
     End Sub
 

@@ -49,7 +49,11 @@ Friend Class Util_ProxyEasy
             oRequest.KeepAlive = bKeepAlive
             oRequest.Timeout = nConnectTimeout
             oRequest.ReadWriteTimeout = nReadWriteTimeout
-            oRequest.Proxy = IIf(strProxy <> String.Empty, New WebProxy(strProxy), Nothing)
+            If strProxy <> String.Empty Then
+                oRequest.Proxy = New WebProxy(strProxy)
+            Else
+                oRequest.Proxy = Nothing
+            End If
             If strPostData <> String.Empty Then
                 Dim ayData As Byte() = oEncoding.GetBytes(strPostData)
                 oRequest.ContentType = "application/x-www-form-urlencoded"

@@ -619,6 +619,125 @@ Partial Public Class frmOptions
         Me.chkFindProxiesInChildPages.Text = "Find proxies on child webpages."
         Me.chkFindProxiesInChildPages.UseVisualStyleBackColor = True
         '
+        'tpgScraperChecker: the scraper and checker settings that the main window reads
+        '
+        Me.tpgScraperChecker = New System.Windows.Forms.TabPage()
+        Me.tpgScraperChecker.Name = "tpgScraperChecker"
+        Me.tpgScraperChecker.Text = "Scraper"
+        Me.tabMain.Controls.Add(Me.tpgScraperChecker)
+        Me.cmbDownloadProxyListFrom = New System.Windows.Forms.ComboBox()
+        Me.cmbDownloadProxyListFrom.Name = "cmbDownloadProxyListFrom"
+        Me.lblScraperChecker1 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker1.Location = New System.Drawing.Point(10, 13)
+        Me.lblScraperChecker1.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker1.Text = "Download proxy lists from"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker1)
+        Me.cmbDownloadProxyListFrom.Location = New System.Drawing.Point(320, 10)
+        Me.cmbDownloadProxyListFrom.Size = New System.Drawing.Size(380, 28)
+        Me.cmbDownloadProxyListFrom.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbDownloadProxyListFrom.Items.AddRange(New Object() {"Download address from the server", "Source list only"})
+        Me.tpgScraperChecker.Controls.Add(Me.cmbDownloadProxyListFrom)
+        Me.txtNumberOfThreads = New System.Windows.Forms.TextBox()
+        Me.txtNumberOfThreads.Name = "txtNumberOfThreads"
+        Me.lblScraperChecker2 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker2.Location = New System.Drawing.Point(10, 43)
+        Me.lblScraperChecker2.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker2.Text = "Download threads"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker2)
+        Me.txtNumberOfThreads.Location = New System.Drawing.Point(320, 40)
+        Me.txtNumberOfThreads.Size = New System.Drawing.Size(120, 28)
+        Me.tpgScraperChecker.Controls.Add(Me.txtNumberOfThreads)
+        Me.txtNumberOfThreadsToCheckProxyServers = New System.Windows.Forms.TextBox()
+        Me.txtNumberOfThreadsToCheckProxyServers.Name = "txtNumberOfThreadsToCheckProxyServers"
+        Me.lblScraperChecker3 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker3.Location = New System.Drawing.Point(10, 73)
+        Me.lblScraperChecker3.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker3.Text = "Check threads"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker3)
+        Me.txtNumberOfThreadsToCheckProxyServers.Location = New System.Drawing.Point(320, 70)
+        Me.txtNumberOfThreadsToCheckProxyServers.Size = New System.Drawing.Size(120, 28)
+        Me.tpgScraperChecker.Controls.Add(Me.txtNumberOfThreadsToCheckProxyServers)
+        Me.txtProxyCheckTimeout = New System.Windows.Forms.TextBox()
+        Me.txtProxyCheckTimeout.Name = "txtProxyCheckTimeout"
+        Me.lblScraperChecker4 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker4.Location = New System.Drawing.Point(10, 103)
+        Me.lblScraperChecker4.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker4.Text = "Proxy check timeout (ms)"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker4)
+        Me.txtProxyCheckTimeout.Location = New System.Drawing.Point(320, 100)
+        Me.txtProxyCheckTimeout.Size = New System.Drawing.Size(120, 28)
+        Me.tpgScraperChecker.Controls.Add(Me.txtProxyCheckTimeout)
+        Me.txtNumberOfRetriesOnFailure = New System.Windows.Forms.TextBox()
+        Me.txtNumberOfRetriesOnFailure.Name = "txtNumberOfRetriesOnFailure"
+        Me.lblScraperChecker5 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker5.Location = New System.Drawing.Point(10, 133)
+        Me.lblScraperChecker5.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker5.Text = "Retries on failure"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker5)
+        Me.txtNumberOfRetriesOnFailure.Location = New System.Drawing.Point(320, 130)
+        Me.txtNumberOfRetriesOnFailure.Size = New System.Drawing.Size(120, 28)
+        Me.tpgScraperChecker.Controls.Add(Me.txtNumberOfRetriesOnFailure)
+        Me.txtReadWriteTimeout = New System.Windows.Forms.TextBox()
+        Me.txtReadWriteTimeout.Name = "txtReadWriteTimeout"
+        Me.lblScraperChecker6 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker6.Location = New System.Drawing.Point(10, 163)
+        Me.lblScraperChecker6.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker6.Text = "Read/write timeout (ms)"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker6)
+        Me.txtReadWriteTimeout.Location = New System.Drawing.Point(320, 160)
+        Me.txtReadWriteTimeout.Size = New System.Drawing.Size(120, 28)
+        Me.tpgScraperChecker.Controls.Add(Me.txtReadWriteTimeout)
+        Me.txtConnectTimeout = New System.Windows.Forms.TextBox()
+        Me.txtConnectTimeout.Name = "txtConnectTimeout"
+        Me.lblScraperChecker7 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker7.Location = New System.Drawing.Point(10, 193)
+        Me.lblScraperChecker7.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker7.Text = "Connect timeout (ms)"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker7)
+        Me.txtConnectTimeout.Location = New System.Drawing.Point(320, 190)
+        Me.txtConnectTimeout.Size = New System.Drawing.Size(120, 28)
+        Me.tpgScraperChecker.Controls.Add(Me.txtConnectTimeout)
+        Me.txtAutoUpdateInterval = New System.Windows.Forms.TextBox()
+        Me.txtAutoUpdateInterval.Name = "txtAutoUpdateInterval"
+        Me.lblScraperChecker8 = New System.Windows.Forms.Label()
+        Me.lblScraperChecker8.Location = New System.Drawing.Point(10, 223)
+        Me.lblScraperChecker8.Size = New System.Drawing.Size(300, 26)
+        Me.lblScraperChecker8.Text = "Auto update interval"
+        Me.tpgScraperChecker.Controls.Add(Me.lblScraperChecker8)
+        Me.txtAutoUpdateInterval.Location = New System.Drawing.Point(320, 220)
+        Me.txtAutoUpdateInterval.Size = New System.Drawing.Size(120, 28)
+        Me.tpgScraperChecker.Controls.Add(Me.txtAutoUpdateInterval)
+        Me.chbDownloadAllProxyListsUpdates = New System.Windows.Forms.CheckBox()
+        Me.chbDownloadAllProxyListsUpdates.Name = "chbDownloadAllProxyListsUpdates"
+        Me.chbDownloadAllProxyListsUpdates.Location = New System.Drawing.Point(10, 250)
+        Me.chbDownloadAllProxyListsUpdates.Size = New System.Drawing.Size(700, 28)
+        Me.chbDownloadAllProxyListsUpdates.Text = "Download all proxy list updates"
+        Me.tpgScraperChecker.Controls.Add(Me.chbDownloadAllProxyListsUpdates)
+        Me.chkValidateProxyServersUsingClientCheck = New System.Windows.Forms.CheckBox()
+        Me.chkValidateProxyServersUsingClientCheck.Name = "chkValidateProxyServersUsingClientCheck"
+        Me.chkValidateProxyServersUsingClientCheck.Location = New System.Drawing.Point(10, 280)
+        Me.chkValidateProxyServersUsingClientCheck.Size = New System.Drawing.Size(700, 28)
+        Me.chkValidateProxyServersUsingClientCheck.Text = "Validate proxy servers using client check"
+        Me.tpgScraperChecker.Controls.Add(Me.chkValidateProxyServersUsingClientCheck)
+        Me.chkCheckProxiesForAnonymityLevel = New System.Windows.Forms.CheckBox()
+        Me.chkCheckProxiesForAnonymityLevel.Name = "chkCheckProxiesForAnonymityLevel"
+        Me.chkCheckProxiesForAnonymityLevel.Location = New System.Drawing.Point(10, 310)
+        Me.chkCheckProxiesForAnonymityLevel.Size = New System.Drawing.Size(700, 28)
+        Me.chkCheckProxiesForAnonymityLevel.Text = "Check proxies for anonymity level"
+        Me.tpgScraperChecker.Controls.Add(Me.chkCheckProxiesForAnonymityLevel)
+        Me.chkCheckProxiesForSpeedRating = New System.Windows.Forms.CheckBox()
+        Me.chkCheckProxiesForSpeedRating.Name = "chkCheckProxiesForSpeedRating"
+        Me.chkCheckProxiesForSpeedRating.Location = New System.Drawing.Point(10, 340)
+        Me.chkCheckProxiesForSpeedRating.Size = New System.Drawing.Size(700, 28)
+        Me.chkCheckProxiesForSpeedRating.Text = "Check proxies for speed rating"
+        Me.tpgScraperChecker.Controls.Add(Me.chkCheckProxiesForSpeedRating)
+        Me.chkRemoveDuplicateIpAddressInResultsList = New System.Windows.Forms.CheckBox()
+        Me.chkRemoveDuplicateIpAddressInResultsList.Name = "chkRemoveDuplicateIpAddressInResultsList"
+        Me.chkRemoveDuplicateIpAddressInResultsList.Location = New System.Drawing.Point(10, 370)
+        Me.chkRemoveDuplicateIpAddressInResultsList.Size = New System.Drawing.Size(700, 28)
+        Me.chkRemoveDuplicateIpAddressInResultsList.Text = "Remove duplicate IP addresses in results"
+        Me.tpgScraperChecker.Controls.Add(Me.chkRemoveDuplicateIpAddressInResultsList)
+        '
         'frmOptions
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -702,4 +821,26 @@ Partial Public Class frmOptions
     Friend WithEvents Label11 As System.Windows.Forms.Label
     Friend WithEvents cboProxyDisplayOrder As System.Windows.Forms.ComboBox
     Public WithEvents chkFindProxiesInChildPages As System.Windows.Forms.CheckBox
+    Friend WithEvents tpgScraperChecker As System.Windows.Forms.TabPage
+    Friend WithEvents lblScraperChecker1 As System.Windows.Forms.Label
+    Public WithEvents cmbDownloadProxyListFrom As System.Windows.Forms.ComboBox
+    Friend WithEvents lblScraperChecker2 As System.Windows.Forms.Label
+    Public WithEvents txtNumberOfThreads As System.Windows.Forms.TextBox
+    Friend WithEvents lblScraperChecker3 As System.Windows.Forms.Label
+    Public WithEvents txtNumberOfThreadsToCheckProxyServers As System.Windows.Forms.TextBox
+    Friend WithEvents lblScraperChecker4 As System.Windows.Forms.Label
+    Public WithEvents txtProxyCheckTimeout As System.Windows.Forms.TextBox
+    Friend WithEvents lblScraperChecker5 As System.Windows.Forms.Label
+    Public WithEvents txtNumberOfRetriesOnFailure As System.Windows.Forms.TextBox
+    Friend WithEvents lblScraperChecker6 As System.Windows.Forms.Label
+    Public WithEvents txtReadWriteTimeout As System.Windows.Forms.TextBox
+    Friend WithEvents lblScraperChecker7 As System.Windows.Forms.Label
+    Public WithEvents txtConnectTimeout As System.Windows.Forms.TextBox
+    Friend WithEvents lblScraperChecker8 As System.Windows.Forms.Label
+    Public WithEvents txtAutoUpdateInterval As System.Windows.Forms.TextBox
+    Public WithEvents chbDownloadAllProxyListsUpdates As System.Windows.Forms.CheckBox
+    Public WithEvents chkValidateProxyServersUsingClientCheck As System.Windows.Forms.CheckBox
+    Public WithEvents chkCheckProxiesForAnonymityLevel As System.Windows.Forms.CheckBox
+    Public WithEvents chkCheckProxiesForSpeedRating As System.Windows.Forms.CheckBox
+    Public WithEvents chkRemoveDuplicateIpAddressInResultsList As System.Windows.Forms.CheckBox
 End Class

@@ -1,0 +1,41 @@
+#!/usr/bin/env python3
+"""Stand-in for ProxyEasy's proxy judge (setting ProxyJudgeUrl).
+
+Echoes what it sees of each request: the proxy-revealing headers Via, X-Forwarded-For,
+Forwarded, Client-IP and X-Tinyproxy, then the remote address, each followed by the marker text
+that VOpenerWebUrl splits the answer on (--marker). Listens on a loopback address of its own
+(--bind, default 127.0.0.5) so that it can tell the program's address from the proxies'.
+"""
+import argparse
+from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
+
+HEADERS = ("Via", "X-Forwarded-For", "Forwarded", "Client-IP", "X-Tinyproxy")
+
+
+def main():
+    ap = argparse.ArgumentParser()
+    ap.add_argument("--bind", default="127.0.0.5")
+    ap.add_argument("--port", type=int, default=18430)
+    ap.add_argument("--marker", default="discuz.net")
+    args = ap.parse_args()
+    if not args.bind.startswith("127."):
+        raise SystemExit("the judge listens on loopback only")
+
+    class Handler(BaseHTTPRequestHandler):
+        def do_GET(self):
+            values = [self.headers.get(h, "") for h in HEADERS] + [self.client_address[0]]
+            data = "".join(" %s %s\n" % (v, args.marker) for v in values).encode()
+            self.send_response(200)
+            self.send_header("Content-Type", "text/plain")
+            self.send_header("Content-Length", str(len(data)))
+            self.end_headers()
+            self.wfile.write(data)
+
+        def log_message(self, *a):
+            pass
+
+    ThreadingHTTPServer((args.bind, args.port), Handler).serve_forever()
+
+
+if __name__ == "__main__":
+    main()
