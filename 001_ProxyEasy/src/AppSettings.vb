@@ -47,11 +47,7 @@ Friend Class AppSettings
     ''' </summary>
     Public Options As New Dictionary(Of String, String)
 
-    Public ReadOnly Property FilePath As String
-        Get
-            Return Application.StartupPath & SETTINGS_FILE
-        End Get
-    End Property
+    Public FilePath As String = Application.StartupPath & SETTINGS_FILE
 
     Public Sub Load(Optional ByVal strPath As String = Nothing)
         If strPath Is Nothing Then strPath = FilePath

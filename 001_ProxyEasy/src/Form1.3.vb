@@ -480,7 +480,7 @@ Partial Public Class Form1
    ''' Reset command. Firefox is closed and the checking threads are aborted before any shared list
    ''' is cleared, so no worker puts entries back into emptied collections.
    ''' </summary>
-   Private Sub cms1_quitThis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+   Private Sub cms1_quitThis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReset.Click
 
       If MsgBox("Take all the settings, reopening and proxy button?", MsgBoxStyle.YesNo, app_name) = MsgBoxResult.Yes Then
          BigExplorerClose("firefox")

@@ -23,7 +23,7 @@ Partial Public Class Form1
     '!PI: 2.
 
     'PI: 4. APP_EVENTS:
-    Private Sub btn_ClickStartStop(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_ClickStartStop(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdStart.Click
 
         ' Only the READY case creates a thread. Stop and Continue just flip g_ScraperCheckerState
         ' between the RUNNING and STOPPED pair of the same mode and reset the buttons.
@@ -162,7 +162,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub btn_ClickOptions(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_ClickOptions(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOptions.Click
 
         ' The dialog is built once and reused, so its fields keep their values between openings.
         If m_HttpClientCheck Is Nothing Then
@@ -179,7 +179,7 @@ Partial Public Class Form1
             Do
                 strProxySourceUrls = strProxySourceUrls.Replace(SYS_STR_COMA_SPACES, SYS_STR_COMA)
             Loop While strProxySourceUrls.IndexOf(SYS_STR_COMA_SPACES) >= 0
-            strProxySourceUrls = strProxySourceUrls.Replace(SYS_STR_COMA, SYS_STR_SPACE)
+            strProxySourceUrls = strProxySourceUrls.Replace(vbCrLf, SYS_STR_COMA)
 
             Dim astrUrls As String()
             astrUrls = strProxySourceUrls.Split(","c)

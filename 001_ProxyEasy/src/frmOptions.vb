@@ -144,6 +144,23 @@ Public Class frmOptions
 
         Me.chkFindProxiesInChildPages.Checked = g_bUiFindProxiesInChildPages
 
+        '------------------------------------------------------------------------
+        'Scraper and checker settings, read back by the main window on OK
+        '------------------------------------------------------------------------
+        Me.cmbDownloadProxyListFrom.SelectedIndex = g_TypeListDownloadUrlForProxyServers
+        Me.txtNumberOfThreads.Text = CStr(g_MaximumNumberOfDownloadThreads)
+        Me.txtNumberOfThreadsToCheckProxyServers.Text = CStr(g_MaximumNumberOfCheckThreads)
+        Me.txtProxyCheckTimeout.Text = CStr(g_ClientCheckTimeoutMS)
+        Me.chkValidateProxyServersUsingClientCheck.Checked = g_ValidateClientCheck
+        Me.txtNumberOfRetriesOnFailure.Text = CStr(g_QCT_IncludeRetries)
+        Me.txtReadWriteTimeout.Text = CStr(g_QCT_ReadWriteTimeoutMS)
+        Me.txtConnectTimeout.Text = CStr(g_QCT_ConnectTimeoutMS)
+        Me.chbDownloadAllProxyListsUpdates.Checked = (g_ProxyListTimespan = -1)
+        Me.txtAutoUpdateInterval.Text = CStr(Math.Max(0, g_ProxyListTimespan))
+        Me.chkCheckProxiesForAnonymityLevel.Checked = g_CheckProxiesForAnonymityLevel
+        Me.chkCheckProxiesForSpeedRating.Checked = g_CheckProxiesForSpeedRating
+        Me.chkRemoveDuplicateIpAddressInResultsList.Checked = g_RemoveDuplicateIpAddressInResultsList
+
     End Sub
 
     ''' <summary>

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Threading
+Imports System.Linq
 
 ''' <summary>
 ''' Reaches the form's private members, points the program at the stand-ins that run-tests.sh
@@ -21,6 +22,7 @@ Friend Module TestKit
     Public Sub UseStandIns(Optional ByVal oSettings As AppSettings = Nothing)
         If oSettings Is Nothing Then oSettings = New AppSettings
         oSettings.Load(RepoPath("001_ProxyEasy/src/ProxyEasy.ini"))
+        oSettings.FilePath = Path.Combine(Path.GetTempPath(), "ProxyEasy.Tests.ini")
         g_oAppSettings = oSettings
         g_DownloadUrlForProxyServers = String.Empty
         g_ScraperCheckerState = TYPE_PROCESS_STATE.READY
@@ -64,6 +66,26 @@ Friend Module TestKit
         End While
         Return cond()
     End Function
+
+    ''' <summary>
+    ''' Runs the action on the first dialog of type T that opens (modal dialogs block the test's
+    ''' own call), on the dialog's thread.
+    ''' </summary>
+    Public Sub WhenDialogOpens(Of T As Form)(ByVal action As Action(Of T))
+        Dim oThread As New Thread(Sub()
+                                      For i As Integer = 1 To 200
+                                          Thread.Sleep(100)
+                                          For Each oForm As Form In New List(Of Form)(Application.OpenForms.Cast(Of Form))
+                                              If TypeOf oForm Is T AndAlso oForm.Visible Then
+                                                  oForm.BeginInvoke(New MethodInvoker(Sub() action(CType(oForm, T))))
+                                                  Exit Sub
+                                              End If
+                                          Next
+                                      Next
+                                  End Sub)
+        oThread.IsBackground = True
+        oThread.Start()
+    End Sub
 
     ''' <summary>
     ''' Answers every message box that opens (on any thread) with the given result and keeps the
