@@ -5,8 +5,11 @@ Echoes what it sees of each request: the proxy-revealing headers Via, X-Forwarde
 Forwarded, Client-IP and X-Tinyproxy, then the remote address, each followed by the marker text
 that VOpenerWebUrl splits the answer on (--marker). Listens on a loopback address of its own
 (--bind, default 127.0.0.5) so that it can tell the program's address from the proxies'.
+A query "?delay=MS" makes the answer take about MS milliseconds: the headers go at once, the
+body in two halves, MS/2 apart.
 """
 import argparse
+import time
 from http.server import BaseHTTPRequestHandler, ThreadingHTTPServer
 
 HEADERS = ("Via", "X-Forwarded-For", "Forwarded", "Client-IP", "X-Tinyproxy")
@@ -25,11 +28,19 @@ def main():
         def do_GET(self):
             values = [self.headers.get(h, "") for h in HEADERS] + [self.client_address[0]]
             data = "".join(" %s %s\n" % (v, args.marker) for v in values).encode()
+            delay = 0
+            if "delay=" in self.path:
+                delay = int(self.path.split("delay=")[1].split("&")[0]) / 1000.0
             self.send_response(200)
             self.send_header("Content-Type", "text/plain")
             self.send_header("Content-Length", str(len(data)))
             self.end_headers()
-            self.wfile.write(data)
+            half = len(data) // 2
+            time.sleep(delay / 2)
+            self.wfile.write(data[:half])
+            self.wfile.flush()
+            time.sleep(delay / 2)
+            self.wfile.write(data[half:])
 
         def log_message(self, *a):
             pass

@@ -506,6 +506,9 @@ SB0:
                 End If
             End If
 
+            If colListProxy.Count = 0 AndAlso bVSR Then
+                Exit While
+            End If
             If colListProxy.Count > 0 Then
                 SyncLock colProxyOpenerSystem
                     lProxy = Nothing
@@ -531,7 +534,7 @@ SB0:
                 End If
                 ' The request goes through the proxy with 5000 ms timeouts, and the measured time
                 ' is written to pResponseTime.
-                lProxyC.DoRequest("HEAD", lProxy.pResponse, lStatus, False, lstAuth, System.Text.Encoding.UTF8, True, -1, False, String.Empty, lProxy.pIP & ":" & lProxy.pPort, 5000, 5000, lProxy.pResponseTime)
+                lProxyC.DoRequest(g_oAppSettings.ProxyJudgeUrl, lProxy.pResponse, lStatus, False, lstAuth, System.Text.Encoding.UTF8, True, -1, False, String.Empty, lProxy.pIP & ":" & lProxy.pPort, 5000, 5000, lProxy.pResponseTime)
                 If lStatus = Proxy.OK And Not lProxy.pResponse = String.Empty Then
                     ' The marker text is turned into Chr(254) so the response splits into parts.
                     ' Only a split giving exactly 7 parts is rated, and the first six parts are

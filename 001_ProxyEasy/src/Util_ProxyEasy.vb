@@ -50,7 +50,7 @@ Friend Class Util_ProxyEasy
             oRequest.Timeout = nConnectTimeout
             oRequest.ReadWriteTimeout = nReadWriteTimeout
             If strProxy <> String.Empty Then
-                oRequest.Proxy = New WebProxy(strProxy)
+                oRequest.Proxy = New ThroughProxy(strProxy)
             Else
                 oRequest.Proxy = Nothing
             End If
@@ -81,6 +81,30 @@ Friend Class Util_ProxyEasy
         End Try
         nResponseTime = CInt(oWatch.ElapsedMilliseconds)
     End Sub
+
+    ''' <summary>
+    ''' Sends every request through the proxy "ip:port", loopback addresses too (WebProxy never
+    ''' proxies those).
+    ''' </summary>
+    Private Class ThroughProxy
+        Implements IWebProxy
+
+        Private ReadOnly m_oUri As Uri
+
+        Public Sub New(ByVal strProxy As String)
+            m_oUri = New Uri("http://" & strProxy)
+        End Sub
+
+        Public Property Credentials As ICredentials Implements IWebProxy.Credentials
+
+        Public Function GetProxy(ByVal destination As Uri) As Uri Implements IWebProxy.GetProxy
+            Return m_oUri
+        End Function
+
+        Public Function IsBypassed(ByVal host As Uri) As Boolean Implements IWebProxy.IsBypassed
+            Return False
+        End Function
+    End Class
 
 End Class
 
