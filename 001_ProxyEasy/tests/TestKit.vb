@@ -23,6 +23,7 @@ Friend Module TestKit
         If oSettings Is Nothing Then oSettings = New AppSettings
         oSettings.Load(RepoPath("001_ProxyEasy/src/ProxyEasy.ini"))
         oSettings.FilePath = Path.Combine(Path.GetTempPath(), "ProxyEasy.Tests.ini")
+        File.Delete(oSettings.FilePath)
         g_oAppSettings = oSettings
         g_DownloadUrlForProxyServers = String.Empty
         g_ScraperCheckerState = TYPE_PROCESS_STATE.READY
