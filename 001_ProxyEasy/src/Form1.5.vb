@@ -47,11 +47,11 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub HttpReadableBrowserCookie_CheckedChanged(ByVal e As Object, ByVal m As System.EventArgs)
+    Private Sub HttpReadableBrowserCookie_CheckedChanged(ByVal e As Object, ByVal m As System.EventArgs) Handles cbHttpReadableBrowserCookie.CheckedChanged
         HttpReadableBrowserCookie = cbHttpReadableBrowserCookie.Checked
     End Sub
 
-    Private Sub BrowseInputFile(ByVal e As Object, ByVal m As System.EventArgs)
+    Private Sub BrowseInputFile(ByVal e As Object, ByVal m As System.EventArgs) Handles cmdCheckerFilePath.Click
 
         Me.OpenFileDialog1.Filter = Jm_18
         ' The file name is cleared before the dialog opens, so a cancelled dialog leaves it empty
@@ -84,6 +84,9 @@ Partial Public Class Form1
 
     Private Sub LoadProxy(ByVal _File As String)
         gridMain.Rows.Clear()
+        SyncLock All_PIs_Lock
+            All_PIs.Clear()
+        End SyncLock
         If Not File.Exists(txtInputFile.Text.Trim) Then
             Return
         End If
@@ -134,7 +137,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub ClearProxies(ByVal e As Object, ByVal m As System.EventArgs)
+    Private Sub ClearProxies(ByVal e As Object, ByVal m As System.EventArgs) Handles cmdCheckerFileClear.Click
         SyncLock All_PIs_Lock
             ' The dictionary is cleared under its lock because other code adds to it under the
             ' same lock.
