@@ -509,7 +509,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub DoScrapeProxy_ClientCheck(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DoScrapeProxy_ClientCheck(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExportFilePathSave.Click
         Dim proxyServerNumberOfData As Integer
         Dim intMaxToScrape As Integer = Int32.MaxValue
         Dim proxyServer As ProxyServer
@@ -562,12 +562,12 @@ Partial Public Class Form1
             ' copy without holding the lock.
             SyncLock (g_resultsLock)
                 ' With this box checked, each result goes in at a random position from
-                ' GetRandomNumber(0, Count-1), so the file order is shuffled. Otherwise the
+                ' GetRandomNumber(0, Count), so the file order is shuffled. Otherwise the
                 ' dictionary's own order is kept.
                 If chkOrderLoadList.Checked Then
                     For Each kvpProxyServer As KeyValuePair(Of String, ProxyServer) In dctResults
                         If arrSortedResults.Count > 0 Then
-                            nInsertIndex = GetRandomNumber(0, arrSortedResults.Count - 1)
+                            nInsertIndex = GetRandomNumber(0, arrSortedResults.Count)
                         Else
                             nInsertIndex = 0
                         End If
@@ -659,7 +659,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub btn_LoadFileView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_LoadFileView(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExportFilePath.Click
 
         dlgSingleFilePick.Filter = SYS_STR_FILEDLG_LOADSORT
         dlgSingleFilePick.FileName = String.Empty
@@ -674,7 +674,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub btn_ClickLoadFileView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_ClickLoadFileView(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExportFilePathView.Click
 
         Try
             ' Any error opening the viewer is ignored without a message.
@@ -755,7 +755,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub btn_ClickCopyIpList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_ClickCopyIpList(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExportClipboardCopy.Click
         Dim proxyServer As ProxyServer
         Dim strIpList As String
 
@@ -824,7 +824,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub chk_CheckedChangedLoadListTransparent(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_CheckedChangedLoadListTransparent(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExportTransparent.CheckedChanged
         If chkLoadListTransparent.Checked Then
             If MsgBox(SYS_STR_WARNING_TRANSPARENT, MsgBoxStyle.OkCancel Or MsgBoxStyle.Information, SYS_STR_APP_NAME) = MsgBoxResult.Ok Then
                 g_LoadListTransparent = True
@@ -839,27 +839,27 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub chk_CheckedChangedLoadListAnonymous(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_CheckedChangedLoadListAnonymous(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExportAnonymous.CheckedChanged
         g_LoadListAnonymous = chkLoadListAnonymous.Checked
     End Sub
 
-    Private Sub chk_CheckedChangedLoadListElite(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_CheckedChangedLoadListElite(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExportElite.CheckedChanged
         g_LoadListElite = chkLoadListElite.Checked
     End Sub
 
-    Private Sub chk_CheckedChangedLoadListSpeedSlow(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_CheckedChangedLoadListSpeedSlow(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExportSlow.CheckedChanged
         g_LoadListSpeedSlow = chkLoadListSpeedSlow.Checked
     End Sub
 
-    Private Sub chk_CheckedChangedLoadListSpeedMedium(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_CheckedChangedLoadListSpeedMedium(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExportMedium.CheckedChanged
         g_LoadListSpeedMedium = chkLoadListSpeedMedium.Checked
     End Sub
 
-    Private Sub chk_CheckedChangedLoadListSpeedFast(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chk_CheckedChangedLoadListSpeedFast(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkExportFast.CheckedChanged
         g_LoadListSpeedFast = chkLoadListSpeedFast.Checked
     End Sub
 
-    Private Sub btn_ProxyServerView(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btn_ProxyServerView(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdUpdatePathToHost.Click
 
         If IO.File.Exists(txtLoadFilepath.Text.Trim) Then
             ' Ends with End right after launching, so nothing after this call runs in this

@@ -110,6 +110,7 @@ Friend Module TestKit
         Private Sub Run()
             While m_bRun
                 Thread.Sleep(100)
+                If Not m_bRun Then Exit While
                 Dim aForms As New List(Of Form)
                 Try
                     For Each oForm As Form In Application.OpenForms
