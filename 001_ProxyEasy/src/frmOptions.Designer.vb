@@ -331,7 +331,7 @@ Partial Public Class frmOptions
         '
         'cboJudgeMaxConcurrent
         '
-        Me.cboJudgeMaxConcurrent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboJudgeMaxConcurrent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.cboJudgeMaxConcurrent.FormattingEnabled = True
         Me.cboJudgeMaxConcurrent.Location = New System.Drawing.Point(239, 129)
         Me.cboJudgeMaxConcurrent.Name = "cboJudgeMaxConcurrent"
@@ -349,7 +349,7 @@ Partial Public Class frmOptions
         '
         'cboJudgeConnectionRetry
         '
-        Me.cboJudgeConnectionRetry.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboJudgeConnectionRetry.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.cboJudgeConnectionRetry.FormattingEnabled = True
         Me.cboJudgeConnectionRetry.Location = New System.Drawing.Point(239, 98)
         Me.cboJudgeConnectionRetry.Name = "cboJudgeConnectionRetry"
@@ -367,7 +367,7 @@ Partial Public Class frmOptions
         '
         'cboJudgeConnectionTimeout
         '
-        Me.cboJudgeConnectionTimeout.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboJudgeConnectionTimeout.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.cboJudgeConnectionTimeout.FormattingEnabled = True
         Me.cboJudgeConnectionTimeout.Location = New System.Drawing.Point(239, 65)
         Me.cboJudgeConnectionTimeout.Name = "cboJudgeConnectionTimeout"
@@ -421,7 +421,7 @@ Partial Public Class frmOptions
         '
         'cboWorkerMaxConcurrent
         '
-        Me.cboWorkerMaxConcurrent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboWorkerMaxConcurrent.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.cboWorkerMaxConcurrent.FormattingEnabled = True
         Me.cboWorkerMaxConcurrent.Location = New System.Drawing.Point(239, 101)
         Me.cboWorkerMaxConcurrent.Name = "cboWorkerMaxConcurrent"
@@ -439,7 +439,7 @@ Partial Public Class frmOptions
         '
         'cboWorkerConnectionRetry
         '
-        Me.cboWorkerConnectionRetry.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboWorkerConnectionRetry.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.cboWorkerConnectionRetry.FormattingEnabled = True
         Me.cboWorkerConnectionRetry.Location = New System.Drawing.Point(239, 69)
         Me.cboWorkerConnectionRetry.Name = "cboWorkerConnectionRetry"
@@ -457,7 +457,7 @@ Partial Public Class frmOptions
         '
         'cboWorkerConnectionTimeout
         '
-        Me.cboWorkerConnectionTimeout.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cboWorkerConnectionTimeout.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDown
         Me.cboWorkerConnectionTimeout.FormattingEnabled = True
         Me.cboWorkerConnectionTimeout.Location = New System.Drawing.Point(239, 37)
         Me.cboWorkerConnectionTimeout.Name = "cboWorkerConnectionTimeout"

@@ -37,8 +37,8 @@ Public Class frmOptions
     End Sub
 
     ''' <summary>
-    ''' Each list is filled before its saved value is set, since a DropDownList combo shows only
-    ''' text that matches one of its items.
+    ''' Each list is filled before its saved value is set. The worker and judge combos also take
+    ''' typed values; the display order combo shows only one of its items.
     ''' </summary>
     Private Sub frmOptions_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
@@ -112,7 +112,7 @@ Public Class frmOptions
         cboJudgeConnectionRetry.Text = CStr(g_iUiJudgeConnectionRetry)
         cboJudgeConnectionRetry.Enabled = g_bUiJudgeEnabled
         cboJudgeMaxConcurrent.Text = CStr(g_iUiJudgeMaxConcurrent)
-        ' If the saved value matched no item, Text stays empty, so the first item is used instead.
+        ' With no saved value, Text stays empty, so the first item is used instead.
         If cboJudgeMaxConcurrent.Text = String.Empty Then
             cboJudgeMaxConcurrent.Text = "80"
         End If
@@ -125,6 +125,9 @@ Public Class frmOptions
             optProxyCount.Checked = True
             txtProxyCount.Text = CStr(g_iUiTargetProxyCount)
         End If
+        chkTargetProxyTransparent.Checked = bsColTransparent
+        chkTargetProxyAnonymous.Checked = bsColAnonymity
+        chkTargetProxyElite.Checked = bsColElite
 
         ' Reset here so a reused form does not keep an earlier OK.
         m_bOkay = False

@@ -192,7 +192,21 @@ Friend Module modProxyEasy
     Friend g_iUiJudgeMaxConcurrent As Integer = 10
     Friend g_iUiTargetProxyCount As Integer = -1
     Friend g_UiProxyDisplayOrder As TYPE_PROXY_DISPLAY_ORDER = TYPE_PROXY_DISPLAY_ORDER.GoogleSafe
-    Friend g_bUiFindProxiesInChildPages As Boolean
+    ''' <summary>
+    ''' Target proxy types of the options' count mode (the checker's quota counts these).
+    ''' </summary>
+    Friend bsColTransparent As Boolean = True
+    Friend bsColAnonymity As Boolean = True
+    Friend bsColElite As Boolean = True
+
+    ''' <summary>
+    ''' The dialog reads this name; the main window sets g_FindProxiesInChildPages: one value.
+    ''' </summary>
+    Friend ReadOnly Property g_bUiFindProxiesInChildPages As Boolean
+        Get
+            Return g_FindProxiesInChildPages
+        End Get
+    End Property
 
     ''' <summary>
     ''' The options dialog shows the source addresses one a line ("|" separated); the program keeps
