@@ -27,12 +27,6 @@ Partial Public Class frmMain
     Private m_szGetHtmlPageResultPageTextDoNotUseCache As String
     Private m_eGetHtmlPageResultPageStatusDoNotUseCache As modGlobal.HTTPINET_STATUS
 
-    Private Declare Function GetParent Lib "user32" (ByVal hwnd As Integer) As Integer
-    Private Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hwnd As Integer, ByRef lpdwProcessID As Integer) As Integer
-    Private Declare Function GetWindow Lib "user32" (ByVal hwnd As Integer, ByVal wCmd As Integer) As Integer
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal dwDesiredAccess As Int32, ByVal bInheritHandle As Int32, ByVal dwProcessId As Int32) As Int32
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Int32
-    Private Declare Function InternetSetOption Lib "wininet.dll" Alias "InternetSetOptionA" (ByVal hInternet As IntPtr, ByVal dwOption As Int32, ByVal lpBuffer As IntPtr, ByVal dwBufferLength As Int32) As Boolean
 
     Private Sub CheckTrialEdition()
         If (m_oFormTrialEdition Is Nothing) Then

@@ -46,52 +46,6 @@ Partial Public Class frmMain
 #Region ":: Private Sub Routines"
 
     '' <summary>
-    '' Win32 API declare to retrieve the parent window of a window handle.
-    '' </summary>
-    '' <param name="hWnd">Handle to check.</param>
-    '' <returns>Handle of the parent window, 0 if none.</returns>
-    '' <remarks></remarks>
-    Private Declare Function GetParent Lib "user32" (ByVal hWnd As Integer) As Integer
-
-    '' <summary>
-    '' Win32 API declare to retrieve the thread and process that created a window.
-    '' </summary>
-    '' <param name="hWnd">Handle to check.</param>
-    '' <returns>Identifier of the thread that created the window.</returns>
-    '' <remarks></remarks>
-    Private Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hWnd As Integer, ByRef lpdwProcessId As Integer) As Integer
-
-    '' <summary>
-    '' Win32 API declare to retrieve a window related to a window handle.
-    '' </summary>
-    '' <param name="hWnd">Handle to check.</param>
-    '' <returns>Handle of the related window, 0 if none.</returns>
-    '' <remarks></remarks>
-    Private Declare Function GetWindow Lib "user32" (ByVal hWnd As Integer, ByVal wCmd As Integer) As Integer
-
-    ''' <summary>
-    ''' Well-known Win32 behaviour: OpenProcess returns 0 when the process cannot be opened.
-    ''' </summary>
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
-
-    ''' <summary>
-    ''' This binds the ANSI FindWindowA, so both strings are marshalled as ANSI; it returns 0 when
-    ''' no window matches.
-    ''' </summary>
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-
-    ''' <summary>
-    ''' The handle and buffer are passed as IntPtr and the length in bytes; the call returns False
-    ''' when the option cannot be set.
-    ''' </summary>
-    Private Declare Function InternetSetOption Lib "wininet.dll" Alias "InternetSetOptionA" ( _
-              ByVal hInternet As IntPtr, _
-                  ByVal dwOption As Integer, _
-                      ByVal lpBuffer As IntPtr, _
-                          ByVal dwBufferLength As Integer) _
-                              As Boolean
-
-    '' <summary>
     '' Thread method that does the actual text extraction.
     '' </summary>
     '' <param name="p_oThreadParams">Object that sets the worker index array id.</param>

@@ -19,38 +19,6 @@ Partial Public Class frmMain
 
 #End Region
 
-#Region "Declare - External Function - GetHTMLTitle"
-
-    Private Declare Function GetParent Lib "user32" Alias "GetParent" ( _
-                                                    ByVal hwnd As Integer) As Integer
-
-    Private Declare Function GetWindowThreadProcessId Lib "user32" Alias "GetWindowThreadProcessId" ( _
-                                                                ByVal hwnd As Integer, _
-                                                                ByRef lpdwProcessId As Integer) As Integer
-
-    Private Declare Function GetWindow Lib "user32" ( _
-                                                ByVal hWnd As Integer, _
-                                                ByVal wCmd As Integer) As Integer
-
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" ( _
-                                            ByVal dwDesiredAccess As Integer, _
-                                            ByVal bInheritHandle As Integer, _
-                                            ByVal dwProcessId As Integer) As Integer
-
-
-    Private Declare Function FindWindow Lib "user32" _
-             Alias "FindWindowA" (ByVal lpClassName As _
-             String, ByVal lpWindowName As String) As Integer
-
-
-    Private Declare Function InternetSetOption Lib "wininet.dll" _
-        Alias "InternetSetOptionA" (ByVal hInternet As IntPtr, _
-                                ByVal dwOption As Integer, _
-                                ByVal lpBuffer As IntPtr, _
-                                ByVal dwBufferLength As Integer) As Boolean
-
-#End Region
-
 #Region "YP Index Pages - Thread Procedure"
 
     ''' <summary>

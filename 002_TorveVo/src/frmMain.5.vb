@@ -25,13 +25,6 @@ Partial Public Class frmMain
     'used to lock the Status Text
     Private m_oSyncStatusText As Object
 
-    Private Declare Function GetParent Lib "user32" (ByVal hWnd As Integer) As Integer
-    Private Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hWnd As Integer, ByRef lpdwProcessId As Integer) As Integer
-    Private Declare Function GetWindow Lib "user32" (ByVal hWnd As Integer, ByVal wCmd As Integer) As Integer
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
-    Private Declare Function FindWindowA Lib "user32" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-    Private Declare Function InternetSetOptionA Lib "wininet.dll" (ByVal hInternet As IntPtr, ByVal dwOption As Integer, ByVal lpBuffer As IntPtr, ByVal dwBufferLength As Integer) As Boolean
 
 #End Region 'the end of the members. not very interesting, is it?
 
@@ -412,7 +405,7 @@ Partial Public Class frmMain
         ' The index page fetched in the dialog is cached only when the URL points at the
         ' starting page.
         If YPDataEngine.s_oYPEngine.GetScrapeThreadFromUrl(szUrl) = szPageStart Then
-            WriteIndexPageToCacheFolder(YPDataEngine.s_oYPEngine.GetCacheName(szUrl), szPageStart, m_oFrmAddSearch.m_szIndexPage)
+            YelloCore.modGlobal.WriteIndexPageToCacheFolder(YPDataEngine.s_oYPEngine.GetCacheName(szUrl), szPageStart, m_oFrmAddSearch.m_szIndexPage)
         End If
 
         szPageUrl = PageURL(szUrl)

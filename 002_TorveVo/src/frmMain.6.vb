@@ -294,7 +294,7 @@ ResetVars:
     '============================================================================
     Private Sub SelectAllToolStripButton_Click(ByVal e As System.Object, ByVal m As System.EventArgs)
 
-        Me.dgResultManager.ClearSelection()
+        Me.dgResultManager.SelectAll()
 
     End Sub
 

@@ -593,7 +593,7 @@ Partial Public Class frmMain
                         ' are lowercase.
                         If szPage.ToLower.IndexOf(c_szResultsPageMarker) >= 0 Or _
                                 szPage.ToLower.IndexOf(c_szListingsPageMarker) >= 0 Then
-                            WriteIndexPageToCacheFolder(GetCacheNameFromUrl(oExtraction.m_szUrlNext), _
+                            YelloCore.modGlobal.WriteIndexPageToCacheFolder(GetCacheNameFromUrl(oExtraction.m_szUrlNext), _
                                     oExtraction.m_szPageStart, szPage)
                             Exit Do
                         End If
@@ -669,15 +669,4 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Declare Function GetParent Lib "user32" (ByVal hWnd As Integer) As Integer
-
-    Private Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hWnd As Integer, ByRef lpdwProcessId As Integer) As Integer
-
-    Private Declare Function GetWindow Lib "user32" (ByVal hWnd As Integer, ByVal wCmd As Integer) As Integer
-
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
-
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-
-    Private Declare Function InternetSetOption Lib "wininet.dll" Alias "InternetSetOptionA" (ByVal hInternet As IntPtr, ByVal dwOption As Integer, ByVal lpBuffer As IntPtr, ByVal dwBufferLength As Integer) As Boolean
 End Class

@@ -11,8 +11,6 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class frmMain
 
-    Private Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
-
 #Region "Progress Data Grid Related Functions and Subs"
 
     Private Delegate Sub delegateAddDestinationProgressData(ByVal oProgressData As clsProgressData, ByVal szStatus As String, ByVal szURLAddress As String, ByVal szOutputPath As String, ByVal szProxy As String)

@@ -225,6 +225,9 @@ Private m_Flag As Boolean = False
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        InitializeJobComponents()
+        CreateJobObjects()
+        JoinJobHandlers()
     End Sub
 
     ''' <summary>
