@@ -16,6 +16,10 @@ Public Class clsExtraction
     Public m_iRecordsExtractedUnique As Integer
     Public m_iTotalIndexPageVisited As Integer
 
+    Public Function Clone() As clsExtraction
+        Return CType(Me.MemberwiseClone(), clsExtraction)
+    End Function
+
     Public Sub Reset()
         m_iId = 0
         m_eState = EKeywordsScrapeState.NotStarted

@@ -395,7 +395,7 @@ Partial Public Class frmMain
                     .m_szName = szParams(0) & " & " & szParams(1) & " " & szAlphaFilter
                     ' In alpha filter mode the page range is fixed at 1 to 1 and fields 2 and 3
                     ' are not used. The letter or number goes into locationClue.
-                    .m_szUrlBase = "http://www.yellowpages.com.au" & "/search/listings?clue=" & szParams(0) & _
+                    .m_szUrlBase = My.Settings.DirectorySiteUrl & "/search/listings?clue=" & szParams(0) & _
                         "+" & szParams(1) & "&locationClue=" & szAlphaFilter
                     .m_szUrlNext = .m_szUrlBase
                     .m_szPageStart = "1"
@@ -413,6 +413,7 @@ Partial Public Class frmMain
                     oExtraction.m_szPageEnd, _
                     String.Empty, _
                     EKeywordsScrapeState.NotStarted.ToString)
+                m_alExtractionList.Add(oExtraction.Clone())
                 '
             Next
         Else
@@ -436,8 +437,8 @@ Partial Public Class frmMain
                     .m_szPageEnd = "1"
                 End If
                 .m_szName = szParams(0) & " & " & szParams(1)
-                .m_szUrlBase = "http://www.yellowpages.com.au" & "/search/listings?clue=" & szParams(2) & _
-                    "+" & szParams(0) & "+" & szParams(1)
+                .m_szUrlBase = My.Settings.DirectorySiteUrl & "/search/listings?clue=" & szParams(0) & _
+                    "+" & szParams(1)
                 .m_szUrlNext = .m_szUrlBase
                 .m_iRecordsExpected = -1
             End With
@@ -452,6 +453,7 @@ Partial Public Class frmMain
                 oExtraction.m_szPageEnd, _
                 String.Empty, _
                 EKeywordsScrapeState.NotStarted.ToString)
+            m_alExtractionList.Add(oExtraction.Clone())
             '
         End If
         Return ErrorCode.NoError
