@@ -68,14 +68,14 @@ Public Class clsDataBase
     End Property
 
     ''' <summary>
-    ''' Counts the leads read (bAll) or the unique ones.
+    ''' Counts the leads of the search in progress (bAll) or its unique ones.
     ''' </summary>
     Public Function GetRecordsExtractedCount(ByVal bAll As Boolean, ByRef iCount As Integer) As ErrorCode
         SyncLock m_oFile.m_oDataSet
             If bAll Then
-                iCount = Leads.Rows.Count
+                iCount = Leads.Select("Extraction = '" & m_iExtractionId & "'").Length
             Else
-                iCount = Leads.Select("Duplicate = 'N'").Length
+                iCount = Leads.Select("Extraction = '" & m_iExtractionId & "' AND Duplicate = 'N'").Length
             End If
         End SyncLock
         Return ErrorCode.SUCCESS

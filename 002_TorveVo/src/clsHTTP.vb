@@ -26,7 +26,7 @@ Public Class clsHTTP
             oRequest.Timeout = 15000
             oRequest.ReadWriteTimeout = 15000
             If bMobile Then oRequest.UserAgent = MOBILE_USER_AGENT
-            oRequest.Proxy = IIf(szProxy <> String.Empty, New WebProxy("http://" & szProxy), Nothing)
+            oRequest.Proxy = If(szProxy <> String.Empty, New WebProxy("http://" & szProxy), Nothing)
             Dim oResponse As HttpWebResponse
             Try
                 oResponse = CType(oRequest.GetResponse(), HttpWebResponse)

@@ -417,13 +417,13 @@ SkipPagingLoop:
 
     ''' <summary>
     ''' Adds one row per lead. The argument order in Rows.Add must match the column order of
-    ''' dgvMain.
+    ''' dgvDisplay.
     ''' </summary>
     Private Sub DisplayMainDataGrid(ByVal oLead As clsLead, ByVal szName As String, ByVal szPhone As String, ByVal szPhoneSource As String, ByVal szLeadDetailPageUrlGuess As String)
 
         Const MAX_ROWS_MAIN_DATAGRID As Integer = 20
 
-        If dgvMain.InvokeRequired Then
+        If dgvDisplay.InvokeRequired Then
 
             Dim d As New DisplayMainDbCallBack(AddressOf DisplayMainDataGrid)
             Me.Invoke(d, New Object() {oLead, szName, szPhone, szPhoneSource, szLeadDetailPageUrlGuess})
@@ -448,7 +448,7 @@ SkipPagingLoop:
                         KeywordsToScrape = SEARCH_NO_RESULT_FOUND
                     End If
 
-                    dgvMain.Rows.Add( _
+                    dgvDisplay.Rows.Add( _
                             .m_szCategory, _
                             .m_szSuburbName, _
                             .m_szPostcode, _
@@ -486,13 +486,13 @@ SkipPagingLoop:
                             .m_szAdScriptSmallAds)
 
                     'Display grid only 20 rows at a time....helps with application response time
-                    If dgvMain.Rows.Count >= MAX_ROWS_MAIN_DATAGRID Then
+                    If dgvDisplay.Rows.Count >= MAX_ROWS_MAIN_DATAGRID Then
                         ' The grid holds at most 20 rows. Once an add brings the count to 20, the
                         ' oldest row is removed, and the view then scrolls to the last row.
-                        dgvMain.Rows.RemoveAt(0)
+                        dgvDisplay.Rows.RemoveAt(0)
                     End If
 
-                    dgvMain.FirstDisplayedScrollingRowIndex = dgvMain.RowCount - 1
+                    dgvDisplay.FirstDisplayedScrollingRowIndex = dgvDisplay.RowCount - 1
 
                 End With
 

@@ -502,6 +502,7 @@ Partial Public Class frmMain
                     If CheckIfProxyListIsGood(m_szProxyListPath) <> ErrorCode.ERR_SUCCESS Then
                         Return
                     End If
+                    m_eAppState = EAppState.APP_STATE_RUNNING
                     m_oThread = New Threading.Thread(AddressOf CAStart)
                     m_oThread.IsBackground = True
                     m_oThread.Start()

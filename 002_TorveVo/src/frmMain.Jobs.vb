@@ -37,7 +37,7 @@ Partial Public Class frmMain
     Private m_szProxyCustLoginPwd As String = String.Empty
 
     Private m_bOptionExtractIndexPageOnly As Boolean = True
-    Private m_bOptionWebsiteGenericExtract As Boolean = True
+    Private m_bOptionWebsiteGenericExtract As Boolean = False
     Private m_iOptionRecordsToExtractMax As Integer = -1
     Private m_bOptionYPIndexPageTextLog As Boolean
     Private m_bOptionYPIndexPageImageLog As Boolean

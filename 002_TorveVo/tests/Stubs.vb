@@ -41,11 +41,16 @@ Friend Module Dialogs
     ''' While the returned timer runs, every open window but frmMain is closed (message boxes)
     ''' or hidden (the program's reused dialogs), so modal steps return to the code under test.
     ''' </summary>
-    Function CloseDialogs() As Timer
+    Function CloseDialogs(Optional ByVal szAnswer As String = "") As Timer
         Dim t As New Timer With {.Interval = 150}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                    If TypeOf f Is TorveVo.frmMain Then Continue For
+                                   Dim oAnswer As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = szAnswer)
+                                   If oAnswer IsNot Nothing Then
+                                       oAnswer.PerformClick()
+                                       Continue For
+                                   End If
                                    If f.Modal AndAlso TypeOf f Is TorveVo.frmAddkeywordsFile OrElse TypeOf f Is TorveVo.frmAddSearch OrElse TypeOf f Is YelloCore.frmTrialEdition Then
                                        f.Hide()
                                    Else

@@ -1,0 +1,135 @@
+Imports System.IO
+Imports System.Threading
+Imports YelloCore.modGlobal
+
+Public Class ExtractionTests
+
+    Private Shared Function NewMain() As TorveVo.frmMain
+        Dim szData As String = Path.Combine(Application.StartupPath, "Data.mdb")
+        If File.Exists(szData) Then File.Delete(szData)
+        Dim f As New TorveVo.frmMain
+        GetF(f, "m_oLicense").m_eLicenseMode = ELicenseMode.LMFull
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>
+    ''' Queues searches as ButtonStart_Click does behind its blank-literal line and starts the run
+    ''' thread (CAStart); returns when the run is back to idle.
+    ''' </summary>
+    Private Shared Sub Run(ByVal f As TorveVo.frmMain, ByVal site As StubSite, ByVal ParamArray szClues() As String)
+        Dim oQueue As Object = GetF(f, "m_oScrapeQueue")
+        Dim i As Integer = 0
+        For Each szClue As String In szClues
+            i += 1
+            Dim o As New TorveVo.clsExtraction
+            o.m_iId = i
+            o.m_szName = szClue
+            o.m_szUrlBase = site.BaseUrl & "/search/listings?clue=" & szClue
+            o.m_szPageStart = "1"
+            o.m_szPageEnd = "3"
+            o.m_szUrlNext = TorveVo.YPDataEngine.s_oYPEngine.GetScrapeUrl(o.m_szUrlBase, o.m_szPageStart)
+            o.m_eState = EKeywordsScrapeState.SCRAPE_STATE_QUEUED
+            oQueue.Add(o)
+        Next
+        SetF(f, "m_eAppState", EAppState.APP_STATE_RUNNING)
+        Dim th As New Thread(Sub() CallM(f, "CAStart"))
+        th.IsBackground = True
+        SetF(f, "m_oThread", th)
+        th.Start()
+        Dim dtEnd As Date = Now.AddSeconds(120)
+        Do While th.IsAlive AndAlso Now < dtEnd
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub RunShowsEveryServedLeadOnceAndStopsAtLastPage()
+        Using site As New StubSite
+            Dim f As TorveVo.frmMain = NewMain()
+            Run(f, site, "plumber+sydney", "cafe+melbourne")
+            Dim g As DataGridView = GetF(f, "dgvDisplay")
+            Assert.Equal(12, g.Rows.Count)
+            Dim names As New List(Of String)
+            For Each r As DataGridViewRow In g.Rows
+                names.Add(CStr(r.Cells(10).Value))
+            Next
+            Assert.Equal(12, names.Distinct().Count())
+            Assert.Contains("Cafe Melbourne 12", names)
+            Assert.Equal(12, GetF(f, "m_iTotalRecords"))
+            Assert.Equal(EAppState.APP_STATE_IDLE, GetF(f, "m_eAppState"))
+            Dim o As TorveVo.clsExtraction = GetF(f, "m_oExtraction")
+            Assert.Equal(6, o.m_iRecordsExpected)
+            Assert.Equal(6, o.m_iRecordsExtractedUnique)
+            Assert.Equal(3, o.m_iTotalIndexPageVisited)
+            f.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordCapAndNoResultPageEndASearch()
+        Using site As New StubSite
+            Dim f As TorveVo.frmMain = NewMain()
+            SetF(f, "m_iOptionRecordsToExtractMax", 3)
+            Run(f, site, "plumber+sydney", "nothing+here")
+            Assert.Equal(4, CType(GetF(f, "dgvDisplay"), DataGridView).Rows.Count)
+            Dim o As TorveVo.clsExtraction = GetF(f, "m_oExtraction")
+            Assert.Equal("nothing+here", o.m_szName)
+            Assert.Equal(SEARCH_NO_RESULT_FOUND, o.m_szUrlNext)
+            Assert.Equal(0, o.m_iRecordsExpected)
+            f.Dispose()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartButtonPausesAndResumes()
+        Dim f As TorveVo.frmMain = NewMain()
+        Dim g As DataGridView = GetF(f, "GridMain")
+        g.Rows.Add(1, "x", "search")
+        Dim th As New Thread(Sub() Thread.Sleep(5000))
+        th.IsBackground = True
+        th.Start()
+        SetF(f, "m_oThread", th)
+        SetF(f, "m_eAppState", EAppState.APP_STATE_RUNNING)
+        CallM(f, "ButtonStart_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(EAppState.PAUSED, GetF(f, "m_eAppState"))
+        CallM(f, "ButtonStart_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(EAppState.RUNNING, GetF(f, "m_eAppState"))
+        ' Resuming a pause that has no run thread starts one, running.
+        Dim szList As String = Path.GetTempFileName()
+        File.WriteAllText(szList, "127.0.0.1:3128" & vbNewLine)
+        SetF(f, "m_szProxyListPath", szList)
+        SetF(f, "m_oThread", Nothing)
+        SetF(f, "m_eAppState", EAppState.PAUSED)
+        CallM(f, "ButtonStart_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(EAppState.RUNNING, GetF(f, "m_eAppState"))
+        Dim thRun As Thread = GetF(f, "m_oThread")
+        Do While thRun IsNot Nothing AndAlso thRun.IsAlive
+            Application.DoEvents()
+        Loop
+        File.Delete(szList)
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub StopAsksAndResets()
+        Dim f As TorveVo.frmMain = NewMain()
+        Dim g As DataGridView = GetF(f, "GridMain")
+        g.Rows.Add(1, "x", "search")
+        SetF(f, "m_eAppState", EAppState.APP_STATE_RUNNING)
+        Dim t As Windows.Forms.Timer = CloseDialogs("No")
+        CallM(f, "m_tbrStop_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(EAppState.RUNNING, GetF(f, "m_eAppState"))
+        Assert.Equal(1, g.Rows.Count)
+        t.Stop()
+        t = CloseDialogs("Yes")
+        CallM(f, "m_tbrStop_Click", Nothing, EventArgs.Empty)
+        t.Stop()
+        Assert.Equal(EAppState.APP_STATE_IDLE, GetF(f, "m_eAppState"))
+        Assert.Equal(0, g.Rows.Count)
+        f.Dispose()
+    End Sub
+
+End Class
