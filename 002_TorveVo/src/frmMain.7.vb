@@ -395,7 +395,7 @@ Partial Public Class frmMain
                     .m_szName = szParams(0) & " & " & szParams(1) & " " & szAlphaFilter
                     ' In alpha filter mode the page range is fixed at 1 to 1 and fields 2 and 3
                     ' are not used. The letter or number goes into locationClue.
-                    .m_szUrlBase = "http://www.yellowpages.com.au" & "/search/listings?clue=" & szParams(0) & _
+                    .m_szUrlBase = My.Settings.DirectorySiteUrl & "/search/listings?clue=" & szParams(0) & _
                         "+" & szParams(1) & "&locationClue=" & szAlphaFilter
                     .m_szUrlNext = .m_szUrlBase
                     .m_szPageStart = "1"
@@ -413,6 +413,7 @@ Partial Public Class frmMain
                     oExtraction.m_szPageEnd, _
                     String.Empty, _
                     EKeywordsScrapeState.NotStarted.ToString)
+                m_alExtractionList.Add(oExtraction.Clone())
                 '
             Next
         Else
@@ -436,8 +437,8 @@ Partial Public Class frmMain
                     .m_szPageEnd = "1"
                 End If
                 .m_szName = szParams(0) & " & " & szParams(1)
-                .m_szUrlBase = "http://www.yellowpages.com.au" & "/search/listings?clue=" & szParams(2) & _
-                    "+" & szParams(0) & "+" & szParams(1)
+                .m_szUrlBase = My.Settings.DirectorySiteUrl & "/search/listings?clue=" & szParams(0) & _
+                    "+" & szParams(1)
                 .m_szUrlNext = .m_szUrlBase
                 .m_iRecordsExpected = -1
             End With
@@ -452,6 +453,7 @@ Partial Public Class frmMain
                 oExtraction.m_szPageEnd, _
                 String.Empty, _
                 EKeywordsScrapeState.NotStarted.ToString)
+            m_alExtractionList.Add(oExtraction.Clone())
             '
         End If
         Return ErrorCode.NoError
@@ -593,7 +595,7 @@ Partial Public Class frmMain
                         ' are lowercase.
                         If szPage.ToLower.IndexOf(c_szResultsPageMarker) >= 0 Or _
                                 szPage.ToLower.IndexOf(c_szListingsPageMarker) >= 0 Then
-                            WriteIndexPageToCacheFolder(GetCacheNameFromUrl(oExtraction.m_szUrlNext), _
+                            YelloCore.modGlobal.WriteIndexPageToCacheFolder(GetCacheNameFromUrl(oExtraction.m_szUrlNext), _
                                     oExtraction.m_szPageStart, szPage)
                             Exit Do
                         End If
@@ -669,15 +671,4 @@ Partial Public Class frmMain
 
 #End Region
 
-    Private Declare Function GetParent Lib "user32" (ByVal hWnd As Integer) As Integer
-
-    Private Declare Function GetWindowThreadProcessId Lib "user32" (ByVal hWnd As Integer, ByRef lpdwProcessId As Integer) As Integer
-
-    Private Declare Function GetWindow Lib "user32" (ByVal hWnd As Integer, ByVal wCmd As Integer) As Integer
-
-    Private Declare Function OpenProcess Lib "KERNEL32.dll" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
-
-    Private Declare Function FindWindow Lib "user32" Alias "FindWindowA" (ByVal lpClassName As String, ByVal lpWindowName As String) As Integer
-
-    Private Declare Function InternetSetOption Lib "wininet.dll" Alias "InternetSetOptionA" (ByVal hInternet As IntPtr, ByVal dwOption As Integer, ByVal lpBuffer As IntPtr, ByVal dwBufferLength As Integer) As Boolean
 End Class
