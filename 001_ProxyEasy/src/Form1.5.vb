@@ -33,7 +33,7 @@ Partial Public Class Form1
 
 #Region " EVENT CONTROL "
 
-    Private Sub OpenHelpFile(ByVal e As Object, ByVal m As System.EventArgs)
+    Private Sub OpenHelpFile(ByVal e As Object, ByVal m As System.EventArgs) Handles cmdHelp.Click
         If File.Exists(Application.StartupPath & Jm_1) Then
             Try
                 ' The help file is checked for first, so a missing file and a failed launch show
@@ -151,7 +151,7 @@ Partial Public Class Form1
 
 #Region " TABPAGES "
 
-    Private Sub TabPageSelected(ByVal e As Object, ByVal m As TabControlEventArgs)
+    Private Sub TabPageSelected(ByVal e As Object, ByVal m As TabControlEventArgs) Handles tabMain.Selected
         ' Controls switch only in this run mode, and tabs other than these two leave them
         ' unchanged.
         If RunMode = eRunMode.OK Then
@@ -169,7 +169,7 @@ Partial Public Class Form1
 
 #Region " LICENSE "
 
-    Private Sub ShowLicense(ByVal e As Object, ByVal m As EventArgs)
+    Private Sub ShowLicense(ByVal e As Object, ByVal m As EventArgs) Handles cmdLicense.Click
         ' One license form is reused across openings, but the hardware id is set again each time.
         If li Is Nothing Then
             li = New frmLicense

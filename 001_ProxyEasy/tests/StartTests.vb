@@ -50,6 +50,20 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub SelectingATabShowsItsModeAndSwitchesTheControls()
+        Dim f As ProxyEasy.Form1 = ScrapeTests.StartedForm()
+        f.tabMain.SelectedTab = f.tpgChecker
+        Application.DoEvents()
+        Assert.Equal(SYS_STR_MODE_LOAD, f.stsMain.Items(1).Text)
+        Assert.True(f.cmdCheckerFilePath.Enabled)
+        f.tabMain.SelectedTab = f.tpgScraper
+        Application.DoEvents()
+        Assert.Equal(SYS_STR_MODE_SCRAPE, f.stsMain.Items(1).Text)
+        Assert.False(f.cmdCheckerFilePath.Enabled)
+        CloseDown(f)
+    End Sub
+
+    <Fact>
     Public Sub LookupParsersReadTheServedPages()
         UseStandIns()
         Dim f As New ProxyEasy.Form1

@@ -26,6 +26,10 @@ Friend Module TestKit
         File.Delete(oSettings.FilePath)
         g_oAppSettings = oSettings
         g_DownloadUrlForProxyServers = String.Empty
+        g_MaximumNumberOfDownloadThreads = 2
+        g_MaximumNumberOfCheckThreads = 4
+        g_iUiTargetProxyCount = -1
+        g_ValidateClientCheck = False
         g_ScraperCheckerState = TYPE_PROCESS_STATE.READY
         SyncLock g_resultsLock
             dctResults.Clear()
