@@ -57,7 +57,7 @@ Partial Public Class Form1
     Private mNChildren() As Thread
     Private mNOpenerChildren() As Thread
     Private mChildrenEvents() As AutoResetEvent
-    Private mParentEvent As AutoResetEvent
+    Private mParentEvent As New AutoResetEvent(False)
     Private mSocketResult() As String
     Private mSocketAuth() As String
     Private mSocketIP As String
@@ -137,7 +137,7 @@ Partial Public Class Form1
                                 Dim lPos2 As Integer
                                 lPos2 = mSocketIP.IndexOf("||")
                                 If lPos2 >= 0 Then
-                                    mSocketPort = mSocketIP.Substring(lPos2, mSocketIP.Length - lPos2)
+                                    mSocketPort = mSocketIP.Substring(lPos2 + 2, mSocketIP.Length - lPos2 - 2)
                                     mSocketIP = mSocketIP.Substring(0, lPos2)
                                 End If
                                 mParentEvent.Set()
@@ -157,7 +157,7 @@ Partial Public Class Form1
                                     Dim lPos2 As Integer
                                     lPos2 = mSocketResult(PID).IndexOf("||")
                                     If lPos2 >= 0 Then
-                                        mSocketAuth(PID) = mSocketResult(PID).Substring(lPos2, mSocketResult(PID).Length - lPos2)
+                                        mSocketAuth(PID) = mSocketResult(PID).Substring(lPos2 + 2, mSocketResult(PID).Length - lPos2 - 2)
                                         mSocketResult(PID) = mSocketResult(PID).Substring(0, lPos2)
                                     End If
                                     ' The AutoResetEvent wakes exactly one waiting worker, so the
@@ -395,7 +395,7 @@ SB0:
     End Sub
 
     Private Sub FShowProxyOpener()
-        Shell(Application.StartupPath & "\ProxyGate.exe" & "-id" & CStr(mParentHandle) & " -gate", AppWinStyle.MinimizedNoFocus, False, -1)
+        Shell(Application.StartupPath & "\ProxyGate.exe" & " -id" & CStr(mParentHandle) & " -gate", AppWinStyle.MinimizedNoFocus, False, -1)
     End Sub
 
     Private Sub FMStartCheckAll()

@@ -9,10 +9,6 @@ Partial Public Class Form1
    Private t_checkAnon As Thread
    Private theShellerProxy() As Thread
    Private theShellerP() As Thread
-   Private theWaiterProxy() As AutoResetEvent
-   Private theOutputProxy() As String
-   Private theOutputP() As String
-   Private theShellerProxyOutput() As EHTML
 
    ''' <summary>
    ''' Worker loop for one checking thread. e is the thread number; it picks unprocessed proxy-list
@@ -196,7 +192,7 @@ Partial Public Class Form1
          Else ' end If p_url.ToLower.EndsWith(".html") Or p_url.ToLower.EndsWith(".text") Then
             ' The URL is passed in double quotes, so any quote inside it is sent as %22. s_fileP
             ' and s_fileR are always "no" here.
-            res = Shell(Application.StartupPath & "-get.exe " & esProviderData.fs_provider & " " & p_thread & " " & """" & p_url.Replace("""", "%22") & """" & " " & s_fileP & " " & IIf(b_goodForAnon, "yes", "no") & " " & s_fileR, AppWinStyle.MinimizedNoFocus)
+            res = Shell(Application.StartupPath & "\-get.exe " & esProviderData.fs_provider & " " & p_thread & " " & """" & p_url.Replace("""", "%22") & """" & " " & s_fileP & " " & IIf(b_goodForAnon, "yes", "no") & " " & s_fileR, AppWinStyle.MinimizedNoFocus)
             ' Waits up to 70 seconds for this thread's event. The per-thread result slots are read
             ' whether or not the wait timed out, and the function still returns None_.
             theWaiterProxy(p_thread).WaitOne(70000)

@@ -12,12 +12,8 @@ Partial Public Class Form1
     Private m_PingProxyServer As Thread
     Private m_Updater As Thread
 
-    Private m_ResponseDataEvent As AutoResetEvent
 
-    Private m_strClientCheckReply As String
-    Private m_strClientCheckReply2 As String
 
-    Private m_nClientCheckResponse As TYPE_HTTP_STATUS_CODE
 
     Private m_HttpClientCheck As frmOptions
     '!PI: 2.

@@ -25,6 +25,7 @@ Partial Public Class Form1
         Try
             Me.Invoke(New dlg_Sub(AddressOf QueueSourceRows))
             ReDim theShellerProxy(proxies_countSimultaneous - 1)
+            SizeReplySlots(proxies_countSimultaneous)
             For i As Integer = 0 To proxies_countSimultaneous - 1
                 theShellerProxy(i) = New Thread(AddressOf t_checkAnon_Worker)
                 theShellerProxy(i).IsBackground = True
