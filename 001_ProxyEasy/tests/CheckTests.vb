@@ -74,6 +74,26 @@ Public Class CheckTests
     End Sub
 
     <Fact>
+    Public Sub ScrapeModeChecksTheScrapedPairsWhenValidationIsOn()
+        Dim f As ProxyEasy.Form1 = ScrapeTests.StartedForm()
+        g_oAppSettings.AccountType = TYPE_GENERAL_ACCOUNT.Account_Premium
+        g_ValidateClientCheck = True
+        Using oBox As New MsgBoxAnswerer(DialogResult.OK)
+            f.cmdStart.PerformClick()
+            Assert.True(WaitFor(Function() oBox.SeenText("Search Proxy complete!"), 90000))
+        End Using
+        Assert.True(WaitFor(Function() g_ScraperCheckerState = TYPE_PROCESS_STATE.READY, 5000))
+        SyncLock g_resultsLock
+            Assert.Equal(TYPE_PROXY_ANONYMITY_LEVEL.Transparent, dctResults(TRANSPARENT).Anonymity)
+            Assert.Equal(TYPE_PROXY_ANONYMITY_LEVEL.Anonymous, dctResults(ANONYMOUS).Anonymity)
+            Assert.Equal(TYPE_PROXY_ANONYMITY_LEVEL.Elite, dctResults(ELITE).Anonymity)
+            Assert.Equal(TYPE_PROXY_ANONYMITY_LEVEL.Dead, dctResults(DEAD).Anonymity)
+        End SyncLock
+        Assert.Equal(4, f.dgvProxyList.Rows.Count)
+        CloseDown(f)
+    End Sub
+
+    <Fact>
     Public Sub LoadModeChecksTheLoadedListAndIsRefusedForFreeAccounts()
         Dim f As ProxyEasy.Form1 = ScrapeTests.StartedForm()
         Dim strFile As String = Path.Combine(Path.GetTempPath(), "pe-check-list.txt")
