@@ -369,9 +369,9 @@ Partial Public Class Form1
 #Region " Controls "
     Private Sub OnOffControls(ByVal a As Boolean, ByVal b As Boolean, ByVal c As Boolean, ByVal d As Boolean)
         cmdCheckerFilePath.Enabled = a
-        cbHttpReadableBrowserCookie.Enabled = b
-        btnStartStop.Enabled = c
-        cmdOptions.Enabled = d
+        btnRemove_Source.Enabled = b
+        cmdHelp.Enabled = c
+        cmdLicense.Enabled = d
     End Sub
 
     Private Sub UpdateLicenseInfo()

@@ -1061,6 +1061,7 @@ Partial Public Class Form1
         cboLoadOption.Size = New System.Drawing.Size(200, 24)
         cboLoadOption.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         cboLoadOption.Items.AddRange(New Object() {"Both", "File only", "List only", "List first", "Shuffle"})
+        cboLoadOption.SelectedIndex = 0
         tpgChecker.Controls.Add(cboLoadOption)
         txtProxyInput = New System.Windows.Forms.TextBox()
         txtProxyInput.Name = "txtProxyInput"
