@@ -81,8 +81,8 @@ Friend Module modProxyEasy
     Friend Const Ha1 As String = "Ha1"
 
     ' Info and results grid labels and column names.
-    Friend Const c_ProxyList As String = "My IP"
-    Friend Const c_ProxyFromHTML As String = "Proxies"
+    Friend Const c_ProxyList As String = "Proxy list"
+    Friend Const c_ProxyFromHTML As String = "Proxy from HTML"
     Friend Const c_TransparentProxy As String = "Transparent"
     Friend Const c_AnonymityProxy As String = "Anonymous"
     Friend Const c_EliteProxy As String = "Elite"
