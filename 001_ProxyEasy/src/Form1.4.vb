@@ -377,8 +377,9 @@ Partial Public Class Form1
                 ' found at 200 gives a value that starts at 211.
                 nDownloadUrlKeywordPosition = nDownloadUrlKeywordPosition + (strPartialUrlKeyword.Length + 1)
 
-                ' The value runs up to the next SYS_STR_LINE_BREAK after its start.
+                ' The value runs up to the next SYS_STR_LINE_BREAK after its start, or to the end.
                 nNextPageAfterDownloadUrlPosition = htmlBody.ToLower.IndexOf(SYS_STR_LINE_BREAK, nDownloadUrlKeywordPosition)
+                If nNextPageAfterDownloadUrlPosition < 0 Then nNextPageAfterDownloadUrlPosition = htmlBody.Length
                 g_DownloadUrlForProxyServers = htmlBody.Substring(nDownloadUrlKeywordPosition, nNextPageAfterDownloadUrlPosition - nDownloadUrlKeywordPosition).Trim
 
                 If IsUrl(g_DownloadUrlForProxyServers) Then

@@ -72,6 +72,9 @@ Public Class StartTests
         g_DownloadUrlForProxyServers = String.Empty
         Assert.Equal(SYS_ERROR_CODE_SUCCESS, CallPrivate(f, "QueryClientcheck_GetPageSourceData_DownloadUrl", "http://127.0.0.1:18413/", "downloadurl"))
         Assert.Equal("http://127.0.0.1:18420/list1.html", g_DownloadUrlForProxyServers)
+        ' A page that ends with the value.
+        Assert.Equal(SYS_ERROR_CODE_SUCCESS, CallPrivate(f, "QueryClientcheck_GetPageSourceData_DownloadUrl", "http://127.0.0.1:18420/lastvalue.html", "downloadurl"))
+        Assert.Equal("http://127.0.0.1:18420/list2.text", g_DownloadUrlForProxyServers)
         ' A page without the keyword fails.
         Assert.Equal(SYS_ERROR_CODE_FAIL_TO_QUERY_CLIENTCHECK, CallPrivate(f, "QueryClientcheck_GetPageSourceData_DownloadUrl", "http://127.0.0.1:18412/", "nosuchkeyword"))
         ' Server 1's answer is not seven fields on another server's page.
