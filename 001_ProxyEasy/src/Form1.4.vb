@@ -12,12 +12,8 @@ Partial Public Class Form1
     Private m_PingProxyServer As Thread
     Private m_Updater As Thread
 
-    Private m_ResponseDataEvent As AutoResetEvent
 
-    Private m_strClientCheckReply As String
-    Private m_strClientCheckReply2 As String
 
-    Private m_nClientCheckResponse As TYPE_HTTP_STATUS_CODE
 
     Private m_HttpClientCheck As frmOptions
     '!PI: 2.
@@ -381,8 +377,9 @@ Partial Public Class Form1
                 ' found at 200 gives a value that starts at 211.
                 nDownloadUrlKeywordPosition = nDownloadUrlKeywordPosition + (strPartialUrlKeyword.Length + 1)
 
-                ' The value runs up to the next SYS_STR_LINE_BREAK after its start.
+                ' The value runs up to the next SYS_STR_LINE_BREAK after its start, or to the end.
                 nNextPageAfterDownloadUrlPosition = htmlBody.ToLower.IndexOf(SYS_STR_LINE_BREAK, nDownloadUrlKeywordPosition)
+                If nNextPageAfterDownloadUrlPosition < 0 Then nNextPageAfterDownloadUrlPosition = htmlBody.Length
                 g_DownloadUrlForProxyServers = htmlBody.Substring(nDownloadUrlKeywordPosition, nNextPageAfterDownloadUrlPosition - nDownloadUrlKeywordPosition).Trim
 
                 If IsUrl(g_DownloadUrlForProxyServers) Then

@@ -25,6 +25,7 @@ Partial Public Class Form1
         Try
             Me.Invoke(New dlg_Sub(AddressOf QueueSourceRows))
             ReDim theShellerProxy(proxies_countSimultaneous - 1)
+            SizeReplySlots(proxies_countSimultaneous)
             For i As Integer = 0 To proxies_countSimultaneous - 1
                 theShellerProxy(i) = New Thread(AddressOf t_checkAnon_Worker)
                 theShellerProxy(i).IsBackground = True
@@ -368,9 +369,9 @@ Partial Public Class Form1
 #Region " Controls "
     Private Sub OnOffControls(ByVal a As Boolean, ByVal b As Boolean, ByVal c As Boolean, ByVal d As Boolean)
         cmdCheckerFilePath.Enabled = a
-        cbHttpReadableBrowserCookie.Enabled = b
-        btnStartStop.Enabled = c
-        cmdOptions.Enabled = d
+        btnRemove_Source.Enabled = b
+        cmdHelp.Enabled = c
+        cmdLicense.Enabled = d
     End Sub
 
     Private Sub UpdateLicenseInfo()

@@ -50,6 +50,20 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub SelectingATabShowsItsModeAndSwitchesTheControls()
+        Dim f As ProxyEasy.Form1 = ScrapeTests.StartedForm()
+        f.tabMain.SelectedTab = f.tpgChecker
+        Application.DoEvents()
+        Assert.Equal(SYS_STR_MODE_LOAD, f.stsMain.Items(1).Text)
+        Assert.True(f.cmdCheckerFilePath.Enabled)
+        f.tabMain.SelectedTab = f.tpgScraper
+        Application.DoEvents()
+        Assert.Equal(SYS_STR_MODE_SCRAPE, f.stsMain.Items(1).Text)
+        Assert.False(f.cmdCheckerFilePath.Enabled)
+        CloseDown(f)
+    End Sub
+
+    <Fact>
     Public Sub LookupParsersReadTheServedPages()
         UseStandIns()
         Dim f As New ProxyEasy.Form1
@@ -58,6 +72,9 @@ Public Class StartTests
         g_DownloadUrlForProxyServers = String.Empty
         Assert.Equal(SYS_ERROR_CODE_SUCCESS, CallPrivate(f, "QueryClientcheck_GetPageSourceData_DownloadUrl", "http://127.0.0.1:18413/", "downloadurl"))
         Assert.Equal("http://127.0.0.1:18420/list1.html", g_DownloadUrlForProxyServers)
+        ' A page that ends with the value.
+        Assert.Equal(SYS_ERROR_CODE_SUCCESS, CallPrivate(f, "QueryClientcheck_GetPageSourceData_DownloadUrl", "http://127.0.0.1:18420/lastvalue.html", "downloadurl"))
+        Assert.Equal("http://127.0.0.1:18420/list2.text", g_DownloadUrlForProxyServers)
         ' A page without the keyword fails.
         Assert.Equal(SYS_ERROR_CODE_FAIL_TO_QUERY_CLIENTCHECK, CallPrivate(f, "QueryClientcheck_GetPageSourceData_DownloadUrl", "http://127.0.0.1:18412/", "nosuchkeyword"))
         ' Server 1's answer is not seven fields on another server's page.
