@@ -637,7 +637,7 @@ SkipPagingLoop:
 
     ''' <summary>
     ''' Adds only proxies that are not already in the grid. A proxy counts as present when its
-    ''' m_szProxy contains a row's IP column, and it is shown as its first two colon-separated
+    ''' m_szProxy equals a row's IP column, and it is shown as its first two colon-separated
     ''' parts.
     ''' </summary>
     Private Sub DisplayProxyListFile()
@@ -653,7 +653,7 @@ SkipPagingLoop:
 
                 bFound = False
                 For Each oRow As DataGridViewRow In dgvProxy.Rows()
-                    If oProxy.Value.m_szProxy.IndexOf(oRow.Cells(_COLUMN_PROXY_IP_ADDRESS).Value.ToString) >= 0 Then
+                    If oProxy.Value.m_szProxy = oRow.Cells(_COLUMN_PROXY_IP_ADDRESS).Value.ToString Then
                         bFound = True
                         Exit For
                     End If
@@ -842,8 +842,10 @@ SkipPagingLoop:
             txtProxyOffline.Text = iProxyOfflineCount
 
             ' Example: 30 successes and 10 failures over the online proxies give 30 / 40 * 100 =
-            ' 75.0%. The division is done in Double, so there is no integer truncation.
-            Dim doub As Double = iSuccessCountTotal / (iSuccessCountTotal + iFailCountTotal) * 100
+            ' 75.0%. The division is done in Double, so there is no integer truncation; with no
+            ' online proxy the rate is 0.
+            Dim doub As Double = 0
+            If iSuccessCountTotal + iFailCountTotal > 0 Then doub = iSuccessCountTotal / (iSuccessCountTotal + iFailCountTotal) * 100
             txtProxyOverallSuccess.Text = RoundEx(Convert.ToString(doub), 1) & "%"
 
         End If

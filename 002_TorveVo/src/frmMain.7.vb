@@ -136,7 +136,7 @@ Partial Public Class frmMain
                             szArrItems = proxy.Split(CChar(":"))
                             '
                             dgvConfigureProxyList.Rows.Add( _
-                                    szArrItems(0) & "   :   " & szArrItems(1))
+                                    szArrItems(0) & ":" & szArrItems(1))
                             If proxy = m_szPrimaryProxyAddress Then
                                 dgvConfigureProxyList.Rows(dgvConfigureProxyList.Rows.Count - 1) _
                                         .DefaultCellStyle.BackColor = Color.Yellow
@@ -150,7 +150,7 @@ Partial Public Class frmMain
                                 dgvConfigureProxyList.Rows(dgvConfigureProxyList.Rows.Count - 1) _
                                     .DefaultCellStyle.BackColor = System.Drawing.Color.PeachPuff
                                 dgvConfigureProxyList.Rows(dgvConfigureProxyList.Rows.Count - 1) _
-                                    .Cells("clmStatus").Value = EProxyStatus.NotReady.ToString.ToUpper
+                                    .Cells(_COLUMN_PROXY_PROXY_STATUS).Value = EProxyStatus.NotReady.ToString.ToUpper
                             End If
                         Next
                         '

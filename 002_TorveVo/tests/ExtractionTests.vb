@@ -18,7 +18,7 @@ Public Class ExtractionTests
     ''' Queues searches as ButtonStart_Click does behind its blank-literal line and starts the run
     ''' thread (CAStart); returns when the run is back to idle.
     ''' </summary>
-    Private Shared Sub Run(ByVal f As TorveVo.frmMain, ByVal site As StubSite, ByVal ParamArray szClues() As String)
+    Friend Shared Sub Run(ByVal f As TorveVo.frmMain, ByVal site As StubSite, ByVal ParamArray szClues() As String)
         Dim oQueue As Object = GetF(f, "m_oScrapeQueue")
         Dim i As Integer = 0
         For Each szClue As String In szClues
