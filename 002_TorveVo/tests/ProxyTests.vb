@@ -76,6 +76,34 @@ Public Class ProxyTests
     End Sub
 
     <Fact>
+    Public Sub TabCommandsResetThresholdAndKeepTen()
+        Dim szList As String = Path.GetTempFileName()
+        File.WriteAllLines(szList, New String() {"1.2.3.4:80", "5.6.7.8:3128"})
+        Dim f As TorveVo.frmMain = NewMain(szList)
+        CallM(f, "DisplayProxyListItem", 0, "1.2.3.4:80", Now, HTTPINET_STATUS.HTTP_STATUS_OK)
+        ' Set-failed keeps at least ten non-failed proxies: with two it is refused.
+        Dim g As DataGridView = GetF(f, "dgr_ProxyList")
+        g.Rows(0).Selected = True
+        Dim t As Windows.Forms.Timer = CloseDialogs("Yes")
+        CallM(f, "mnu_ProxyList_SetProxyFailed_Click", Nothing, EventArgs.Empty)
+        Assert.Equal(EProxyStatus.ONLINE, Item(f, "1.2.3.4:80").m_eProxyState)
+        ' Reset: every proxy back to new, the counts cleared, the file rewritten.
+        CallM(f, "tlbrState", Nothing, EventArgs.Empty)
+        t.Stop()
+        Assert.Equal(EProxyStatus.Unknown, Item(f, "1.2.3.4:80").m_eProxyState)
+        Assert.Equal(0, Item(f, "1.2.3.4:80").m_iSuccessCount)
+        Assert.Contains("1.2.3.4:80|UNKNOWN|0|0", File.ReadAllText(szList))
+        ' The offline threshold is taken from its box and written to the options file.
+        Dim c As ComboBox = GetF(f, "nud_ProxyCheckerCONFIG_PROXIES_OFFLINED_FOR_SR_BELOW")
+        c.Text = "7"
+        CallM(f, "btn_ProxyCheckerCONFIG_UPDATE_Click", c, EventArgs.Empty)
+        Assert.Equal(7, GetF(f, "m_iProxyOfflineForSuccessRateBelow"))
+        f.Dispose()
+        File.Delete(szList)
+        File.Delete(Path.Combine(Application.StartupPath, "Options.ini"))
+    End Sub
+
+    <Fact>
     Public Sub RunThroughTinyproxiesRotatesAndTakesTheDeadOneOffline()
         Using site As New StubSite, p As New Tinyproxies(3)
             Dim szList As String = Path.GetTempFileName()
