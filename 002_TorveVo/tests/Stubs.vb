@@ -37,6 +37,8 @@ Friend Class StubSite
 End Class
 
 Friend Module Dialogs
+    ''' <summary>Windows answered, closed or hidden by CloseDialogs.</summary>
+    Public Seen As Integer
     ''' <summary>
     ''' While the returned timer runs, every open window but frmMain is closed (message boxes)
     ''' or hidden (the program's reused dialogs), so modal steps return to the code under test.
@@ -46,6 +48,7 @@ Friend Module Dialogs
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                    If TypeOf f Is TorveVo.frmMain Then Continue For
+                                   Seen += 1
                                    Dim oAnswer As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = szAnswer)
                                    If oAnswer IsNot Nothing Then
                                        oAnswer.PerformClick()
