@@ -4,10 +4,17 @@
 ''' </summary>
 Public Class clsDatabaseHelper
     Public Shared ReadOnly WebsiteColumns As String() = {"Id", "Keywords", "URL", "State", "ContactPage", "ContactPageTitle", "ContactEmail", "AlternateEmail", "HomePageTitle", "HomePageKeywords", "HomePageDescription", "Phone", "MobileFriendly", "PagesCrawled"}
-    Private ReadOnly m_oFile As New clsDataFile
-    Private m_szKeywords As String = String.Empty
+    Private ReadOnly m_oFile As clsDataFile
+
+    ''' <summary>
+    ''' The helper keeps its table in the data file that the leads use (one file, one DataSet).
+    ''' </summary>
+    Public Sub New(ByVal oFile As clsDataFile)
+        m_oFile = oFile
+    End Sub
 
     Public Function OpenDatabase(ByVal szPath As String) As ErrorCode
+        If m_oFile.m_szPath = szPath Then Return ErrorCode.ERROR_SUCCESS
         Return m_oFile.Open(szPath)
     End Function
 
@@ -20,8 +27,7 @@ Public Class clsDatabaseHelper
     ''' <summary>
     ''' Starts a keyword set: websites still queued from an earlier run are dropped.
     ''' </summary>
-    Public Sub Initialize(Optional ByVal szKeywords As String = "")
-        m_szKeywords = szKeywords
+    Public Sub Initialize()
         SyncLock m_oFile.m_oDataSet
             For Each oRow As DataRow In Websites.Select("State = 'Queued'")
                 oRow.Delete()
@@ -30,11 +36,15 @@ Public Class clsDatabaseHelper
         End SyncLock
     End Sub
 
-    Public Sub AddWebsite(ByVal szUrl As String)
+    ''' <summary>
+    ''' Queues a website of a keyword set once.
+    ''' </summary>
+    Public Sub AddWebsite(ByVal szUrl As String, ByVal szKeywords As String)
         SyncLock m_oFile.m_oDataSet
-            If Websites.Select("URL = '" & szUrl.Replace("'", "''") & "' AND Keywords = '" & m_szKeywords.Replace("'", "''") & "'").Length = 0 Then
-                Websites.Rows.Add(Websites.Rows.Count + 1, m_szKeywords, szUrl, "Queued")
-            End If
+            For Each oRow As DataRow In Websites.Rows
+                If CStr(oRow("URL")) = szUrl AndAlso CStr(oRow("Keywords")) = szKeywords Then Return
+            Next
+            Websites.Rows.Add(Websites.Rows.Count + 1, szKeywords, szUrl, "Queued")
         End SyncLock
     End Sub
 
@@ -75,7 +85,12 @@ Public Class clsDatabaseHelper
         szOrderID = CStr(oData.m_iId)
         szState = IIf(oData.m_szContactEmail = String.Empty OrElse oData.m_szContactEmail = LanlezaCore.modGlobal.ERROR_NOT_FOUND, "Failed", "Done")
         szCaptcha = String.Empty
-        szKeywordsUse = m_szKeywords
+        szKeywordsUse = String.Empty
+        SyncLock m_oFile.m_oDataSet
+            For Each oRow As DataRow In Websites.Select("Id = '" & oData.m_iId & "'")
+                szKeywordsUse = CStr(oRow("Keywords"))
+            Next
+        End SyncLock
     End Sub
 
     ''' <summary>

@@ -12,10 +12,16 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Runs the queued searches one after another: each is read by ThreadProc_YP_Index_Pages on
-    ''' its own worker thread, then marked complete. Back to idle when the queue is empty.
+    ''' its own worker thread, then marked complete; in the websites mode it runs the website
+    ''' scrape instead. Back to idle when the queue is empty.
     ''' </summary>
     Private Sub CAStart()
         ReDim m_threadWorker(Math.Max(m_iMaxConcurrentWorker, 1) - 1)
+        ' In the websites mode the run is the website scrape over the imported keyword sets.
+        If Not m_bOptionExtractIndexPageOnly Then
+            m_oScrapeQueue.Clear()
+            _ThreadProcYPScrapeMain()
+        End If
         Do
             Dim oExtraction As clsExtraction = m_oScrapeQueue.GetNext()
             If oExtraction Is Nothing Then Exit Do

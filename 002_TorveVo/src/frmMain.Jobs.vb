@@ -208,7 +208,7 @@ Partial Public Class frmMain
         m_oExport = New clsExport(m_oDb)
         m_oScrapeQueue = New clsScrapeQueue
         m_alExtractionList = New ArrayList
-        m_oHelper = New clsDatabaseHelper
+        m_oHelper = New clsDatabaseHelper(m_oDb.m_oFile)
         m_oScrapeControl = New clsScrapeControl(m_alExtractionList)
         m_oGetHtmlPageResultEvent = New AutoResetEvent(False)
         m_oGetHtmlPageResultEventDoNotUseCache = New AutoResetEvent(False)

@@ -28,7 +28,7 @@ Partial Public Class frmMain
                 Dim oLead As clsLead = Nothing
                 m_oMap.GetNextRecord(oLead, iChar, iLine, szHtml)
                 If oLead IsNot Nothing AndAlso oLead.m_szBusinessWebSite <> String.Empty Then
-                    m_oHelper.AddWebsite(oLead.m_szBusinessWebSite)
+                    m_oHelper.AddWebsite(New Uri(New Uri(szUrl), oLead.m_szBusinessWebSite).ToString, m_oKeywords.m_szName)
                     m_trNewURLSignal.Set()
                 End If
             Loop While iChar >= 0
