@@ -70,6 +70,8 @@ Partial Public Class frmOptions
         gpMaxConcurrentWorkers.Controls.AddRange(New Control() {tbrPcPower, lblWorkerProc0, lblWorkerProc1, lblWorkerProc2, lblWorkerProc3})
         If cboExportTo.Items.Count = 0 Then cboExportTo.Items.AddRange(New Object() {"Access", "Excel"})
         If cboCsvValueSeparator.Items.Count = 0 Then cboCsvValueSeparator.Items.AddRange(New Object() {",", ";", "Tab"})
+        If cboExportTo.SelectedIndex < 0 Then cboExportTo.SelectedIndex = 0
+        If cboCsvValueSeparator.SelectedIndex < 0 Then cboCsvValueSeparator.SelectedIndex = 0
         tabExtractor.AutoScroll = True
         tabExtractor.Controls.AddRange(New Control() {lblExtractModeFast, lblExtractModeDetail, optExtractModeFast, optExtractModeDetail, chkWebsiteGenericExtract, chkIndexPageTextLog, chkIndexPageImageLog, optExtractAllRecords, optTotalRecordsMax, txtTotalRecordsMax, chkRemoveDupRecord, txtExportFolder, cboExportTo, txtFilterEmails, cboCsvValueSeparator, chkCsvIncludeHeaders, chkCsvSafeMode, cboExportMultiItemsDelimitedChar, chklstExportFields, gpMaxConcurrentWorkers, chkLeadsSponsorAds, chkLeadsDetectMobileFriendly, chkLeadsDetectFlashBased, chkLeadsGetWebTitle, chkLeadsGetWebMetaKeywords, chkLeadsGetWebMetaDesc, chkLeadsWhoisInfoLookup, txtProxyCustIP, txtProxyCustPort, chkProxyCustLogin, txtProxyCustLoginId, txtProxyCustLoginPwd, txtProxyListPath, chkProxyListUpdateStatus, chkProxyListLowProxyCountWarning, chkProxyListNoIERunning, chkEnableEmailNotify, txtEmailSenderName, txtEmailSender, txtEmailRecipients, txtEmailSmtp, txtEmailPort, txtEmailUsername, txtEmailPassword, chkEmailSSLEnabled, txtEmailSubject, txtEmailBody})
         tabMain.TabPages.Add(tabExtractor)

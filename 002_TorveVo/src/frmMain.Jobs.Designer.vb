@@ -64,6 +64,8 @@ Partial Class frmMain
     Friend WithEvents Page_ORec As System.Windows.Forms.ToolStripButton
     Friend WithEvents tls_DNSCache As System.Windows.Forms.ToolStripButton
     Friend WithEvents SelectAllToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnu_Help_Additional As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsmiHelpSupportTutorialFiles As System.Windows.Forms.ToolStripButton
     Friend WithEvents col_ProgressData_ProxyAddress As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents col_ProgressData_URLAddress As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents col_ProgressData_OutputPath As System.Windows.Forms.DataGridViewTextBoxColumn
@@ -125,7 +127,7 @@ Partial Class frmMain
         Me.cmdOptions = NewJobButton("Options", 7)
         Me.cmdLicense = NewJobButton("License", 8)
         Me.cmdHelp = NewJobButton("Help", 9)
-        Me.lblYPIndexPageURL = New Label With {.Text = "Index page", .Location = New Point(920, iBase + 10), .AutoSize = True}
+        Me.lblYPIndexPageURL = New Label With {.Text = "Index page", .Location = New Point(980, iBase + 60), .Visible = False, .AutoSize = True}
         Me.txtYPIndexPageURL = New TextBox With {.Location = New Point(2, 0), .Width = 10, .Visible = False}
 
         ' Status box with the counters and the search fields of ToggleUI.
@@ -225,13 +227,16 @@ Partial Class frmMain
         Me.Page_ORec = New ToolStripButton With {.Text = "ORec", .Name = "Page_ORec"}
         Me.tls_DNSCache = New ToolStripButton With {.Text = "DNS Cache", .Name = "tls_DNSCache"}
         Me.SelectAllToolStripButton = New ToolStripButton With {.Text = "Select all", .Name = "SelectAllToolStripButton"}
+        Me.mnu_Help_Additional = New ToolStripButton With {.Text = "?", .Name = "mnu_Help_Additional"}
+        Me.tsmiHelpSupportTutorialFiles = New ToolStripButton With {.Text = "Tutorials", .Name = "tsmiHelpSupportTutorialFiles"}
         Me.tlsTools = New ToolStrip With {.Dock = DockStyle.None, .Location = New Point(806, iBase + 234), .GripStyle = ToolStripGripStyle.Hidden, .Name = "tlsTools"}
-        Me.tlsTools.Items.AddRange(New ToolStripItem() {Me.SelectAllToolStripButton, Me.mnu_Tools_PP, Me.tls_Page_Policing, Me.Page_ORec, Me.tls_DNSCache})
+        Me.tlsTools.Items.AddRange(New ToolStripItem() {Me.SelectAllToolStripButton, Me.mnu_Tools_PP, Me.tls_Page_Policing, Me.Page_ORec, Me.tls_DNSCache, Me.mnu_Help_Additional, Me.tsmiHelpSupportTutorialFiles})
 
         Me.tipMain = New ToolTip(Me.components)
         Me.lstWarning = New ListBox With {.Visible = False}
         Me.lstError = New ListBox With {.Visible = False}
-        Me.btn_PageRankSorter_BrowsePRLOADFile = Me.cmdOptions
+        Me.btn_PageRankSorter_BrowsePRLOADFile = NewJobButton("Page rank", 10)
+        Me.btn_PageRankSorter_BrowsePRLOADFile.Width = 62
         Me.col_ProgressData_ProxyAddress = New DataGridViewTextBoxColumn
         Me.col_ProgressData_URLAddress = New DataGridViewTextBoxColumn
         Me.col_ProgressData_OutputPath = New DataGridViewTextBoxColumn
@@ -239,7 +244,7 @@ Partial Class frmMain
         Me.col_ProgressData_CurrentDownloadSpeed = New DataGridViewTextBoxColumn
         Me.col_ProgressData_BytesSoFar = New DataGridViewTextBoxColumn
 
-        Me.Controls.AddRange(New Control() {Me.cmdKeywordsAdd, Me.cmdKeywordsFileAdd, Me.cmdResetAll, Me.cmdStart, Me.tbrStop, Me.cmdExport, Me.cmdOpenExportFolder, Me.cmdOptions, Me.cmdLicense, Me.cmdHelp, Me.lblYPIndexPageURL, Me.txtYPIndexPageURL, Me.tabMain, Me.grpboxStatus, Me.tlsTools, Me.stsMain, Me.lstWarning, Me.lstError})
+        Me.Controls.AddRange(New Control() {Me.cmdKeywordsAdd, Me.cmdKeywordsFileAdd, Me.cmdResetAll, Me.cmdStart, Me.tbrStop, Me.cmdExport, Me.cmdOpenExportFolder, Me.cmdOptions, Me.cmdLicense, Me.cmdHelp, Me.btn_PageRankSorter_BrowsePRLOADFile, Me.lblYPIndexPageURL, Me.txtYPIndexPageURL, Me.tabMain, Me.grpboxStatus, Me.tlsTools, Me.stsMain, Me.lstWarning, Me.lstError})
 
         ' The second names of the controls above.
         Me.ButtonStart = Me.cmdStart

@@ -62,6 +62,7 @@ Partial Public Class frmMain
     Private m_bLeadsGetWebMetaKeywords As Boolean
     Private m_bLeadsGetWebMetaDesc As Boolean
     Private m_bLeadsWhoisInfoLookup As Boolean
+    Private m_bLeadsUpdatePending As Boolean
 
     Private m_bEmailNotifyEnabled As Boolean
     Private m_szEmailSenderName As String = String.Empty
@@ -269,6 +270,9 @@ Partial Public Class frmMain
         AddHandler cmdLicense.Click, AddressOf LicenseToolStripButton_Click
         AddHandler cmdHelp.Click, AddressOf mnu_Help_Contents_Click
         AddHandler SelectAllToolStripButton.Click, AddressOf SelectAllToolStripButton_Click
+        AddHandler mnu_Help_Additional.Click, AddressOf mnu_Help_Additional_Click
+        AddHandler tsmiHelpSupportTutorialFiles.Click, AddressOf tsmiHelpSupportTutorialFiles_Click
+        AddHandler btn_PageRankSorter_BrowsePRLOADFile.Click, AddressOf btn_PageRankSorter_Options_Click
         AddHandler cmdProxyListUpdate.Click, AddressOf btnConfigureProxyUpdateStatus_Click
         AddHandler cmdProxyListRemoveOffline.Click, AddressOf btnConfigureProxyRemoveNotReady_Click
         AddHandler cmdProxyListRefillProxies.Click, AddressOf btnConfigureProxyRefillList_Click

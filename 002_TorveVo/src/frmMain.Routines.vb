@@ -240,8 +240,11 @@ Partial Public Class frmMain
         If m_szExportMultiItemsDelimitedChar Is Nothing Then m_szExportMultiItemsDelimitedChar = ","
     End Sub
 
+    ''' <summary>
+    ''' The lead options were just taken from the dialog: nothing is left to update.
+    ''' </summary>
     Private Sub ClearLeadsUpdate()
-        m_oDb.Clear()
+        m_bLeadsUpdatePending = False
     End Sub
 
     ''' <summary>
