@@ -218,6 +218,7 @@ Partial Public Class frmMain
         ReDim m_WorkerEvents(0)
         ReDim m_WorkerMessages(0)
         ReDim m_WorkerStatus(0)
+        CreateReadPageInetSlots()
     End Sub
 
 #End Region
