@@ -40,6 +40,32 @@ Public Class StartTests
         f.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Closing asks first: No keeps the window; Yes closes it and, in list mode, writes the
+    ''' proxies' status to the list file.
+    ''' </summary>
+    <Fact>
+    Public Sub ClosingAsksAndSavesProxyStatus()
+        Dim szList As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(szList, New String() {"1.2.3.4:80"})
+        Dim f As New TorveVo.frmMain
+        GetF(f, "m_oLicense").m_eLicenseMode = YelloCore.modGlobal.ELicenseMode.LMFull
+        SetF(f, "m_eProxyOption", YelloCore.modGlobal.EProxyOption.UseProxyList)
+        SetF(f, "m_szProxyListPath", szList)
+        f.Show()
+        Application.DoEvents()
+        Dim t As Timer = CloseDialogs("No")
+        f.Close()
+        t.Stop()
+        Assert.True(f.Visible)
+        t = CloseDialogs("Yes")
+        f.Close()
+        t.Stop()
+        Assert.True(f.IsDisposed OrElse Not f.Visible)
+        Assert.Equal("1.2.3.4:80|UNKNOWN|0|0", IO.File.ReadAllText(szList).Trim)
+        IO.File.Delete(szList)
+    End Sub
+
     <Fact>
     Public Sub OptionsFileRoundTrip()
         Dim f As New TorveVo.frmMain
