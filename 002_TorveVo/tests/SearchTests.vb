@@ -57,6 +57,34 @@ Public Class SearchTests
         f.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Add search: the dialog reads the first index page and it is cached; the row is not added
+    ''' because PageURL's blank Replace (a hidden string) stops the click there.
+    ''' </summary>
+    <Fact>
+    Public Sub AddSearchCachesFirstPageAndStopsAtPageUrl()
+        Using site As New StubSite
+            Dim f As TorveVo.frmMain = NewMain(1)
+            Dim dlg As New TorveVo.frmAddSearch
+            CType(GetF(dlg, "TextSearchUrl"), TextBox).Text = site.BaseUrl & "/search/listings?clue=plumber+sydney"
+            CType(GetF(dlg, "TextPageEnd"), TextBox).Text = "3"
+            SetF(f, "m_oFrmAddSearch", dlg)
+            Dim t As New Timer With {.Interval = 150}
+            AddHandler t.Tick, Sub()
+                                   If dlg.Visible Then CType(GetF(dlg, "cmdOK"), Button).PerformClick()
+                               End Sub
+            t.Start()
+            Dim ex As Exception = Record.Exception(Sub() CallM(f, "ButtonAddSearch_Click", Nothing, EventArgs.Empty))
+            t.Stop()
+            Assert.IsType(Of ArgumentException)(ex.InnerException)
+            Assert.Equal(6, dlg.m_iRecords)
+            Dim szCache As String = Path.Combine(YelloCore.modGlobal.CacheFolder(), YelloCore.modGlobal.GetCacheNameFromUrl(dlg.m_szUrl) & "_1.htm")
+            Assert.Contains("<!-- results -->", File.ReadAllText(szCache))
+            Assert.Equal(0, CType(GetF(f, "GridMain"), DataGridView).Rows.Count)
+            f.Dispose()
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ClearEmptiesGridAndCacheAndSelectAllSelects()
         Dim f As TorveVo.frmMain = NewMain(1)
