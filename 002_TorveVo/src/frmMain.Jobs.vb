@@ -62,6 +62,7 @@ Partial Public Class frmMain
     Private m_bLeadsGetWebMetaKeywords As Boolean
     Private m_bLeadsGetWebMetaDesc As Boolean
     Private m_bLeadsWhoisInfoLookup As Boolean
+    Private m_bLeadsUpdatePending As Boolean
 
     Private m_bEmailNotifyEnabled As Boolean
     Private m_szEmailSenderName As String = String.Empty
@@ -208,7 +209,7 @@ Partial Public Class frmMain
         m_oExport = New clsExport(m_oDb)
         m_oScrapeQueue = New clsScrapeQueue
         m_alExtractionList = New ArrayList
-        m_oHelper = New clsDatabaseHelper
+        m_oHelper = New clsDatabaseHelper(m_oDb.m_oFile)
         m_oScrapeControl = New clsScrapeControl(m_alExtractionList)
         m_oGetHtmlPageResultEvent = New AutoResetEvent(False)
         m_oGetHtmlPageResultEventDoNotUseCache = New AutoResetEvent(False)
@@ -217,6 +218,7 @@ Partial Public Class frmMain
         ReDim m_WorkerEvents(0)
         ReDim m_WorkerMessages(0)
         ReDim m_WorkerStatus(0)
+        CreateReadPageInetSlots()
     End Sub
 
 #End Region
@@ -269,6 +271,9 @@ Partial Public Class frmMain
         AddHandler cmdLicense.Click, AddressOf LicenseToolStripButton_Click
         AddHandler cmdHelp.Click, AddressOf mnu_Help_Contents_Click
         AddHandler SelectAllToolStripButton.Click, AddressOf SelectAllToolStripButton_Click
+        AddHandler mnu_Help_Additional.Click, AddressOf mnu_Help_Additional_Click
+        AddHandler tsmiHelpSupportTutorialFiles.Click, AddressOf tsmiHelpSupportTutorialFiles_Click
+        AddHandler btn_PageRankSorter_BrowsePRLOADFile.Click, AddressOf btn_PageRankSorter_Options_Click
         AddHandler cmdProxyListUpdate.Click, AddressOf btnConfigureProxyUpdateStatus_Click
         AddHandler cmdProxyListRemoveOffline.Click, AddressOf btnConfigureProxyRemoveNotReady_Click
         AddHandler cmdProxyListRefillProxies.Click, AddressOf btnConfigureProxyRefillList_Click
