@@ -6,8 +6,8 @@ cd "$(dirname "$0")"
 dotnet build TorveVoProxyEasy.slnx -nologo -v q
 export MONO_IOMAP=all
 export PE_STUB_RUN="${PE_STUB_RUN:-$(mktemp -d)}"
-stubs/pe_start.sh
 trap 'stubs/pe_stop.sh' EXIT
+stubs/pe_start.sh
 runner="$HOME/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 status=0
 for dll in 001_ProxyEasy/tests/bin/Debug/net48/ProxyEasy.Tests.dll 002_TorveVo/tests/bin/Debug/net48/TorveVo.Tests.dll; do

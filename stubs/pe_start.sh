@@ -56,4 +56,7 @@ for hp in 127.0.0.1:18401 127.0.0.1:18420 127.0.0.5:18430 127.0.0.2:18441 127.0.
         sleep 0.1
     done
 done
+while read -r pid; do
+    kill -0 "$pid" 2>/dev/null || { echo "a stand-in did not start (port in use?): see $run/log" >&2; exit 1; }
+done < "$run/pids"
 echo "ProxyEasy stand-ins started (pids in $run/pids)"
