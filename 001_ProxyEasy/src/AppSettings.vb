@@ -18,8 +18,9 @@ End Enum
 ''' <summary>
 ''' The program's settings file (ProxyEasy.ini beside the program, one "name=value" a line): the
 ''' configuration/update server (ServerData), the client-check servers and keywords, the proxy
-''' judge, the account and licence fields and the options that the options dialog sets. It is
-''' read at start and written by SaveAppSettings.
+''' judge and the options that the options dialog sets. It is read at start and written by
+''' SaveAppSettings. The account and licence fields are not kept in it: they stay as an unregistered
+''' copy has them, since no setting may pass a licence or account check.
 ''' </summary>
 Friend Class AppSettings
 
@@ -69,10 +70,6 @@ Friend Class AppSettings
                 Case "ProxyJudgeUrl" : ProxyJudgeUrl = strValue
                 Case "IpCheckUrl1" : IpCheckUrl1 = strValue
                 Case "IpCheckUrl2" : IpCheckUrl2 = strValue
-                Case "AccountType" : AccountType = [Enum].Parse(GetType(TYPE_GENERAL_ACCOUNT), strValue)
-                Case "LicenseMode" : LicenseMode = [Enum].Parse(GetType(TYPE_LICENSE_MODE), strValue)
-                Case "LicenseStartDate" : LicenseStartDate = Date.Parse(strValue, Globalization.CultureInfo.InvariantCulture)
-                Case "LicenseEndDate" : LicenseEndDate = Date.Parse(strValue, Globalization.CultureInfo.InvariantCulture)
                 Case "SoftwareStartupMode" : SoftwareStartupMode = [Enum].Parse(GetType(APP_STARTUP_DEFAULT), strValue)
                 Case "IsJudgeEnabled" : IsJudgeEnabled = [Enum].Parse(GetType(APP_SETTINGS_BOOLEAN), strValue)
                 Case Else : Options(strName) = strValue
@@ -93,10 +90,6 @@ Friend Class AppSettings
         oLines.Add("ProxyJudgeUrl=" & ProxyJudgeUrl)
         oLines.Add("IpCheckUrl1=" & IpCheckUrl1)
         oLines.Add("IpCheckUrl2=" & IpCheckUrl2)
-        oLines.Add("AccountType=" & AccountType.ToString)
-        oLines.Add("LicenseMode=" & LicenseMode.ToString)
-        oLines.Add("LicenseStartDate=" & LicenseStartDate.ToString("yyyy-MM-dd"))
-        oLines.Add("LicenseEndDate=" & LicenseEndDate.ToString("yyyy-MM-dd"))
         oLines.Add("SoftwareStartupMode=" & SoftwareStartupMode.ToString)
         oLines.Add("IsJudgeEnabled=" & IsJudgeEnabled.ToString)
         For Each kvp As KeyValuePair(Of String, String) In Options
