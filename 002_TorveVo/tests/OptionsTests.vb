@@ -4,12 +4,10 @@ Public Class OptionsTests
 
     ''' <summary>
     ''' Options: the dialog shows the current options; OK brings the changed ones back and writes
-    ''' the options file. frmOptions needs its resources (frmOptions.resx, from 001_ProxyEasy's
-    ''' options work); until they are built in, the dialog cannot be made and this returns.
+    ''' the options file.
     ''' </summary>
     <Fact>
     Public Sub OptionsOkTakesTheDialogValuesAndWritesTheFile()
-        If Not GetType(ProxyEasy.frmOptions).Assembly.GetManifestResourceNames().Contains("ProxyEasy.frmOptions.resources") Then Return
         Dim f As New TorveVo.frmMain
         GetF(f, "m_oLicense").m_eLicenseMode = ELicenseMode.LMFull
         GetF(f, "m_oLicense").m_eAppEdition = EAppEdition.eAppSecond
