@@ -82,30 +82,6 @@ Friend Class Util_ProxyEasy
         nResponseTime = CInt(oWatch.ElapsedMilliseconds)
     End Sub
 
-    ''' <summary>
-    ''' Sends every request through the proxy "ip:port", loopback addresses too (WebProxy never
-    ''' proxies those).
-    ''' </summary>
-    Private Class ThroughProxy
-        Implements IWebProxy
-
-        Private ReadOnly m_oUri As Uri
-
-        Public Sub New(ByVal strProxy As String)
-            m_oUri = New Uri("http://" & strProxy)
-        End Sub
-
-        Public Property Credentials As ICredentials Implements IWebProxy.Credentials
-
-        Public Function GetProxy(ByVal destination As Uri) As Uri Implements IWebProxy.GetProxy
-            Return m_oUri
-        End Function
-
-        Public Function IsBypassed(ByVal host As Uri) As Boolean Implements IWebProxy.IsBypassed
-            Return False
-        End Function
-    End Class
-
 End Class
 
 ''' <summary>
@@ -142,4 +118,28 @@ Friend Class ProxyEasyItnernetBrowser
         nStatus = IIf(nHttp = TYPE_HTTP_STATUS_CODE.OK, EHTML.ok, EHTML.none)
     End Sub
 
+End Class
+
+''' <summary>
+''' Sends every request through the proxy "ip:port", loopback addresses too (WebProxy never
+''' proxies those). TorveVo's page reads use it too.
+''' </summary>
+Public Class ThroughProxy
+    Implements IWebProxy
+
+    Private ReadOnly m_oUri As Uri
+
+    Public Sub New(ByVal strProxy As String)
+        m_oUri = New Uri("http://" & strProxy)
+    End Sub
+
+    Public Property Credentials As ICredentials Implements IWebProxy.Credentials
+
+    Public Function GetProxy(ByVal destination As Uri) As Uri Implements IWebProxy.GetProxy
+        Return m_oUri
+    End Function
+
+    Public Function IsBypassed(ByVal host As Uri) As Boolean Implements IWebProxy.IsBypassed
+        Return False
+    End Function
 End Class

@@ -26,7 +26,7 @@ Public Class clsHTTP
             oRequest.Timeout = 15000
             oRequest.ReadWriteTimeout = 15000
             If bMobile Then oRequest.UserAgent = MOBILE_USER_AGENT
-            oRequest.Proxy = If(szProxy <> String.Empty, New clsListProxy("http://" & szProxy), Nothing)
+            oRequest.Proxy = If(szProxy <> String.Empty, New ThroughProxy(szProxy), Nothing)
             Dim oResponse As HttpWebResponse
             Try
                 oResponse = CType(oRequest.GetResponse(), HttpWebResponse)
@@ -49,28 +49,4 @@ Public Class clsHTTP
         End Try
     End Sub
 
-End Class
-
-''' <summary>
-''' A proxy that every address goes through, the sites on this machine too (WebProxy lets
-''' loopback addresses bypass it).
-''' </summary>
-Public Class clsListProxy
-    Implements IWebProxy
-
-    Private ReadOnly m_oUri As Uri
-
-    Public Sub New(ByVal szUri As String)
-        m_oUri = New Uri(szUri)
-    End Sub
-
-    Public Property Credentials() As ICredentials Implements IWebProxy.Credentials
-
-    Public Function GetProxy(ByVal oDestination As Uri) As Uri Implements IWebProxy.GetProxy
-        Return m_oUri
-    End Function
-
-    Public Function IsBypassed(ByVal oHost As Uri) As Boolean Implements IWebProxy.IsBypassed
-        Return False
-    End Function
 End Class
