@@ -3,8 +3,8 @@
 
 Echoes what it sees of each request: the proxy-revealing headers Via, X-Forwarded-For,
 Forwarded, Client-IP and X-Tinyproxy, then the remote address, each followed by the marker text
-that VOpenerWebUrl splits the answer on (--marker). Listens on a loopback address of its own
-(--bind, default 127.0.0.5) so that it can tell the program's address from the proxies'.
+that VOpenerWebUrl splits the answer on (--marker). Listens on 127.0.0.1; the proxies of
+pe_start.sh send from other loopback addresses, so it tells the program's address from theirs.
 A query "?delay=MS" makes the answer take about MS milliseconds: the headers go at once, the
 body in two halves, MS/2 apart.
 """
@@ -17,12 +17,9 @@ HEADERS = ("Via", "X-Forwarded-For", "Forwarded", "Client-IP", "X-Tinyproxy")
 
 def main():
     ap = argparse.ArgumentParser()
-    ap.add_argument("--bind", default="127.0.0.5")
     ap.add_argument("--port", type=int, default=18430)
     ap.add_argument("--marker", default="discuz.net")
     args = ap.parse_args()
-    if not args.bind.startswith("127."):
-        raise SystemExit("the judge listens on loopback only")
 
     class Handler(BaseHTTPRequestHandler):
         def do_GET(self):
@@ -45,7 +42,7 @@ def main():
         def log_message(self, *a):
             pass
 
-    ThreadingHTTPServer((args.bind, args.port), Handler).serve_forever()
+    ThreadingHTTPServer(("127.0.0.1", args.port), Handler).serve_forever()
 
 
 if __name__ == "__main__":

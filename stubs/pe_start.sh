@@ -4,11 +4,13 @@
 #   configuration/update server   127.0.0.1:18401   pe_update_server.py
 #   client-check servers 1, 2, 3  127.0.0.1:18411-3 pe_clientcheck_server.py
 #   proxy-list source pages       127.0.0.1:18420   python3 -m http.server (pe_sources/)
-#   proxy judge                   127.0.0.5:18430   pe_proxy_judge.py
-#   tinyproxy transparent         127.0.0.2:18441   (X-Tinyproxy: client address, Via)
-#   tinyproxy anonymous           127.0.0.3:18442   (Via naming the proxy)
-#   tinyproxy elite               127.0.0.4:18443   (no Via, nothing added)
-# 127.0.0.6:18449 is left unused: the dead proxy. Stop them all with pe_stop.sh.
+#   proxy judge                   127.0.0.1:18430   pe_proxy_judge.py
+#   tinyproxy transparent         127.0.0.1:18441   (X-Tinyproxy: client address, Via)
+#   tinyproxy anonymous           127.0.0.1:18442   (Via naming the proxy)
+#   tinyproxy elite               127.0.0.1:18443   (no Via, nothing added)
+# Every stand-in listens on 127.0.0.1; the proxies send their requests from 127.0.0.2, .3 and .4
+# (tinyproxy's Bind), so the judge tells the program's address from the proxies'.
+# 127.0.0.1:18449 is left unused: the dead proxy. Stop them all with pe_stop.sh.
 # Usage: stubs/pe_start.sh [--no-clientcheck]
 set -eu
 here="$(cd "$(dirname "$0")" && pwd)"
@@ -25,14 +27,14 @@ if [ "${1:-}" != "--no-clientcheck" ]; then
     done
 fi
 start python3 -m http.server --bind 127.0.0.1 --directory "$here/pe_sources" 18420
-start python3 "$here/pe_proxy_judge.py" --bind 127.0.0.5 --port 18430
+start python3 "$here/pe_proxy_judge.py" --port 18430
 
 n=0
 for kind in transparent anonymous elite; do
     n=$((n + 1)); ip="127.0.0.$((n + 1))"; port=$((18440 + n))
     conf="$run/tinyproxy-$kind.conf"
     {
-        echo "Listen $ip"
+        echo "Listen 127.0.0.1"
         echo "Port $port"
         echo "Bind $ip"
         echo "Timeout 30"
@@ -50,7 +52,7 @@ for kind in transparent anonymous elite; do
 done
 
 # wait until each listens
-for hp in 127.0.0.1:18401 127.0.0.1:18420 127.0.0.5:18430 127.0.0.2:18441 127.0.0.3:18442 127.0.0.4:18443; do
+for hp in 127.0.0.1:18401 127.0.0.1:18420 127.0.0.1:18430 127.0.0.1:18441 127.0.0.1:18442 127.0.0.1:18443; do
     for _ in $(seq 50); do
         (exec 3<>"/dev/tcp/${hp%:*}/${hp#*:}") 2>/dev/null && break
         sleep 0.1

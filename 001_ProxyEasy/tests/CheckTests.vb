@@ -2,10 +2,10 @@ Imports System.IO
 
 Public Class CheckTests
 
-    Private Const TRANSPARENT As String = "127.0.0.2:18441"
-    Private Const ANONYMOUS As String = "127.0.0.3:18442"
-    Private Const ELITE As String = "127.0.0.4:18443"
-    Private Const DEAD As String = "127.0.0.6:18449"
+    Private Const TRANSPARENT As String = "127.0.0.1:18441"
+    Private Const ANONYMOUS As String = "127.0.0.1:18442"
+    Private Const ELITE As String = "127.0.0.1:18443"
+    Private Const DEAD As String = "127.0.0.1:18449"
 
     ''' <summary>
     ''' Runs one opener worker of Form1.2 over a single proxy on the test's thread and hands back
@@ -60,11 +60,11 @@ Public Class CheckTests
         Dim oFast As _ProxyOpener = Rate(f, ELITE)
         Assert.InRange(oFast.pResponseTime, 0, 1000)
         Assert.Equal(TYPE_PROXY_SPEED_RATING.Fast, oFast.pSpeed)
-        g_oAppSettings.ProxyJudgeUrl = "http://127.0.0.5:18430/?delay=1500"
+        g_oAppSettings.ProxyJudgeUrl = "http://127.0.0.1:18430/?delay=1500"
         Dim oMedium As _ProxyOpener = Rate(f, ELITE)
         Assert.InRange(oMedium.pResponseTime, 1001, 5000)
         Assert.Equal(TYPE_PROXY_SPEED_RATING.Medium, oMedium.pSpeed)
-        g_oAppSettings.ProxyJudgeUrl = "http://127.0.0.5:18430/?delay=6000"
+        g_oAppSettings.ProxyJudgeUrl = "http://127.0.0.1:18430/?delay=6000"
         Dim oSlow As _ProxyOpener = Rate(f, ELITE)
         Assert.True(oSlow.pResponseTime > 5000)
         Assert.Equal(TYPE_PROXY_SPEED_RATING.Slow, oSlow.pSpeed)

@@ -75,7 +75,7 @@ Public Class OptionsTests
         Dim f2 As New ProxyEasy.Form1
         Assert.Equal(5, g_MaximumNumberOfDownloadThreads)
         Assert.Equal(12, g_iUiTargetProxyCount)
-        Assert.Equal("http://127.0.0.5:18430/", g_oAppSettings.ProxyJudgeUrl)
+        Assert.Equal("http://127.0.0.1:18430/", g_oAppSettings.ProxyJudgeUrl)
         g_iUiTargetProxyCount = -1
         f2.Dispose()
     End Sub

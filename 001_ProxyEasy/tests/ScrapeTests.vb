@@ -29,14 +29,14 @@ Public Class ScrapeTests
         Application.DoEvents()
         Dim oPairs As List(Of String) = Cells(dgvPorts, 0)
         oPairs.Sort()
-        Assert.Equal(New String() {"127.0.0.2:18441", "127.0.0.3:18442", "127.0.0.4:18443", "127.0.0.6:18449"}, oPairs.ToArray)
+        Assert.Equal(New String() {"127.0.0.1:18441", "127.0.0.1:18442", "127.0.0.1:18443", "127.0.0.1:18449"}, oPairs.ToArray)
         Assert.Equal(New String() {"Processed", "Processed"}, Cells(f.dgvProxyPage, 3).ToArray)
         Assert.Equal(New String() {"2", "2"}, Cells(f.dgvProxyPage, 4).ToArray)
         Assert.Equal("4", CStr(dgvInfo.Rows(0).Cells(1).Value))
         Assert.Equal(SYS_STR_START, f.cmdStart.Text)
         SyncLock g_resultsLock
             Assert.Equal(4, dctResults.Count)
-            Assert.Equal("18443", dctResults("127.0.0.4:18443").Port)
+            Assert.Equal("18443", dctResults("127.0.0.1:18443").Port)
         End SyncLock
 
         Using oBox As New MsgBoxAnswerer(DialogResult.Yes)
