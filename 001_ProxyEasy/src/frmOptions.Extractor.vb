@@ -6,7 +6,11 @@
 Partial Public Class frmOptions
 
     Public m_iTotalRecordsMax As Integer = -1
-    Public m_iProxyOption As Integer
+    ''' <summary>
+    ''' Set once the extractor has handed its options in (UpdateProxyGUI): only then does the
+    ''' dialog show the extractor's tab.
+    ''' </summary>
+    Private m_bExtractorOptions As Boolean = False
 
     Public WithEvents lblExtractModeFast As New Label With {.Location = New Point(30, 26), .Size = New Size(300, 16)}
     Public WithEvents lblExtractModeDetail As New Label With {.Location = New Point(30, 62), .Size = New Size(300, 16)}
@@ -63,10 +67,11 @@ Partial Public Class frmOptions
     Public WithEvents tabExtractor As New TabPage With {.Text = "Extractor", .Name = "tabExtractor"}
 
     ''' <summary>
-    ''' Puts the extractor's options on their tab once, when the dialog first loads.
+    ''' Puts the extractor's options on their tab once, when the dialog first loads for the
+    ''' extractor.
     ''' </summary>
     Private Sub frmOptions_LoadExtractor(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If tabMain.TabPages.Contains(tabExtractor) Then Return
+        If tabMain.TabPages.Contains(tabExtractor) OrElse Not m_bExtractorOptions Then Return
         gpMaxConcurrentWorkers.Controls.AddRange(New Control() {tbrPcPower, lblWorkerProc0, lblWorkerProc1, lblWorkerProc2, lblWorkerProc3})
         If cboExportTo.Items.Count = 0 Then cboExportTo.Items.AddRange(New Object() {"Access", "Excel"})
         If cboCsvValueSeparator.Items.Count = 0 Then cboCsvValueSeparator.Items.AddRange(New Object() {",", ";", "Tab"})
@@ -81,7 +86,7 @@ Partial Public Class frmOptions
     ''' Shows the proxy boxes of the chosen proxy option (0 none, 1 one proxy, 2 proxy list).
     ''' </summary>
     Public Sub UpdateProxyGUI(ByVal iProxyOption As Integer, ByVal bEnable As Boolean)
-        m_iProxyOption = iProxyOption
+        m_bExtractorOptions = True
         For Each oControl As Control In New Control() {txtProxyCustIP, txtProxyCustPort, chkProxyCustLogin, txtProxyCustLoginId, txtProxyCustLoginPwd}
             oControl.Enabled = bEnable AndAlso iProxyOption = 1
         Next

@@ -174,8 +174,7 @@ Partial Public Class frmMain
 
                     ' Only the first selected row is acted on, even when several are selected.
                     szSelectedProxy = dgr_ProxyList.SelectedRows(0).Cells("col_ProxyList_ProxyAddress").Value.ToString
-                    ' Item throws KeyNotFoundException if the selected grid address is not a
-                    ' key in m_dicProxyList. The state is read before the lock is taken.
+                    ' The state is read before the lock is taken.
                     eProxyState = m_dicProxyList.Item(szSelectedProxy).m_eProxyState
 
                     ' Failed and active proxies are counted under the proxy list lock, so both

@@ -145,7 +145,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' While a trial runs the licence is checked again every minute; the check refuses as before.
+    ''' While a trial runs, the title is refreshed every minute.
     ''' </summary>
     Private Sub _ThreadProcLicenseCheck()
         Do
@@ -180,7 +180,6 @@ Partial Public Class frmMain
         d("ExportFormat") = CInt(m_eOptionExportFormat).ToString
         d("ExportFields") = m_szOptionExportFields
         d("FilterEmails") = m_szOptionFilterEmails
-        d("MaxConcurrentWorker") = m_iMaxConcurrentWorker.ToString
         d("ProxyOption") = CInt(m_eProxyOption).ToString
         d("ProxyInUseAddress") = m_szProxyInUseAddress
         d("ProxyListPath") = m_szProxyListPath
@@ -221,7 +220,6 @@ Partial Public Class frmMain
         If d.TryGetValue("ExportFormat", v) Then m_eOptionExportFormat = CInt(v)
         If d.TryGetValue("ExportFields", v) Then m_szOptionExportFields = v
         If d.TryGetValue("FilterEmails", v) Then m_szOptionFilterEmails = v
-        If d.TryGetValue("MaxConcurrentWorker", v) Then m_iMaxConcurrentWorker = CInt(v)
         If d.TryGetValue("ProxyOption", v) Then m_eProxyOption = CInt(v)
         If d.TryGetValue("ProxyInUseAddress", v) Then m_szProxyInUseAddress = v
         If d.TryGetValue("ProxyListPath", v) Then m_szProxyListPath = v

@@ -14,7 +14,7 @@ Namespace Global.LanlezaCore
         Public Const m_cszHrefTag As String = "href"
         Public Const m_cszDoubleQuote As String = """"
         Public Const m_cszQuotes As String = """"
-        Public Const m_cszEquals As String = """"
+        Public Const m_cszEquals As String = "="
         Public Const m_cszWindipediaPageExternal As String = "http"
         Public Const m_cszWindipediaPageInternal As String = "/"
 
