@@ -112,7 +112,6 @@ Public Class frmOptions
         cboJudgeConnectionRetry.Text = CStr(g_iUiJudgeConnectionRetry)
         cboJudgeConnectionRetry.Enabled = g_bUiJudgeEnabled
         cboJudgeMaxConcurrent.Text = CStr(g_iUiJudgeMaxConcurrent)
-        ' With no saved value, Text stays empty, so the first item is used instead.
         If cboJudgeMaxConcurrent.Text = String.Empty Then
             cboJudgeMaxConcurrent.Text = "80"
         End If
