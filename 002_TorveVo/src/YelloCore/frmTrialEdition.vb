@@ -41,12 +41,12 @@ Namespace Global.YelloCore
         Private Sub cmdEdition_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdEdition0.Click, cmdEdition1.Click
             m_bExit = False
             m_eTrialEdition = IIf(sender Is cmdEdition0, 0, 1)
-            Me.Hide()
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End Sub
 
         Private Sub cmdExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdExit.Click
             m_bExit = True
-            Me.Hide()
+            Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         End Sub
 
     End Class
