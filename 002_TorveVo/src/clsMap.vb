@@ -99,7 +99,7 @@ Public Class clsMap
         Return IIf(oMatch.Success, System.Web.HttpUtility.HtmlDecode(oMatch.Groups(1).Value).Trim, String.Empty)
     End Function
 
-    Private Function Link(ByVal szHtml As String, ByVal szClass As String) As String
+    Public Function Link(ByVal szHtml As String, ByVal szClass As String) As String
         Dim oMatch As Match = Regex.Match(szHtml, "<a class=""" & szClass & """ href=""([^""]*)""", RegexOptions.IgnoreCase)
         Return IIf(oMatch.Success, oMatch.Groups(1).Value, String.Empty)
     End Function

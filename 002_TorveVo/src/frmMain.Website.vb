@@ -32,11 +32,11 @@ Partial Public Class frmMain
                     m_trNewURLSignal.Set()
                 End If
             Loop While iChar >= 0
-            Dim oMatch As Match = Regex.Match(szHtml, "<a class=""next"" href=""([^""]*)""", RegexOptions.IgnoreCase)
-            If Not oMatch.Success OrElse (IsNumeric(m_oKeywords.m_szPageEnd) AndAlso iPage >= CInt(m_oKeywords.m_szPageEnd)) Then Exit Do
+            Dim szNext As String = m_oMap.Link(szHtml, "next")
+            If szNext = String.Empty OrElse (IsNumeric(m_oKeywords.m_szPageEnd) AndAlso iPage >= CInt(m_oKeywords.m_szPageEnd)) Then Exit Do
             ' The free trial reads no more index pages here than ThreadProc_YP_Index_Pages does.
             If m_oLicense.m_eLicenseMode = ELicenseMode.FREE_TRIAL AndAlso iPage - CInt(Val(m_oKeywords.m_szPageStart)) + 1 >= 3 Then Exit Do
-            szUrl = New Uri(New Uri(szUrl), System.Web.HttpUtility.HtmlDecode(oMatch.Groups(1).Value)).ToString
+            szUrl = New Uri(New Uri(szUrl), System.Web.HttpUtility.HtmlDecode(szNext)).ToString
             iPage += 1
         Loop
     End Sub
