@@ -71,13 +71,14 @@ Friend Module modProxyEasy
     Friend Const SYS_STR_CLIENT_CHECK_ARG_USE_PROXY As String = "useproxy"
     Friend Const SYS_STR_CLIENT_CHECK_ARG_PROXY As String = " "
 
-    ' Hidden strings: each holds its own name (see CONVENTIONS).
+    ' Hidden strings: each holds its own name (see CONVENTIONS), but Jm_18, the Browse dialog's
+    ' filter, holds a blank: its own name is no valid filter, and a blank one lists every file.
     Friend Const Jm_1 As String = "Jm_1"
     Friend Const Jm_2 As String = "Jm_2"
     Friend Const Jm_3 As String = "Jm_3"
     Friend Const Jm_4 As String = "Jm_4"
     Friend Const Jm_17 As String = "Jm_17"
-    Friend Const Jm_18 As String = "Jm_18"
+    Friend Const Jm_18 As String = ""
     Friend Const Ha1 As String = "Ha1"
 
     ' Info and results grid labels and column names.

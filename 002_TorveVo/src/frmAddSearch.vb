@@ -54,11 +54,11 @@ Public Class frmAddSearch
         Dim oMap As New clsMap
         oMap.GetTotalRecords(m_szIndexPage.ToLower, m_iRecords)
         m_szUrl = szUrl
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
         m_szUrl = String.Empty
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 End Class

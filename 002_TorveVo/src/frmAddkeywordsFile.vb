@@ -33,11 +33,11 @@ Public Class frmAddkeywordsFile
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdOK.Click
         m_szKeywordsFilePath = txtKeywordsFilePath.Text.Trim
         m_bAlphaFilter = chkAlphaFilter.Checked
-        Me.Hide()
+        Me.DialogResult = DialogResult.OK
     End Sub
 
     Private Sub cmdCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCancel.Click
         m_szKeywordsFilePath = String.Empty
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 End Class
