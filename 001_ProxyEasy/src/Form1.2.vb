@@ -611,6 +611,21 @@ SB0:
                     colListProxy.Add(lProxy.pIP & ":" & lProxy.pPort, lProxy)
                 End SyncLock
 
+                ' The rating is handed on to the scraped pairs of this proxy in the scrape grid;
+                ' My IP is 1 where the judge saw this machine's address.
+                Dim lPairs As New List(Of pP)
+                SyncLock oSyncLock_proxy_getPort
+                    For Each lPair As pP In alDic_proxyPort.Values
+                        If lPair.ip_port = lProxy.pIP & ":" & lProxy.pPort Then lPairs.Add(lPair)
+                    Next
+                End SyncLock
+                For Each lPair As pP In lPairs
+                    lPair.proxy_level = lProxy.pAnonymity
+                    lPair.myIP_ = If(lProxy.pAnonymity = aType.Transparent, 1, 0)
+                    lPair.port_checked = lProxy.pCStatus
+                    thisList_proxyPort_UpdateIP(lPair)
+                Next
+
                 Call VAddListProxy(lProxy)
             End If
 

@@ -157,7 +157,6 @@ Friend Module modProxyEasy
     Friend g_QCT_ReadWriteTimeoutMS As Integer = 60000
     Friend g_QCT_ConnectTimeoutMS As Integer = 20000
     Friend g_ProxyListTimespan As Integer = -1
-    Friend g_ProxyServersInListTimespanNumber As Integer
     Friend g_CheckProxiesForAnonymityLevel As Boolean = True
     Friend g_CheckProxiesForSpeedRating As Boolean = True
     Friend g_RemoveDuplicateIpAddressInResultsList As Boolean
@@ -206,6 +205,15 @@ Friend Module modProxyEasy
     Friend ReadOnly Property g_bUiFindProxiesInChildPages As Boolean
         Get
             Return g_FindProxiesInChildPages
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The hand-on button reads this name; the options set g_ProxyListTimespan: one value.
+    ''' </summary>
+    Friend ReadOnly Property g_ProxyServersInListTimespanNumber As Integer
+        Get
+            Return g_ProxyListTimespan
         End Get
     End Property
 

@@ -90,6 +90,15 @@ Public Class CheckTests
             Assert.Equal(TYPE_PROXY_ANONYMITY_LEVEL.Dead, dctResults(DEAD).Anonymity)
         End SyncLock
         Assert.Equal(4, f.dgvProxyList.Rows.Count)
+        ' Each rating reaches the pair's row of the scrape grid; anonymous shows as Elite on yellow.
+        Dim oLevels As New Dictionary(Of String, String)
+        For Each row As DataGridViewRow In CType(GetPrivate(f, "dgv_proxyPort"), DataGridView).Rows
+            oLevels(CStr(row.Cells("prt_c_ip_port").Value)) = row.Cells("prt_c_ip").Value & "/" & row.Cells("prt_c_ip").Style.BackColor.Name
+        Next
+        Assert.Equal("Transparent/LightBlue", oLevels(TRANSPARENT))
+        Assert.Equal("Elite/Yellow", oLevels(ANONYMOUS))
+        Assert.Equal("Elite/LawnGreen", oLevels(ELITE))
+        Assert.Equal("Dead/Red", oLevels(DEAD))
         CloseDown(f)
     End Sub
 
