@@ -174,6 +174,11 @@ Partial Class frmMain
         Me.colWhoIsRegistrant = NewLeadColumn("colWhoIsRegistrant") : Me.colWhoIsRegistrantContact = NewLeadColumn("colWhoIsRegistrantContact")
         Me.colUrlTwitter = NewLeadColumn("colUrlTwitter")
         Me.dgvDisplay.Columns.AddRange(New DataGridViewColumn() {Me.colBusinessName, Me.colFullAddress, Me.colStreetAddress, Me.colLocality, Me.colProvince, Me.colPostalCode, Me.colTelephone, Me.colFax, Me.colMobile, Me.colEmail, Me.colWebsite, Me.colYPLink, Me.colDesc, Me.colCategories, Me.colServices, Me.colPayment, Me.colLanguages, Me.colHours, Me.colLatitude, Me.colLongitude, Me.colRating, Me.colReview, Me.colUrlMap, Me.colWebMobileFriendly, Me.colUrlMobile, Me.colWebFlashBased, Me.colWebTitle, Me.colWebMetaKeywords, Me.colWebMetaDesc, Me.colUrlFacebook, Me.colWhoIsWebsiteAvailable, Me.colWhoIsResult, Me.colWhoIsRegistrant, Me.colWhoIsRegistrantContact, Me.colUrlTwitter})
+        ' Headings of the values that DisplayMainDataGrid adds, in its order.
+        Dim szLeadHeadings() As String = {"Category", "Suburb", "Postcode", "Region", "Country", "Url", "Name", "Phone", "Phone source", "Detail page", "Listed name", "Listed phone", "Address", "Business name", "Contact name", "Extra", "Category heading", "Website", "Keywords", "Description", "Ad code", "Ad script", "Payment options", "Mobile friendly", "Category full", "Flash based", "Hours", "Fax", "Video codes", "Member pages", "Website addresses", "Coupon codes", "Sponsored", "Small ad code", "Small ad script"}
+        For i As Integer = 0 To szLeadHeadings.Length - 1
+            Me.dgvDisplay.Columns(i).HeaderText = szLeadHeadings(i)
+        Next
         Me.tpgGridView.Controls.Add(Me.dgvDisplay)
 
         ' Proxy list tab.

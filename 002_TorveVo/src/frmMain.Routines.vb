@@ -64,8 +64,20 @@ Partial Public Class frmMain
         ToggleUI(bStart, bStop, bClear, bStatus, bPause, bResume, bExport, bSettings, bExit)
     End Sub
 
-    Private Sub EnableToolbarButtons(ByVal bStart As Boolean, ByVal bStop As Boolean, ByVal bClear As Boolean, ByVal bStatus As Boolean, ByVal bPause As Boolean, ByVal bResume As Boolean, ByVal bExport As Boolean, ByVal bSettings As Boolean, ByVal bExit As Boolean)
-        ToggleUI(bStart, bStop, bClear, bStatus, bPause, bResume, bExport, bSettings, bExit)
+    ''' <summary>
+    ''' frmMain.5's own buttons, as its three calls use the values: the 1st is Add search, the 3rd
+    ''' Clear, the 7th Export and the 8th the start/pause/resume button; the other values have no
+    ''' button of that set. Stop is not one of them and stays clickable during a run.
+    ''' </summary>
+    Private Sub EnableToolbarButtons(ByVal bAddSearch As Boolean, ByVal b2 As Boolean, ByVal bClear As Boolean, ByVal b4 As Boolean, ByVal b5 As Boolean, ByVal b6 As Boolean, ByVal bExport As Boolean, ByVal bStart As Boolean, ByVal b9 As Boolean)
+        If ButtonStart.InvokeRequired Then
+            Me.Invoke(New ToggleUIButtonsCallBack(AddressOf EnableToolbarButtons), bAddSearch, b2, bClear, b4, b5, b6, bExport, bStart, b9)
+            Return
+        End If
+        cmdKeywordsAdd.Enabled = bAddSearch
+        cmdResetAll.Enabled = bClear
+        cmdExport.Enabled = bExport
+        ButtonStart.Enabled = bStart
     End Sub
 
     Private Sub EnableMenuItems(ByVal bCategory As Boolean, ByVal bLocation As Boolean, ByVal bPageStart As Boolean, ByVal bPageEnd As Boolean, ByVal bRecordsMax As Boolean, ByVal bProxyOption As Boolean, ByVal bIndexPageOnly As Boolean, ByVal bWebsiteExtract As Boolean)
@@ -78,6 +90,7 @@ Partial Public Class frmMain
     Private Sub EnableDisableControlForExtract()
         ToggleUI(True, True, True, True, False, False, True, True, True)
         ToggleUI(True, True, True, True, True, True, True, True)
+        EnableToolbarButtons(True, True, True, True, True, True, True, True, True)
     End Sub
 
     Private Sub ResetMainCompGUI(ByVal bStart As Boolean, ByVal bStop As Boolean, ByVal bClear As Boolean, ByVal bStatus As Boolean, ByVal bPause As Boolean, ByVal bResume As Boolean, ByVal bExport As Boolean, ByVal bSettings As Boolean, ByVal bExit As Boolean)

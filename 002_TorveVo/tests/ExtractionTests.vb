@@ -15,10 +15,23 @@ Public Class ExtractionTests
     End Function
 
     ''' <summary>
-    ''' Queues searches as ButtonStart_Click does behind its blank-literal line and starts the run
-    ''' thread (CAStart); returns when the run is back to idle.
+    ''' Pumps the window's messages until cond holds or nMs have passed; True when it holds.
     ''' </summary>
-    Friend Shared Sub Run(ByVal f As TorveVo.frmMain, ByVal site As StubSite, ByVal ParamArray szClues() As String)
+    Private Shared Function WaitFor(ByVal cond As Func(Of Boolean), ByVal nMs As Integer) As Boolean
+        Dim dtEnd As Date = Now.AddMilliseconds(nMs)
+        Do Until cond()
+            If Now > dtEnd Then Return False
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Queues searches as ButtonStart_Click does behind its blank-literal line, starts the run
+    ''' thread (CAStart) and sets the buttons as that click does; returns the thread.
+    ''' </summary>
+    Friend Shared Function StartRun(ByVal f As TorveVo.frmMain, ByVal site As StubSite, ByVal ParamArray szClues() As String) As Thread
         Dim oQueue As Object = GetF(f, "m_oScrapeQueue")
         Dim i As Integer = 0
         For Each szClue As String In szClues
@@ -38,6 +51,15 @@ Public Class ExtractionTests
         th.IsBackground = True
         SetF(f, "m_oThread", th)
         th.Start()
+        CallM(f, "EnableToolbarButtons", False, False, False, False, False, False, False, True, False)
+        Return th
+    End Function
+
+    ''' <summary>
+    ''' Starts a run as StartRun does and returns when it is back to idle.
+    ''' </summary>
+    Friend Shared Sub Run(ByVal f As TorveVo.frmMain, ByVal site As StubSite, ByVal ParamArray szClues() As String)
+        Dim th As Thread = StartRun(f, site, szClues)
         Dim dtEnd As Date = Now.AddSeconds(120)
         Do While th.IsAlive AndAlso Now < dtEnd
             Application.DoEvents()
@@ -52,12 +74,14 @@ Public Class ExtractionTests
             Run(f, site, "plumber+sydney", "cafe+melbourne")
             Dim g As DataGridView = GetF(f, "dgvDisplay")
             Assert.Equal(12, g.Rows.Count)
+            Dim iName As Integer = g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.HeaderText = "Name").Index
+            Dim iPhone As Integer = g.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.HeaderText = "Phone").Index
             Dim names As New List(Of String)
             For Each r As DataGridViewRow In g.Rows
-                names.Add(CStr(r.Cells(10).Value))
+                names.Add(CStr(r.Cells(iName).Value))
             Next
             Assert.Equal(12, names.Distinct().Count())
-            Assert.Contains("Cafe Melbourne 12", names)
+            Assert.Equal("03 9000 0012", CStr(g.Rows(names.IndexOf("Cafe Melbourne 12")).Cells(iPhone).Value))
             Assert.Equal(12, GetF(f, "m_iTotalRecords"))
             Assert.Equal(EAppState.APP_STATE_IDLE, GetF(f, "m_eAppState"))
             Dim o As TorveVo.clsExtraction = GetF(f, "m_oExtraction")
@@ -84,33 +108,45 @@ Public Class ExtractionTests
     End Sub
 
     <Fact>
-    Public Sub StartButtonPausesAndResumes()
-        Dim f As TorveVo.frmMain = NewMain()
-        Dim g As DataGridView = GetF(f, "GridMain")
-        g.Rows.Add(1, "x", "search")
-        Dim th As New Thread(Sub() Thread.Sleep(5000))
-        th.IsBackground = True
-        th.Start()
-        SetF(f, "m_oThread", th)
-        SetF(f, "m_eAppState", EAppState.APP_STATE_RUNNING)
-        CallM(f, "ButtonStart_Click", Nothing, EventArgs.Empty)
-        Assert.Equal(EAppState.PAUSED, GetF(f, "m_eAppState"))
-        CallM(f, "ButtonStart_Click", Nothing, EventArgs.Empty)
-        Assert.Equal(EAppState.RUNNING, GetF(f, "m_eAppState"))
-        ' Resuming a pause that has no run thread starts one, running.
-        Dim szList As String = Path.GetTempFileName()
-        File.WriteAllText(szList, "127.0.0.1:3128" & vbNewLine)
-        SetF(f, "m_szProxyListPath", szList)
-        SetF(f, "m_oThread", Nothing)
-        SetF(f, "m_eAppState", EAppState.PAUSED)
-        CallM(f, "ButtonStart_Click", Nothing, EventArgs.Empty)
-        Assert.Equal(EAppState.RUNNING, GetF(f, "m_eAppState"))
-        Dim thRun As Thread = GetF(f, "m_oThread")
-        Do While thRun IsNot Nothing AndAlso thRun.IsAlive
-            Application.DoEvents()
-        Loop
-        File.Delete(szList)
-        f.Dispose()
+    Public Sub StartButtonPausesAndResumesARunAndStopEndsIt()
+        Using site As New StubSite
+            Dim f As TorveVo.frmMain = NewMain()
+            Dim cmdStart As Button = GetF(f, "cmdStart")
+            Dim g As DataGridView = GetF(f, "dgvDisplay")
+            CType(GetF(f, "GridMain"), DataGridView).Rows.Add(1, "x", "search")
+            ' Resuming a pause that has no run thread starts one, which runs back to idle; Start
+            ' can be clicked again.
+            Dim szList As String = Path.GetTempFileName()
+            File.WriteAllText(szList, "127.0.0.1:3128" & vbNewLine)
+            SetF(f, "m_szProxyListPath", szList)
+            SetF(f, "m_eAppState", EAppState.PAUSED)
+            cmdStart.PerformClick()
+            Assert.True(WaitFor(Function() GetF(f, "m_oThread") Is Nothing AndAlso GetF(f, "m_eAppState") = EAppState.APP_STATE_IDLE, 20000))
+            File.Delete(szList)
+
+            Dim th As Thread = StartRun(f, site, "plumber+sydney", "cafe+melbourne")
+            cmdStart.PerformClick()
+            Assert.Equal(EAppState.PAUSED, GetF(f, "m_eAppState"))
+            WaitFor(Function() False, 1000)
+            Dim iRows As Integer = g.Rows.Count
+            ' No page is read while paused.
+            WaitFor(Function() False, 3000)
+            Assert.Equal(iRows, g.Rows.Count)
+            Assert.True(iRows < 12)
+            cmdStart.PerformClick()
+            Assert.Equal(EAppState.RUNNING, GetF(f, "m_eAppState"))
+            Assert.True(WaitFor(Function() g.Rows.Count > iRows, 20000))
+            ' Start pauses again, and Stop (answered Yes) ends the run.
+            cmdStart.PerformClick()
+            Assert.Equal(EAppState.PAUSED, GetF(f, "m_eAppState"))
+            Dim t As Windows.Forms.Timer = CloseDialogs("Yes")
+            CType(GetF(f, "tbrStop"), Button).PerformClick()
+            t.Stop()
+            Assert.Equal(EAppState.APP_STATE_IDLE, GetF(f, "m_eAppState"))
+            Assert.True(WaitFor(Function() Not th.IsAlive, 20000))
+            Assert.True(g.Rows.Count < 12)
+            f.Dispose()
+        End Using
     End Sub
 
     <Fact>
