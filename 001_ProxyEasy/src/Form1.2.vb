@@ -263,7 +263,7 @@ Partial Public Class Form1
                 lvPInfo.Rows.Add(c_EliteProxy, intEliteProxy)
                 lvPInfo.Rows.Add(c_DeadProxy, intDeadProxy)
             End If
-            lvPInfo.CurrentRow.Selected = False
+            If lvPInfo.CurrentRow IsNot Nothing Then lvPInfo.CurrentRow.Selected = False
         End SyncLock
     End Sub
 
@@ -289,9 +289,9 @@ SB0:
                     SyncLock objProxyList
                         ' The first occurrence of a server wins, and later duplicates from either
                         ' source are ignored.
-                        If Not lstProxyList.ContainsKey(M) Then
+                        If Not lstProxyList.ContainsKey(M.Trim) Then
                             P = New _Proxy
-                            P.pServer = M
+                            P.pServer = M.Trim
                             P.pChecking = False
                             P.pStatusText = FGetCountryNameByServer(P.pServer)
                             P.pProxyInfo = P.pServer
@@ -307,9 +307,9 @@ SB0:
                 For Each F In ListInput
                     If Not F.Trim = String.Empty And Not F.Trim.StartsWith("--") Then
                         SyncLock objProxyList
-                            If Not lstProxyList.ContainsKey(F) Then
+                            If Not lstProxyList.ContainsKey(F.Trim) Then
                                 P = New _Proxy
-                                P.pServer = F
+                                P.pServer = F.Trim
                                 ' Typed-list entries are flagged here and later drawn with a
                                 ' lavender background, which tells them apart from file entries.
                                 P.pChecking = True

@@ -54,9 +54,9 @@ Partial Public Class Form1
                End If
             Next
             ' Only one entry per proxy_key may be Processing at a time. If another thread already
-            ' holds this proxy_key, the scan restarts at label 30 while the lock is still held.
+            ' holds this proxy_key, nothing is claimed this pass and the lock is let go.
             For Each kvp As KeyValuePair(Of String, f) In alDic_proxys
-               If kvp.Value.proxy_key = thisProxy AndAlso kvp.Value.proc_status = ProcessStatus.Processing Then GoTo 30
+               If kvp.Value.proxy_key = thisProxy AndAlso kvp.Value.proc_status = ProcessStatus.Processing Then thisProxyKey = String.Empty : Exit For
             Next
             If thisProxyKey <> String.Empty Then
                DoStatusText(thisProxyKey)
@@ -91,6 +91,8 @@ Partial Public Class Form1
             End If
          End If
          '-------------------------------------------------------------------------------------------- post processing
+         ' Nothing was claimed this pass: the entries left belong to other threads.
+         If thisProxyKey = String.Empty Then Thread.Sleep(3000) : Continue While
          i_proxy.proc_status = ProcessStatus.Processed
          SyncLock oSyncLock_getProxyCount
             alDic_proxys.Remove(thisProxyKey)
@@ -111,7 +113,7 @@ Partial Public Class Form1
                   .proc_status = ProcessStatus.Unprocessed
                   .chk_anon = 1
                End With
-               alDic_proxys.Add(sTmp, newProxy)
+               If Not alDic_proxys.ContainsKey(sTmp) Then alDic_proxys.Add(sTmp, newProxy)
             Next
             While ei_gotException = Exceptions.general_SavingProxyData
                Thread.Sleep(2000)
@@ -177,9 +179,9 @@ Partial Public Class Form1
                         0)
             r_outputP = r_output
             If p_url.ToLower.EndsWith(".text") Then
-               ' For .text lists, line breaks and spaces are removed and commas become colons, so
-               ' "host,port" reads as "host:port".
-               r_outputP = r_outputP.Replace(vbCrLf, String.Empty)
+               ' For .text lists, CRLF line breaks become LF, spaces are removed and commas become
+               ' colons, so "host,port" reads as "host:port".
+               r_outputP = r_outputP.Replace(vbCrLf, vbLf)
                r_outputP = r_outputP.Replace(","c, ":"c)
                r_outputP = r_outputP.Replace(" ", String.Empty)
                While True
@@ -193,9 +195,9 @@ Partial Public Class Form1
             ' The URL is passed in double quotes, so any quote inside it is sent as %22. s_fileP
             ' and s_fileR are always "no" here.
             res = Shell(Application.StartupPath & "\-get.exe " & esProviderData.fs_provider & " " & p_thread & " " & """" & p_url.Replace("""", "%22") & """" & " " & s_fileP & " " & IIf(b_goodForAnon, "yes", "no") & " " & s_fileR, AppWinStyle.MinimizedNoFocus)
-            ' Waits up to 70 seconds for this thread's event. The per-thread result slots are read
-            ' whether or not the wait timed out, and the function still returns None_.
-            theWaiterProxy(p_thread).WaitOne(70000)
+            ' Waits up to 70 seconds for this thread's event. On timeout the per-thread result slots
+            ' are not read: the outputs are empty and the function returns general.
+            If Not theWaiterProxy(p_thread).WaitOne(70000) Then Throw New TimeoutException()
             r_output = theOutputProxy(p_thread)
             r_outputP = theOutputP(p_thread)
             r_outputHTML = theShellerProxyOutput(p_thread)
@@ -258,7 +260,7 @@ Partial Public Class Form1
                      If ipChar_atFirst = " " Then
                         i = s_tmp.IndexOf(" ", i)
                      ElseIf ipChar_atFirst = ":" Then
-                        i = s_tmp.IndexOf(":", i)
+                        i = s_tmp.IndexOf(":", i + ip_port.Length)
                      Else
                         Continue For
                      End If
@@ -274,7 +276,7 @@ Partial Public Class Form1
                         Do
                            s_tmp = s_tmp.Replace("  ", " ")
                         Loop While s_tmp.IndexOf("  ") >= 0
-                        i = s_tmp.IndexOf(ip_port)
+                        i = s_tmp.IndexOf(ip_port.Replace(":"c, " "c))
                         If i >= 0 Then
                            iii = s_tmp.Split(New Char() {" "c})
                            For ii_ = 0 To iii.Length - 1

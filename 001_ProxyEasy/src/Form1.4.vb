@@ -579,69 +579,70 @@ Partial Public Class Form1
             End SyncLock
 
             ' CreateText replaces any existing file at this path.
-            Dim writer As StreamWriter = File.CreateText(txtLoadFilepath.Text)
+            Using writer As StreamWriter = File.CreateText(txtLoadFilepath.Text)
 
-            For Each proxyServer In arrSortedResults
+                For Each proxyServer In arrSortedResults
 
-                ' Filters apply only while client check validation is on. Distorting proxies and
-                ' unknown levels or speeds are always left out then.
-                If g_ValidateClientCheck Then
-                    Select Case proxyServer.Anonymity
+                    ' Filters apply only while client check validation is on. Distorting proxies and
+                    ' unknown levels or speeds are always left out then.
+                    If g_ValidateClientCheck Then
+                        Select Case proxyServer.Anonymity
 
-                        Case TYPE_PROXY_ANONYMITY_LEVEL.Transparent
-                            If Not chkLoadListTransparent.Checked Then
+                            Case TYPE_PROXY_ANONYMITY_LEVEL.Transparent
+                                If Not chkLoadListTransparent.Checked Then
+                                    Continue For
+                                End If
+
+                            Case TYPE_PROXY_ANONYMITY_LEVEL.Anonymous
+                                If Not chkLoadListAnonymous.Checked Then
+                                    Continue For
+                                End If
+
+                            Case TYPE_PROXY_ANONYMITY_LEVEL.Elite
+                                If Not chkLoadListElite.Checked Then
+                                    Continue For
+                                End If
+
+                            Case TYPE_PROXY_ANONYMITY_LEVEL.Distorting
                                 Continue For
-                            End If
-
-                        Case TYPE_PROXY_ANONYMITY_LEVEL.Anonymous
-                            If Not chkLoadListAnonymous.Checked Then
+                            Case Else
                                 Continue For
-                            End If
 
-                        Case TYPE_PROXY_ANONYMITY_LEVEL.Elite
-                            If Not chkLoadListElite.Checked Then
+                        End Select
+
+                        Select Case proxyServer.speed
+                            Case TYPE_PROXY_SPEED_RATING.Fast
+                                If Not chkLoadListSpeedFast.Checked Then
+                                    Continue For
+                                End If
+                            Case TYPE_PROXY_SPEED_RATING.Medium
+                                If Not chkLoadListSpeedMedium.Checked Then
+                                    Continue For
+                                End If
+                            Case TYPE_PROXY_SPEED_RATING.Slow
+                                If Not chkLoadListSpeedSlow.Checked Then
+                                    Continue For
+                                End If
+
+                            Case Else
                                 Continue For
-                            End If
+                        End Select
 
-                        Case TYPE_PROXY_ANONYMITY_LEVEL.Distorting
-                            Continue For
-                        Case Else
-                            Continue For
+                    End If
 
-                    End Select
+                    writer.WriteLine(proxyServer.IpAddress & SYS_STR_COLUMN & proxyServer.Port)
 
-                    Select Case proxyServer.speed
-                        Case TYPE_PROXY_SPEED_RATING.Fast
-                            If Not chkLoadListSpeedFast.Checked Then
-                                Continue For
-                            End If
-                        Case TYPE_PROXY_SPEED_RATING.Medium
-                            If Not chkLoadListSpeedMedium.Checked Then
-                                Continue For
-                            End If
-                        Case TYPE_PROXY_SPEED_RATING.Slow
-                            If Not chkLoadListSpeedSlow.Checked Then
-                                Continue For
-                            End If
+                    proxyServerNumberOfData = proxyServerNumberOfData + 1
+                    ' Only written lines count toward the limit, and skipped rows do not. With a limit
+                    ' of 30 the loop stops right after the 30th line.
+                    If proxyServerNumberOfData >= intMaxToScrape Then
+                        Exit For
+                    End If
+                Next
 
-                        Case Else
-                            Continue For
-                    End Select
-
-                End If
-
-                writer.WriteLine(proxyServer.IpAddress & SYS_STR_COLUMN & proxyServer.Port)
-
-                proxyServerNumberOfData = proxyServerNumberOfData + 1
-                ' Only written lines count toward the limit, and skipped rows do not. With a limit
-                ' of 30 the loop stops right after the 30th line.
-                If proxyServerNumberOfData >= intMaxToScrape Then
-                    Exit For
-                End If
-            Next
-
-            writer.Close()
-            writer.Dispose()
+                writer.Close()
+                writer.Dispose()
+            End Using
 
             MsgBox(SYS_STR_SUCCESS_SAVE & txtLoadFilepath.Text & SYS_STR_SUCCESS_COMPLETED, MsgBoxStyle.OkOnly, Nothing)
 
@@ -760,53 +761,55 @@ Partial Public Class Form1
         If g_oAppSettings.AccountType = TYPE_GENERAL_ACCOUNT.Account_Premium Then
             strIpList = String.Empty
             Try
-                For Each kvpProxyServer As KeyValuePair(Of String, ProxyServer) In dctResults
-                    proxyServer = kvpProxyServer.Value
-                    If g_ValidateClientCheck Then
-                        Select Case proxyServer.Anonymity
-                            Case TYPE_PROXY_ANONYMITY_LEVEL.Transparent
-                                If Not chkLoadListTransparent.Checked Then
+                SyncLock g_resultsLock
+                    For Each kvpProxyServer As KeyValuePair(Of String, ProxyServer) In dctResults
+                        proxyServer = kvpProxyServer.Value
+                        If g_ValidateClientCheck Then
+                            Select Case proxyServer.Anonymity
+                                Case TYPE_PROXY_ANONYMITY_LEVEL.Transparent
+                                    If Not chkLoadListTransparent.Checked Then
+                                        Continue For
+                                    End If
+                                Case TYPE_PROXY_ANONYMITY_LEVEL.Anonymous
+                                    If Not chkLoadListAnonymous.Checked Then
+                                        Continue For
+                                    End If
+                                Case TYPE_PROXY_ANONYMITY_LEVEL.Elite
+                                    If Not chkLoadListElite.Checked Then
+                                        Continue For
+                                    End If
+                                Case TYPE_PROXY_ANONYMITY_LEVEL.Distorting
                                     Continue For
-                                End If
-                            Case TYPE_PROXY_ANONYMITY_LEVEL.Anonymous
-                                If Not chkLoadListAnonymous.Checked Then
+                                Case Else
                                     Continue For
-                                End If
-                            Case TYPE_PROXY_ANONYMITY_LEVEL.Elite
-                                If Not chkLoadListElite.Checked Then
-                                    Continue For
-                                End If
-                            Case TYPE_PROXY_ANONYMITY_LEVEL.Distorting
-                                Continue For
-                            Case Else
-                                Continue For
-                        End Select
+                            End Select
 
-                        Select Case proxyServer.speed
-                            Case TYPE_PROXY_SPEED_RATING.Fast
-                                If Not chkLoadListSpeedFast.Checked Then
+                            Select Case proxyServer.speed
+                                Case TYPE_PROXY_SPEED_RATING.Fast
+                                    If Not chkLoadListSpeedFast.Checked Then
+                                        Continue For
+                                    End If
+                                Case TYPE_PROXY_SPEED_RATING.Medium
+                                    If Not chkLoadListSpeedMedium.Checked Then
+                                        Continue For
+                                    End If
+                                Case TYPE_PROXY_SPEED_RATING.Slow
+                                    If Not chkLoadListSpeedSlow.Checked Then
+                                        Continue For
+                                    End If
+                                Case Else
                                     Continue For
-                                End If
-                            Case TYPE_PROXY_SPEED_RATING.Medium
-                                If Not chkLoadListSpeedMedium.Checked Then
-                                    Continue For
-                                End If
-                            Case TYPE_PROXY_SPEED_RATING.Slow
-                                If Not chkLoadListSpeedSlow.Checked Then
-                                    Continue For
-                                End If
-                            Case Else
-                                Continue For
-                        End Select
-                    End If
+                            End Select
+                        End If
 
-                    ' Keys are joined with SYS_STR_COMA, and no row limit applies here.
-                    If strIpList = String.Empty Then
-                        strIpList = kvpProxyServer.Key
-                    Else
-                        strIpList = strIpList & SYS_STR_COMA & kvpProxyServer.Key
-                    End If
-                Next
+                        ' Keys are joined with SYS_STR_COMA, and no row limit applies here.
+                        If strIpList = String.Empty Then
+                            strIpList = kvpProxyServer.Key
+                        Else
+                            strIpList = strIpList & SYS_STR_COMA & kvpProxyServer.Key
+                        End If
+                    Next
+                End SyncLock
 
                 ' With no rows passing the filters the clipboard is left untouched and no message
                 ' is shown.

@@ -38,7 +38,7 @@ Public Class LoadTests
 
     Private Shared Function Merge(ByVal f As ProxyEasy.Form1, ByVal nOption As Integer) As List(Of String)
         SetPrivate(f, "strListProxyInput", "1.1.1.1:80,2.2.2.2:80,--3.3.3.3:80,3.3.3.3:80")
-        f.txtProxyInput.Text = "3.3.3.3:80" & vbCrLf & "4.4.4.4:80" & vbCrLf & vbCrLf & "5.5.5.5:80"
+        f.txtProxyInput.Text = "3.3.3.3:80 " & vbCrLf & " 4.4.4.4:80" & vbCrLf & vbCrLf & "5.5.5.5:80"
         f.cboLoadOption.SelectedIndex = nOption
         CallPrivate(f, "FMClearListProxy")
         Dim oServers As New List(Of String)

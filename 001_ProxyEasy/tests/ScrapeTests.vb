@@ -27,6 +27,7 @@ Public Class ScrapeTests
         Assert.Equal(SYS_STR_STOP, f.cmdStart.Text)
         Assert.True(WaitFor(Function() g_ScraperCheckerState = TYPE_PROCESS_STATE.READY, 60000))
         Application.DoEvents()
+        ' list2.text has CRLF line breaks: its lines stay apart.
         Dim oPairs As List(Of String) = Cells(dgvPorts, 0)
         oPairs.Sort()
         Assert.Equal(New String() {"127.0.0.1:18441", "127.0.0.1:18442", "127.0.0.1:18443", "127.0.0.1:18449"}, oPairs.ToArray)
@@ -73,6 +74,36 @@ Public Class ScrapeTests
     End Sub
 
     <Fact>
+    Public Sub AWorkerWaitsWhileAnotherThreadReadsAPageOfTheSameHost()
+        Dim f As ProxyEasy.Form1 = StartedForm()
+        Dim dctQueue As Dictionary(Of String, f) = GetPrivate(f, "alDic_proxys")
+        Dim oLock As Object = GetPrivate(f, "oSyncLock_getProxyCount")
+        Dim oBusy As New f
+        oBusy.proxy_key = "127.0.0.1"
+        oBusy.proc_status = ProcessStatus.Processing
+        Dim strUrl As String = "http://127.0.0.1:18420/list1.html"
+        Dim oNext As New f
+        oNext.thread_No = strUrl
+        oNext.proxy = strUrl
+        oNext.proxy_key = "127.0.0.1"
+        dctQueue.Add("busy", oBusy)
+        dctQueue.Add(strUrl, oNext)
+        Dim oWorker As New Threading.Thread(Sub() CallPrivate(f, "t_checkAnon_Worker", 0))
+        oWorker.IsBackground = True
+        oWorker.Start()
+        WaitFor(Function() False, 4000)
+        ' The waiting worker leaves the lock free, and leaves the other thread's entry alone.
+        Assert.True(WaitFor(Function() Threading.Monitor.TryEnter(oLock), 5000))
+        Assert.Equal(ProcessStatus.Processing, oBusy.proc_status)
+        Assert.Equal(ProcessStatus.Unprocessed, oNext.proc_status)
+        dctQueue.Remove("busy")
+        Threading.Monitor.Exit(oLock)
+        Assert.True(WaitFor(Function() Not oWorker.IsAlive, 30000))
+        Assert.Equal(New String() {strUrl}, New List(Of String)(CType(GetPrivate(f, "alDic_proxys_processed"), Dictionary(Of String, f)).Keys).ToArray)
+        CloseDown(f)
+    End Sub
+
+    <Fact>
     Public Sub OptionsSourceListFillsTheSourceRows()
         Dim f As ProxyEasy.Form1 = StartedForm()
         WhenDialogOpens(Of frmOptions)(Sub(o)
@@ -96,13 +127,15 @@ Public Class ScrapeTests
                     "5.6.7.8:3128" & vbTab & "3128" & vbLf & _
                     "1.2.3.4:80 80 again" & vbLf & _
                     "9.9.9.9:8080" & vbLf & _
-                    "text 10.0.0.1:81 81")
+                    "text 10.0.0.1:81 81" & vbLf & _
+                    "11.0.0.1:8080:3128 checked 2025" & vbLf & _
+                    "12.0.0.1:3128 US")
         Dim oKeys As New List(Of String)(CType(GetPrivate(f, "alDic_proxyPort"), Dictionary(Of String, pP)).Keys)
         oKeys.Sort()
-        ' Separated by space or tab; the repeated line adds nothing; a pair at the end of a line
-        ' (no port column after it) is skipped.
-        Assert.Equal(New String() {"1.2.3.4:80:80", "10.0.0.1:81:81", "5.6.7.8:3128:3128"}, oKeys.ToArray)
-        Assert.Equal(3, oSource.count_port_connected)
+        ' Separated by space, tab or colon; the repeated line adds nothing; a pair at the end of a
+        ' line (no port column after it) is skipped; a pair followed by a word takes its own port.
+        Assert.Equal(New String() {"1.2.3.4:80:80", "10.0.0.1:81:81", "11.0.0.1:8080:3128", "12.0.0.1:3128:3128", "5.6.7.8:3128:3128"}, oKeys.ToArray)
+        Assert.Equal(5, oSource.count_port_connected)
         f.Dispose()
     End Sub
 
