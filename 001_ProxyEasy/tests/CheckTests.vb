@@ -51,6 +51,12 @@ Public Class CheckTests
         SyncLock g_resultsLock
             Assert.Equal(TYPE_PROXY_ANONYMITY_LEVEL.Anonymous, dctResults(ANONYMOUS).Anonymity)
         End SyncLock
+        ' With nothing left to check, a worker ends.
+        CType(GetPrivate(f, "colListProxy"), Dictionary(Of String, _ProxyOpener)).Clear()
+        Dim oWorker As New Threading.Thread(Sub() CallPrivate(f, "VOpenerWebUrl", 0))
+        oWorker.IsBackground = True
+        oWorker.Start()
+        Assert.True(oWorker.Join(10000))
         f.Dispose()
     End Sub
 
