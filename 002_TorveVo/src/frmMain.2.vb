@@ -234,6 +234,8 @@ Partial Public Class frmMain
                         End If
 
                         bUseCache = False
+                        m_szGetHtmlPageResultPageText = String.Empty
+                        m_eGetHtmlPageResultPageStatus = HTTPINET_STATUS.UNKNOWN
 
                         'we are reading Main YP Pg and we don t have it in cache
                         nShellResult = Shell(Application.StartupPath & _
@@ -251,7 +253,8 @@ Partial Public Class frmMain
                                              m_szUserAgent1, AppWinStyle.MinimizedNoFocus, False, -1)
 
                         ' Waits up to 70 seconds for the helper's result, then kills it. The
-                        ' result fields are read afterwards either way.
+                        ' result fields were cleared before the helper started, so a read with
+                        ' no reply gives an empty page and an unknown status.
                         If m_oGetHtmlPageResultEvent.WaitOne(70000) = False Then
                             'Did not get a result, extracton process locked
                             'kill process
@@ -290,6 +293,8 @@ Partial Public Class frmMain
                     End If
 
                     bUseCache = False
+                    m_szGetHtmlPageResultPageTextDoNotUseCache = String.Empty
+                    m_eGetHtmlPageResultPageStatusDoNotUseCache = HTTPINET_STATUS.UNKNOWN
 
                     'we are reading the page without using the cache
                     nShellResult = Shell(Application.StartupPath & _
@@ -314,6 +319,8 @@ Partial Public Class frmMain
                     szHTML = m_szGetHtmlPageResultPageTextDoNotUseCache
                     eHTTPINETStatus = m_eGetHtmlPageResultPageStatusDoNotUseCache
                 Else
+                    m_arrReadPageInetMainPageText(iIndex) = String.Empty
+                    m_arrReadPageInetMainPageStatus(iIndex) = HTTPINET_STATUS.UNKNOWN
 
                     nShellResult = Shell(Application.StartupPath & _
                                          CST_READPAGEINET_PATH & _
@@ -328,8 +335,8 @@ Partial Public Class frmMain
                                          m_szUserAgent1, AppWinStyle.MinimizedNoFocus, False, -1)
 
                     ' Each helper signals its own slot's event, so iIndex must be a valid index
-                    ' into all three per-read arrays. The text and status are read even after a
-                    ' timeout, so judge the result by eHTTPINETStatus.
+                    ' into all three per-read arrays. The slot was cleared before the helper
+                    ' started, so a timeout gives an empty page and an unknown status.
                     If m_arrReadPageInetEvent(iIndex).WaitOne(70000) = False Then
                         'Did not get a result, extracton process locked
                         'kill process
