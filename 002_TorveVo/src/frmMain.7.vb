@@ -559,6 +559,7 @@ Partial Public Class frmMain
         Dim szPage As String = String.Empty
         oExtraction = Nothing
         Dim szCacheFileName As String = String.Empty
+        Dim iTries As Integer
         alExtractionList = CType(oAllExtractionList, ArrayList)
         ' Waits 3 seconds before the first request.
         Thread.Sleep(3000)
@@ -567,6 +568,7 @@ Partial Public Class frmMain
             oExtraction = CType(alExtractionList(i), clsExtraction)
             If oExtraction.m_eState <> EKeywordsScrapeState.Completed Then
                 UpdateFreeRunnerProgress(CStr(i + 1))
+                iTries = 0
                 Do
                     eHttpStatus = HTTPINET_STATUS.HTTP_STATUS_NONE
                     szPage = String.Empty
@@ -585,10 +587,11 @@ Partial Public Class frmMain
                     Do While m_eAppState = EAppState.Paused
                         Thread.Sleep(2000)
                     Loop
-                    ' There is no retry limit. The loop ends only on a cached file, the end
-                    ' marker, or an OK page that contains a marker, so a page that never matches
-                    ' is requested again and again.
+                    ' The loop ends on a cached file, the end marker, an OK page that contains a
+                    ' marker, or the fifth request, so a page that never matches is given up and
+                    ' the next scrape area is read.
                     GetWebPage(-99, oExtraction.m_szUrlNext, c_szListingsPageMarker, szPage, eHttpStatus, False, False)
+                    iTries += 1
                     If eHttpStatus = HTTPINET_STATUS.HTTP_STATUS_OK Then
                         szPage = HttpUtility.HtmlDecode(szPage)
                         ' The page is lowered before the search, so the markers only match if they
@@ -600,7 +603,7 @@ Partial Public Class frmMain
                             Exit Do
                         End If
                     End If
-                Loop
+                Loop While iTries < 5
             End If
         Next
         ' Reports the "NotStarted" text once every scrape area has been handled.

@@ -60,4 +60,34 @@ Public Class WebsiteTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' The free runner caches each scrape area's first index page: a page without a marker (no
+    ''' results) and a page that is not there are given up, and the next area is still read.
+    ''' </summary>
+    <Fact>
+    Public Sub FreeRunnerGivesUpPagesThatNeverMatchAndReadsTheNextArea()
+        Using site As New StubSite
+            Dim f As New TorveVo.frmMain
+            GetF(f, "m_oLicense").m_eLicenseMode = ELicenseMode.LMFull
+            f.Show()
+            Dim al As New ArrayList
+            For Each szQuery As String In New String() {"clue=nothing+here&page=1", "clue=not+served", "clue=plumber+sydney"}
+                al.Add(New TorveVo.clsExtraction With {.m_szUrlNext = site.BaseUrl & "/search/listings?" & szQuery, .m_szPageStart = "1"})
+            Next
+            Dim szCached As String = CacheFolder() & GetCacheNameFromUrl(al(2).m_szUrlNext) & "_1.htm"
+            If File.Exists(szCached) Then File.Delete(szCached)
+            Dim th As New Thread(Sub() f._ThreadProcYPFreeRunner(al))
+            th.IsBackground = True
+            th.Start()
+            Dim dtEnd As Date = Now.AddSeconds(30)
+            Do While th.IsAlive AndAlso Now < dtEnd
+                Application.DoEvents()
+                Thread.Sleep(50)
+            Loop
+            Assert.False(th.IsAlive)
+            Assert.True(File.Exists(szCached))
+            f.Dispose()
+        End Using
+    End Sub
+
 End Class
