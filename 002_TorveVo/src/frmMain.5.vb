@@ -314,9 +314,9 @@ Partial Public Class frmMain
             If m_oExport.OpenDatabase(szFile) = ErrorCode.ERR_SUCCESS Then
                 m_oExport.SaveRecords()
                 m_oExport.CloseDatabase()
-                ' AndAlso short-circuits here, so ExportToExcel runs only after
-                ' CreateExcelFile succeeds.
-                If m_eOptionExportFormat = EExportFileFormat.EXPORT_FORMAT_EXCEL AndAlso szExcelFile <> String.Empty AndAlso m_oExport.CreateExcelFile(szExcelFile) = ErrorCode.ERR_SUCCESS AndAlso m_oExport.ExportToExcel(szFile, szExcelFile) <> ErrorCode.ERR_SUCCESS Then
+                ' OrElse short-circuits here, so ExportToExcel runs only after
+                ' CreateExcelFile succeeds, and a failure of either is reported.
+                If m_eOptionExportFormat = EExportFileFormat.EXPORT_FORMAT_EXCEL AndAlso szExcelFile <> String.Empty AndAlso (m_oExport.CreateExcelFile(szExcelFile) <> ErrorCode.ERR_SUCCESS OrElse m_oExport.ExportToExcel(szFile, szExcelFile) <> ErrorCode.ERR_SUCCESS) Then
                     MsgBox("", MsgBoxStyle.OkOnly, m_szAppProductName)
                     Return
                 End If
