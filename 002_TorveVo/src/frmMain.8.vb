@@ -190,11 +190,11 @@ Partial Public Class frmMain
 
                     End SyncLock
 
-                    ' A proxy that is not yet failed may only be marked failed while at least
-                    ' 10 proxies are non-failed. With 20 proxies and 11 failed, 20 - 11 = 9 is
-                    ' below 10, so the request is refused; with 10 failed it goes ahead. An
-                    ' already failed proxy skips this check.
-                    If eProxyState <> EProxyStatus.EProxyStatus_Failed AndAlso m_dicProxyList.Count - iFailedProxyCount < 10 Then
+                    ' A proxy that is not yet failed may only be marked failed while more than
+                    ' 10 proxies are non-failed, so at least 10 stay. With 20 proxies and 10
+                    ' failed, 20 - 10 = 10 is not above 10, so the request is refused; with 9
+                    ' failed it goes ahead. An already failed proxy skips this check.
+                    If eProxyState <> EProxyStatus.EProxyStatus_Failed AndAlso m_dicProxyList.Count - iFailedProxyCount <= 10 Then
                         MsgBox("You can not set all of your proxies to failed state." & vbCrLf & "Be sure to keep at least 10 non-failed (new OR active) proxies.", MsgBoxStyle.YesNo + MsgBoxStyle.Information, m_szAppProductName)
                     Else
                         If (MsgBox("Set proxy address " & szSelectedProxy & " to failed state ?", MsgBoxStyle.YesNo + MsgBoxStyle.Information, m_szAppProductName) = MsgBoxResult.Yes) Then
