@@ -114,14 +114,18 @@ Public Class ExtractionTests
             Dim cmdStart As Button = GetF(f, "cmdStart")
             Dim g As DataGridView = GetF(f, "dgvDisplay")
             CType(GetF(f, "GridMain"), DataGridView).Rows.Add(1, "x", "search")
-            ' Resuming a pause that has no run thread starts one, which runs back to idle; Start
-            ' can be clicked again.
+            ' Resuming a pause that has no run thread starts one, which reads the queued search
+            ' and runs back to idle; Start can be clicked again.
             Dim szList As String = Path.GetTempFileName()
             File.WriteAllText(szList, "127.0.0.1:3128" & vbNewLine)
             SetF(f, "m_szProxyListPath", szList)
+            Dim o As New TorveVo.clsExtraction With {.m_iId = 1, .m_szName = "nothing+here", .m_szUrlBase = site.BaseUrl & "/search/listings?clue=nothing+here", .m_szPageStart = "1", .m_szPageEnd = "1"}
+            o.m_szUrlNext = TorveVo.YPDataEngine.s_oYPEngine.GetScrapeUrl(o.m_szUrlBase, "1")
+            GetF(f, "m_oScrapeQueue").Add(o)
             SetF(f, "m_eAppState", EAppState.PAUSED)
             cmdStart.PerformClick()
             Assert.True(WaitFor(Function() GetF(f, "m_oThread") Is Nothing AndAlso GetF(f, "m_eAppState") = EAppState.APP_STATE_IDLE, 20000))
+            Assert.Equal(SEARCH_NO_RESULT_FOUND, o.m_szUrlNext)
             File.Delete(szList)
 
             Dim th As Thread = StartRun(f, site, "plumber+sydney", "cafe+melbourne")
