@@ -36,7 +36,7 @@ Partial Public Class Form1
             ' This is the only normal exit. The loop ends once every entry, including ones
             ' re-queued below, has been removed.
             If alDic_proxys.Count = 0 Then Exit While
-30:         thisProxyKey = String.Empty
+            thisProxyKey = String.Empty
             thisProxy = String.Empty
             s_output = String.Empty
             s_outputP = String.Empty
