@@ -862,7 +862,7 @@ Partial Public Class Form1
         Column5.Visible = False
         Column5.Width = 70
         '
-        'Job controls: the scraper, checker, load and export pages (tabMain), the buttons and the
+        'Scraper and checker controls: the scraper, checker, load and export pages (tabMain), the buttons and the
         'info grid. Where pieces name one control differently, the second name is set to it.
         '
         tabMain = New System.Windows.Forms.TabControl()

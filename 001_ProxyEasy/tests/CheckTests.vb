@@ -8,8 +8,8 @@ Public Class CheckTests
     Private Const DEAD As String = "127.0.0.1:18449"
 
     ''' <summary>
-    ''' Runs one opener worker of Form1.2 over a single proxy on the test's thread and hands back
-    ''' the checked entry.
+    ''' Runs one opener worker of Form1.Checker.vb over a single proxy on the test's thread and
+    ''' hands back the checked entry.
     ''' </summary>
     Private Shared Function Rate(ByVal f As ProxyEasy.Form1, ByVal strProxy As String) As _ProxyOpener
         Dim colList As Dictionary(Of String, _ProxyOpener) = GetPrivate(f, "colListProxy")

@@ -152,7 +152,7 @@ Public Class clsPeople
 End Class
 
 ''' <summary>
-''' The record counts that the page reader (frmMain.2.vb) checks against the record cap.
+''' The record counts that the page reader (frmMain.PageRead.vb) checks against the record cap.
 ''' </summary>
 Public Class cDatabaseAdapter
     Private ReadOnly m_oDb As clsDataBase

@@ -38,7 +38,7 @@ Public Class clsExtraction
 End Class
 
 ''' <summary>
-''' One keyword set of the website scrape (frmMain.3.vb).
+''' One keyword set of the website scrape (frmMain.WebsiteScrape.vb).
 ''' </summary>
 Public Class clsKeywords
     Public m_iId As Integer

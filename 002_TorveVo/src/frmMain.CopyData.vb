@@ -1,8 +1,9 @@
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' The receiving side of the page-read helper (ReadHTMLPageInet, frmMain.2.vb): the helper is
-''' started with this window's handle and the read's slot index and answers with WM_COPYDATA.
+''' The receiving side of the page-read helper (ReadHTMLPageInet, frmMain.PageRead.vb): the
+''' helper is started with this window's handle and the read's slot index and answers with
+''' WM_COPYDATA.
 ''' </summary>
 Partial Public Class frmMain
 

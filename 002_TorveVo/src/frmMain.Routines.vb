@@ -58,16 +58,16 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The nine command states of frmMain.3.vb are ToggleUI's nine buttons.
+    ''' The nine command states of frmMain.WebsiteScrape.vb are ToggleUI's nine buttons.
     ''' </summary>
     Private Sub SetControlsState(ByVal bStart As Boolean, ByVal bStop As Boolean, ByVal bClear As Boolean, ByVal bStatus As Boolean, ByVal bPause As Boolean, ByVal bResume As Boolean, ByVal bExport As Boolean, ByVal bSettings As Boolean, ByVal bExit As Boolean)
         ToggleUI(bStart, bStop, bClear, bStatus, bPause, bResume, bExport, bSettings, bExit)
     End Sub
 
     ''' <summary>
-    ''' frmMain.5's own buttons, as its three calls use the values: the 1st is Add search, the 3rd
-    ''' Clear, the 7th Export and the 8th the start/pause/resume button; the other values have no
-    ''' button of that set. Stop is not one of them and stays clickable during a run.
+    ''' frmMain.Searches.vb's own buttons, as its three calls use the values: the 1st is Add
+    ''' search, the 3rd Clear, the 7th Export and the 8th the start/pause/resume button; the other
+    ''' values have no button of that set. Stop is not one of them and stays clickable during a run.
     ''' </summary>
     Private Sub EnableToolbarButtons(ByVal bAddSearch As Boolean, ByVal b2 As Boolean, ByVal bClear As Boolean, ByVal b4 As Boolean, ByVal b5 As Boolean, ByVal b6 As Boolean, ByVal bExport As Boolean, ByVal bStart As Boolean, ByVal b9 As Boolean)
         If ButtonStart.InvokeRequired Then

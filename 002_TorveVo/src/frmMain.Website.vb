@@ -5,8 +5,8 @@ Imports LanlezaCore
 Imports LanlezaCore.modGlobal
 
 ''' <summary>
-''' Helpers of the website scrape (frmMain.3.vb): the keyword incrementer that queues a keyword
-''' set's websites, page clean-up and saving a site.
+''' Helpers of the website scrape (frmMain.WebsiteScrape.vb): the keyword incrementer that
+''' queues a keyword set's websites, page clean-up and saving a site.
 ''' </summary>
 Partial Public Class frmMain
 

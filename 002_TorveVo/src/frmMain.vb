@@ -225,9 +225,9 @@ Private m_Flag As Boolean = False
     ''' </summary>
     Public Sub New()
         InitializeComponent()
-        InitializeJobComponents()
-        CreateJobObjects()
-        JoinJobHandlers()
+        InitializeExtractionComponents()
+        CreateSharedObjects()
+        JoinHandlers()
     End Sub
 
     ''' <summary>

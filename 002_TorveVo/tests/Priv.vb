@@ -2,7 +2,7 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Reads, sets and calls frmMain's private members, so a test can set the state behind a check
-''' by its own call and drive the job routines as the program joins them.
+''' by its own call and drive the routines as the program joins them.
 ''' </summary>
 Friend Module Priv
     Private Const FLAGS As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public

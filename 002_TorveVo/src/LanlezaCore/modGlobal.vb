@@ -1,8 +1,9 @@
 Namespace Global.LanlezaCore
 
     ''' <summary>
-    ''' Text constants of the website scrape (frmMain.3.vb): the markers the link and page scans
-    ''' look for, the log folder format and the value saved for a field that was not found.
+    ''' Text constants of the website scrape (frmMain.WebsiteScrape.vb): the markers the link and
+    ''' page scans look for, the log folder format and the value saved for a field that was not
+    ''' found.
     ''' </summary>
     Public Module modGlobal
 

@@ -4,12 +4,12 @@ Option Explicit On
 Namespace My
 
     ''' <summary>
-    ''' The user settings of the program; the instance and its save on shutdown are in frmMain.8.vb.
+    ''' The user settings of the program; the instance and its save on shutdown are in frmMain.ProxyList.vb.
     ''' </summary>
     Partial Friend NotInheritable Class MySettings
 
         ''' <summary>
-        ''' Base address of the directory site that the searches read (frmMain.7.vb).
+        ''' Base address of the directory site that the searches read (frmMain.ScrapeAreas.vb).
         ''' </summary>
         <Global.System.Configuration.UserScopedSettingAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("http://127.0.0.1:8765")> _

@@ -35,7 +35,7 @@ Namespace Global.YelloCore
         Public Const szCMD_OPERATION_READ_MAIN_PAGE As String = "readmainpage|"
         Public Const EXIT_FILE As String = "\exit.txt"
 
-        ' Keywords-file syntax (frmMain.7.vb): comments, quotes, group definitions.
+        ' Keywords-file syntax (frmMain.ScrapeAreas.vb): comments, quotes, group definitions.
         Public Const c_szCommentHash As String = "#"
         Public Const c_szCommentSlash As String = "//"
         Public Const c_szDoubleQuote As String = """"

@@ -5,7 +5,7 @@ Imports LanlezaCore.modLicense
 
 ''' <summary>
 ''' The members that the frmMain pieces share: the program's state and options, the objects the
-''' jobs work with, and the routines the pieces call that no piece holds.
+''' runs work with, and the routines the pieces call that no piece holds.
 ''' </summary>
 Partial Public Class frmMain
 
@@ -104,7 +104,7 @@ Partial Public Class frmMain
 
 #End Region
 
-#Region "Job objects"
+#Region "Shared objects"
 
     Private m_oMap As New clsMap
     Private m_oYPParser As New clsYPParser
@@ -193,9 +193,9 @@ Partial Public Class frmMain
     Private Declare Function TerminateProcess Lib "kernel32" (ByVal hProcess As IntPtr, ByVal uExitCode As Integer) As Integer
 
     ''' <summary>
-    ''' Creates the objects the jobs lock and call before anything uses them.
+    ''' Creates the objects the pieces lock and call before anything uses them.
     ''' </summary>
-    Private Sub CreateJobObjects()
+    Private Sub CreateSharedObjects()
         m_oSyncLockYPIndex = New Object
         m_oSyncLockMainGrid = New Object
         m_oSyncLockTotalRecords = New Object
@@ -259,7 +259,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Joins the pieces' handlers to the controls that their names call for.
     ''' </summary>
-    Private Sub JoinJobHandlers()
+    Private Sub JoinHandlers()
         AddHandler cmdKeywordsAdd.Click, AddressOf ButtonAddSearch_Click
         AddHandler cmdKeywordsFileAdd.Click, AddressOf tsmiScrapeNewScrapeArea_Click
         AddHandler cmdResetAll.Click, AddressOf ButtonClear_Click

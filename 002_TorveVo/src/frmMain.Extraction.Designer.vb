@@ -2,7 +2,7 @@ Partial Class frmMain
 
     ''' <summary>
     ''' Controls that the extraction pieces name under a second name: each field is set to the
-    ''' one control that serves both names in InitializeJobComponents.
+    ''' one control that serves both names in InitializeExtractionComponents.
     ''' </summary>
     Friend WithEvents ButtonStart As System.Windows.Forms.Button
     Friend WithEvents btnStart As System.Windows.Forms.Button
@@ -74,18 +74,18 @@ Partial Class frmMain
     Friend WithEvents col_ProgressData_BytesSoFar As System.Windows.Forms.DataGridViewTextBoxColumn
 
     ''' <summary>
-    ''' Creates the controls of the extraction jobs (frmMain.vb and the pieces) below the screen
+    ''' Creates the extraction controls (frmMain.vb and the pieces) below the screen
     ''' that InitializeComponent builds, and gives the second names their control.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeJobComponents()
+    Private Sub InitializeExtractionComponents()
         Me.SuspendLayout()
         ' The screen above keeps its place and size: anchors would stretch it as the window grows.
         Dim oBounds As New Dictionary(Of Control, Rectangle)
         For Each oControl As Control In Me.Controls
             oBounds(oControl) = oControl.Bounds
         Next
-        ' The job area starts below the screen above, as large as that screen came out.
+        ' The extraction area starts below the screen above, as large as that screen came out.
         Dim iBase As Integer = 0
         For Each kv As KeyValuePair(Of Control, Rectangle) In oBounds
             If kv.Key.Dock = DockStyle.None Then iBase = Math.Max(iBase, kv.Value.Bottom)
@@ -117,16 +117,16 @@ Partial Class frmMain
         Me.dgvMain.MultiSelect = True
 
         ' Command buttons.
-        Me.cmdKeywordsAdd = NewJobButton("Add search", 0)
-        Me.cmdKeywordsFileAdd = NewJobButton("Add file", 1)
-        Me.cmdResetAll = NewJobButton("Clear", 2)
-        Me.cmdStart = NewJobButton("Start", 3)
-        Me.tbrStop = NewJobButton("Stop", 4)
-        Me.cmdExport = NewJobButton("Export", 5)
-        Me.cmdOpenExportFolder = NewJobButton("Export folder", 6)
-        Me.cmdOptions = NewJobButton("Options", 7)
-        Me.cmdLicense = NewJobButton("License", 8)
-        Me.cmdHelp = NewJobButton("Help", 9)
+        Me.cmdKeywordsAdd = NewCommandButton("Add search", 0)
+        Me.cmdKeywordsFileAdd = NewCommandButton("Add file", 1)
+        Me.cmdResetAll = NewCommandButton("Clear", 2)
+        Me.cmdStart = NewCommandButton("Start", 3)
+        Me.tbrStop = NewCommandButton("Stop", 4)
+        Me.cmdExport = NewCommandButton("Export", 5)
+        Me.cmdOpenExportFolder = NewCommandButton("Export folder", 6)
+        Me.cmdOptions = NewCommandButton("Options", 7)
+        Me.cmdLicense = NewCommandButton("License", 8)
+        Me.cmdHelp = NewCommandButton("Help", 9)
         Me.lblYPIndexPageURL = New Label With {.Text = "Index page", .Location = New Point(980, iBase + 60), .Visible = False, .AutoSize = True}
         Me.txtYPIndexPageURL = New TextBox With {.Location = New Point(2, 0), .Width = 10, .Visible = False}
 
@@ -240,7 +240,7 @@ Partial Class frmMain
         Me.tipMain = New ToolTip(Me.components)
         Me.lstWarning = New ListBox With {.Visible = False}
         Me.lstError = New ListBox With {.Visible = False}
-        Me.btn_PageRankSorter_BrowsePRLOADFile = NewJobButton("Page rank", 10)
+        Me.btn_PageRankSorter_BrowsePRLOADFile = NewCommandButton("Page rank", 10)
         Me.btn_PageRankSorter_BrowsePRLOADFile.Width = 62
         Me.col_ProgressData_ProxyAddress = New DataGridViewTextBoxColumn
         Me.col_ProgressData_URLAddress = New DataGridViewTextBoxColumn
@@ -289,7 +289,7 @@ Partial Class frmMain
         Me.PerformLayout()
     End Sub
 
-    Private Function NewJobButton(ByVal szText As String, ByVal iSlot As Integer) As Button
+    Private Function NewCommandButton(ByVal szText As String, ByVal iSlot As Integer) As Button
         Return New Button With {.Text = szText, .Location = New Point(2 + iSlot * 91, Me.ClientSize.Height - 274), .Size = New Size(88, 28), .UseVisualStyleBackColor = True}
     End Function
 

@@ -3,8 +3,9 @@ Imports System.Text
 Imports System.Threading
 
 ''' <summary>
-''' The drivers that join the start button to the scraper (Form1.3) and checker (Form1.2)
-''' workers, and the list and grid helpers those workers call, written from their callers.
+''' The drivers that join the start button to the scraper (Form1.Scraper.vb) and checker
+''' (Form1.Checker.vb) workers, and the list and grid helpers those workers call, written from
+''' their callers.
 ''' </summary>
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
