@@ -301,7 +301,7 @@ Partial Public Class Form1
     ''' when its flag is set.
     ''' </summary>
     Private Sub FUpdateListView(ByVal bAnonymity As Boolean, ByVal bCheckTime As Boolean, ByVal bSpeed As Boolean, ByVal bCountry As Boolean, ByVal bStatus As Boolean)
-        If tcSItems.InvokeRequired Then
+        If Me.InvokeRequired Then
             Me.Invoke(New Action(Of Boolean, Boolean, Boolean, Boolean, Boolean)(AddressOf FUpdateListView), bAnonymity, bCheckTime, bSpeed, bCountry, bStatus)
             Exit Sub
         End If
@@ -318,7 +318,7 @@ Partial Public Class Form1
     ''' rating with the results for export.
     ''' </summary>
     Private Sub VAddListProxy(ByVal p As _ProxyOpener)
-        If tcSItems.InvokeRequired Then
+        If Me.InvokeRequired Then
             Me.Invoke(New dlg_VAddListProxy(AddressOf VAddListProxy), p)
             Exit Sub
         End If
