@@ -139,7 +139,7 @@ Friend Class clsLicense
 End Class
 
 ''' <summary>
-''' Hidden string table: hands back its key (see CONVENTIONS); it decodes nothing.
+''' Hidden string table: hands back its key; it decodes nothing.
 ''' </summary>
 Friend Class StringTable
 

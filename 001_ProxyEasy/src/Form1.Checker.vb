@@ -66,14 +66,14 @@ Partial Public Class Form1
 
     Private mOpenerProxyID As Proxy
 
-    Private mGMsg As RC
+    Private mGMsg As COPYDATASTRUCT
 #End Region
 
 #Region " Functions "
 
     ''' <summary>
-    ''' Message 74 is WM_COPYDATA. The helper process reports through it, and the RC payload carries
-    ''' a numeric tag plus a "proxyid|text||extra" result string.
+    ''' Message 74 is WM_COPYDATA. The helper process reports through it, and the COPYDATASTRUCT
+    ''' payload carries a numeric tag plus a "proxyid|text||extra" result string.
     ''' </summary>
     Protected Overrides Sub DefWndProc(ByRef m As System.Windows.Forms.Message)
 
@@ -84,7 +84,7 @@ Partial Public Class Form1
                 ' lPos is greater than 0 only when a "|" exists past the first character. Replies
                 ' without it fall through both result branches unchanged.
                 lPos = 0
-                mGMsg = DirectCast(m.GetLParam(lType), RC)
+                mGMsg = DirectCast(m.GetLParam(lType), COPYDATASTRUCT)
                 ' Negative tags are status codes from the helper, and 1001 is the opener reply.
                 ' Any other value is a worker index and must lie inside the arrays sized in
                 ' FMStartCheckSelected.
@@ -94,18 +94,18 @@ Partial Public Class Form1
                     Case -2
                         MsgBox("Unknown socket server error!", MsgBoxStyle.OkOnly, mTitle)
                     Case -3
-                        If MsgBox("Current Version is up-to-date!" & vbNewLine & auForm.ce, MsgBoxStyle.Information Or MsgBoxStyle.YesNo, mTitle) = MsgBoxResult.Yes Then
-                            Diagnostics.Process.Start(auForm.cd)
+                        If MsgBox("Current Version is up-to-date!" & vbNewLine & auForm.strName, MsgBoxStyle.Information Or MsgBoxStyle.YesNo, mTitle) = MsgBoxResult.Yes Then
+                            Diagnostics.Process.Start(auForm.strDownloadUrl)
                         End If
                     Case -4
-                        Call FShowForm()
+                        Call FHideForm()
                         ' End runs whether or not the user accepts, so this branch always
                         ' terminates the process. The 5 s sleep only delays that after the update
                         ' target is launched.
-                        If MsgBox("A update availiable named: " & auForm.ce, _
+                        If MsgBox("A update availiable named: " & auForm.strName, _
                           MsgBoxStyle.Information Or MsgBoxStyle.YesNo, _
                           mTitle) = MsgBoxResult.Yes Then
-                            Diagnostics.Process.Start(auForm.cd)
+                            Diagnostics.Process.Start(auForm.strDownloadUrl)
                             Thread.Sleep(5000)
                         End If
                         End
@@ -180,7 +180,7 @@ Partial Public Class Form1
             Exit Sub
         End If
         Call FShutdown()
-        Call lcMMSV("-fsd ")
+        Call EndHelperProcesses("-fsd ")
     End Sub
 
     Private Sub VLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -282,7 +282,7 @@ Partial Public Class Form1
         SyncLock objProxyList
             lstProxyList.Clear()
         End SyncLock
-        If intLoadOption = lo.Both Or intLoadOption = lo.FileOnly Or intLoadOption = lo.Shuffle Then
+        If intLoadOption = LoadOption.Both Or intLoadOption = LoadOption.FileOnly Or intLoadOption = LoadOption.Shuffle Then
 SB0:
             For Each M In FileInput
                 If Not M.Trim = String.Empty And Not M.Trim.StartsWith("--") Then
@@ -303,7 +303,7 @@ SB0:
         End If
         If bDB Then
         Else
-            If intLoadOption = lo.Both Or intLoadOption = lo.ListOnly Or intLoadOption = lo.ListFirst Or intLoadOption = lo.Shuffle Then
+            If intLoadOption = LoadOption.Both Or intLoadOption = LoadOption.ListOnly Or intLoadOption = LoadOption.ListFirst Or intLoadOption = LoadOption.Shuffle Then
                 For Each F In ListInput
                     If Not F.Trim = String.Empty And Not F.Trim.StartsWith("--") Then
                         SyncLock objProxyList
@@ -323,7 +323,7 @@ SB0:
             End If
             ' ListFirst loads the typed list and then jumps back to the file loop. Setting bDB
             ' first makes the second pass skip the list block, so the jump happens only once.
-            If intLoadOption = lo.ListFirst Then
+            If intLoadOption = LoadOption.ListFirst Then
                 bDB = True
                 GoTo SB0
             End If
@@ -332,7 +332,7 @@ SB0:
         SyncLock objListProxy
             ' Every mode except Shuffle shows rows in dictionary enumeration order and returns
             ' here.
-            If intLoadOption <> lo.Shuffle Then
+            If intLoadOption <> LoadOption.Shuffle Then
                 Dim K As KeyValuePair(Of String, _Proxy)
                 For Each K In lstProxyList
                     tsProxyListData.Rows.Add(K.Value.pStatusText, K.Value.pProxyInfo, 0, c_WaitForChecking, 0)
@@ -381,9 +381,9 @@ SB0:
     ''' When called from a worker thread this re-invokes itself on the UI thread. Switching to a
     ''' Hidden class type pauses every VOpenerWebUrl loop until the type changes back.
     ''' </summary>
-    Private Sub FShowForm()
+    Private Sub FHideForm()
         If Me.InvokeRequired Then
-            Me.Invoke(New ShowForm(AddressOf FShowForm))
+            Me.Invoke(New HideForm(AddressOf FHideForm))
             Exit Sub
         End If
         Me.Visible = False
@@ -402,9 +402,9 @@ SB0:
 
         ReDim mNOpenerChildren(iPChildrenCheckOnline - 1)
         If bAuth Then
-            ' bVSR is set before the workers start, so each one exits as soon as no entry is
-            ' waiting.
-            bVSR = True
+            ' bSocketChecksDone is set before the workers start, so each one exits as soon as no
+            ' entry is waiting.
+            bSocketChecksDone = True
             Dim ii As Integer
             Dim jj As Integer
             For ii = 0 To iPChildrenCheckOnline - 1
@@ -452,15 +452,15 @@ SB0:
             Next
         End If
 
-        ' While the socket checkers run, bVSR stays False so opener workers keep polling for
-        ' entries that may still be added. Once all checkers have joined, True lets the openers
-        ' drain the remaining entries and exit.
-        bVSR = False
+        ' While the socket checkers run, bSocketChecksDone stays False so opener workers keep
+        ' polling for entries that may still be added. Once all checkers have joined, True lets the
+        ' openers drain the remaining entries and exit.
+        bSocketChecksDone = False
         For ii = 0 To iPProxyCheck - 1
             mNChildren(ii).Join()
         Next
 
-        bVSR = True
+        bSocketChecksDone = True
         If bAuth Then
             For jj = 0 To iPChildrenCheckOnline - 1
                 mNOpenerChildren(jj).Join()
@@ -506,7 +506,7 @@ SB0:
                 End If
             End If
 
-            If colListProxy.Count = 0 AndAlso bVSR Then
+            If colListProxy.Count = 0 AndAlso bSocketChecksDone Then
                 Exit While
             End If
             If colListProxy.Count > 0 Then
@@ -526,7 +526,7 @@ SB0:
                     Next
                 End SyncLock
                 If lProxy Is Nothing Then
-                    If bVSR Then
+                    If bSocketChecksDone Then
                         Exit While
                     Else
                         Continue While
@@ -613,13 +613,13 @@ SB0:
 
                 ' The rating is handed on to the scraped pairs of this proxy in the scrape grid;
                 ' My IP is 1 where the judge saw this machine's address.
-                Dim lPairs As New List(Of pP)
+                Dim lPairs As New List(Of ProxyPortPair)
                 SyncLock oSyncLock_proxy_getPort
-                    For Each lPair As pP In alDic_proxyPort.Values
+                    For Each lPair As ProxyPortPair In alDic_proxyPort.Values
                         If lPair.ip_port = lProxy.pIP & ":" & lProxy.pPort Then lPairs.Add(lPair)
                     Next
                 End SyncLock
-                For Each lPair As pP In lPairs
+                For Each lPair As ProxyPortPair In lPairs
                     lPair.proxy_level = lProxy.pAnonymity
                     lPair.myIP_ = If(lProxy.pAnonymity = aType.Transparent, 1, 0)
                     lPair.port_checked = lProxy.pCStatus

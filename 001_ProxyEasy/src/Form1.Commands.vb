@@ -639,9 +639,6 @@ Partial Public Class Form1
                         Exit For
                     End If
                 Next
-
-                writer.Close()
-                writer.Dispose()
             End Using
 
             MsgBox(SYS_STR_SUCCESS_SAVE & txtLoadFilepath.Text & SYS_STR_SUCCESS_COMPLETED, MsgBoxStyle.OkOnly, Nothing)

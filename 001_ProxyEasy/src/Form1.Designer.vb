@@ -863,7 +863,7 @@ Partial Public Class Form1
         Column5.Width = 70
         '
         'Scraper and checker controls: the scraper, checker, load and export pages (tabMain), the buttons and the
-        'info grid. Where pieces name one control differently, the second name is set to it.
+        'info grid. Where the files name one control differently, the second name is set to it.
         '
         tabMain = New System.Windows.Forms.TabControl()
         tabMain.Name = "tabMain"

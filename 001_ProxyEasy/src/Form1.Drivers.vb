@@ -4,8 +4,7 @@ Imports System.Threading
 
 ''' <summary>
 ''' The drivers that join the start button to the scraper (Form1.Scraper.vb) and checker
-''' (Form1.Checker.vb) workers, and the list and grid helpers those workers call, written from
-''' their callers.
+''' (Form1.Checker.vb) workers, and the list and grid helpers those workers call.
 ''' </summary>
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -24,7 +23,7 @@ Partial Public Class Form1
     Private Sub DoScrapeProxyServers_Threaded()
         t_checkAnon = Thread.CurrentThread
         Try
-            Me.Invoke(New dlg_Sub(AddressOf QueueSourceRows))
+            Me.Invoke(New MethodInvoker(AddressOf QueueSourceRows))
             ReDim theShellerProxy(proxies_countSimultaneous - 1)
             SizeReplySlots(proxies_countSimultaneous)
             For i As Integer = 0 To proxies_countSimultaneous - 1
@@ -48,7 +47,7 @@ Partial Public Class Form1
 
             SyncLock g_resultsLock
                 SyncLock oSyncLock_proxy_getPort
-                    For Each o_port As pP In alDic_proxyPort.Values
+                    For Each o_port As ProxyPortPair In alDic_proxyPort.Values
                         If Not dctResults.ContainsKey(o_port.ip_port) Then
                             Dim oServer As New ProxyServer
                             oServer.IpAddress = o_port.ip_port.Split(":"c)(0)
@@ -66,7 +65,7 @@ Partial Public Class Form1
         Finally
             ei_gotException = Exceptions.none
             g_ScraperCheckerState = TYPE_PROCESS_STATE.READY
-            Me.BeginInvoke(New dlg_Sub(AddressOf SetReadyState))
+            Me.BeginInvoke(New MethodInvoker(AddressOf SetReadyState))
         End Try
     End Sub
 
@@ -75,7 +74,7 @@ Partial Public Class Form1
             For Each row As DataGridViewRow In dgvSource.Rows
                 Dim strUrl As String = CStr(row.Cells(columnIndex_proxyList_proxy).Value)
                 If alDic_proxys.ContainsKey(strUrl) Then Continue For
-                Dim i_proxy As New f
+                Dim i_proxy As New SourcePage
                 i_proxy.thread_No = strUrl
                 i_proxy.proxy = strUrl
                 i_proxy.proxy_key = fs_getProxyKey(strUrl)
@@ -141,7 +140,7 @@ Partial Public Class Form1
         SyncLock colProxyOpenerSystem
             colListProxy.Clear()
             SyncLock oSyncLock_proxy_getPort
-                For Each o_port As pP In alDic_proxyPort.Values
+                For Each o_port As ProxyPortPair In alDic_proxyPort.Values
                     AddToListProxy(o_port.ip_port)
                 Next
             End SyncLock
@@ -184,7 +183,7 @@ Partial Public Class Form1
     Private Sub DoLoadProxyServers_Threaded()
         t_checkAnon = Thread.CurrentThread
         Try
-            Me.Invoke(New dlg_Sub(AddressOf PrepareLoadList))
+            Me.Invoke(New MethodInvoker(AddressOf PrepareLoadList))
             SyncLock colProxyOpenerSystem
                 colListProxy.Clear()
             End SyncLock
@@ -196,7 +195,7 @@ Partial Public Class Form1
             FMStartCheckSelected()
         Finally
             g_ScraperCheckerState = TYPE_PROCESS_STATE.READY
-            Me.BeginInvoke(New dlg_Sub(AddressOf SetReadyState))
+            Me.BeginInvoke(New MethodInvoker(AddressOf SetReadyState))
         End Try
     End Sub
 
@@ -268,7 +267,7 @@ Partial Public Class Form1
 
     Private Sub SetProxyOpenerTotal(ByVal strName As String, ByVal strValue As String)
         If lvPInfo.InvokeRequired Then
-            Me.Invoke(New dlg_SetProxyOpenerTotal(AddressOf SetProxyOpenerTotal), strName, strValue)
+            Me.Invoke(New Action(Of String, String)(AddressOf SetProxyOpenerTotal), strName, strValue)
         Else
             SyncLock objProxyInfo
                 For Each row As DataGridViewRow In lvPInfo.Rows
@@ -289,11 +288,11 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Status bar after a check: b2 the mode text, b3 the totals.
+    ''' Status bar after a check: the mode text, the totals.
     ''' </summary>
-    Private Sub FSetStatusText(ByVal b1 As Boolean, ByVal b2 As Boolean, ByVal b3 As Boolean, ByVal b4 As Boolean)
-        If b2 Then DoModeText()
-        If b3 Then DoStatusText(c_TransparentProxy & SYS_STR_COLUMN & intTransparentProxy & SYS_STR_SPACE & c_AnonymityProxy & SYS_STR_COLUMN & intAnonymityProxy & SYS_STR_SPACE & c_EliteProxy & SYS_STR_COLUMN & intEliteProxy & SYS_STR_SPACE & c_DeadProxy & SYS_STR_COLUMN & intDeadProxy)
+    Private Sub FSetStatusText(ByVal b1 As Boolean, ByVal bModeText As Boolean, ByVal bTotals As Boolean, ByVal b4 As Boolean)
+        If bModeText Then DoModeText()
+        If bTotals Then DoStatusText(c_TransparentProxy & SYS_STR_COLUMN & intTransparentProxy & SYS_STR_SPACE & c_AnonymityProxy & SYS_STR_COLUMN & intAnonymityProxy & SYS_STR_SPACE & c_EliteProxy & SYS_STR_COLUMN & intEliteProxy & SYS_STR_SPACE & c_DeadProxy & SYS_STR_COLUMN & intDeadProxy)
     End Sub
 
     ''' <summary>
@@ -319,7 +318,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub VAddListProxy(ByVal p As _ProxyOpener)
         If Me.InvokeRequired Then
-            Me.Invoke(New dlg_VAddListProxy(AddressOf VAddListProxy), p)
+            Me.Invoke(New Action(Of _ProxyOpener)(AddressOf VAddListProxy), p)
             Exit Sub
         End If
         Dim oRow As DataGridViewRow = Nothing
@@ -363,16 +362,16 @@ Partial Public Class Form1
     End Sub
 
     Private Sub cboLoadOption_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboLoadOption.SelectedIndexChanged
-        intLoadOption = CType(cboLoadOption.SelectedIndex, lo)
+        intLoadOption = CType(cboLoadOption.SelectedIndex, LoadOption)
     End Sub
 #End Region
 
 #Region " Controls "
-    Private Sub OnOffControls(ByVal a As Boolean, ByVal b As Boolean, ByVal c As Boolean, ByVal d As Boolean)
-        cmdCheckerFilePath.Enabled = a
-        btnRemove_Source.Enabled = b
-        cmdHelp.Enabled = c
-        cmdLicense.Enabled = d
+    Private Sub OnOffControls(ByVal bFilePath As Boolean, ByVal bRemoveSource As Boolean, ByVal bHelp As Boolean, ByVal bLicense As Boolean)
+        cmdCheckerFilePath.Enabled = bFilePath
+        btnRemove_Source.Enabled = bRemoveSource
+        cmdHelp.Enabled = bHelp
+        cmdLicense.Enabled = bLicense
     End Sub
 
     Private Sub UpdateLicenseInfo()

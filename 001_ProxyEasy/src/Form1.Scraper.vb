@@ -15,7 +15,7 @@ Partial Public Class Form1
    ''' entries from alDic_proxys until the dictionary is empty, then returns.
    ''' </summary>
    Private Sub t_checkAnon_Worker(ByVal e As Object)
-      Dim i_proxy As f = Nothing
+      Dim i_proxy As SourcePage = Nothing
       Dim thisThread As Integer = CType(e, Integer)
       Dim thisProxy As String = String.Empty
       Dim thisProxyKey As String = String.Empty
@@ -45,7 +45,7 @@ Partial Public Class Form1
             i_proxy = Nothing
             ' Claims the first entry still Unprocessed. If none is found, thisProxyKey stays empty
             ' and nothing is fetched this pass.
-            For Each kvp As KeyValuePair(Of String, f) In alDic_proxys
+            For Each kvp As KeyValuePair(Of String, SourcePage) In alDic_proxys
                i_proxy = kvp.Value
                If i_proxy.proc_status = ProcessStatus.Unprocessed Then
                   thisProxyKey = kvp.Key
@@ -55,7 +55,7 @@ Partial Public Class Form1
             Next
             ' Only one entry per proxy_key may be Processing at a time. If another thread already
             ' holds this proxy_key, nothing is claimed this pass and the lock is let go.
-            For Each kvp As KeyValuePair(Of String, f) In alDic_proxys
+            For Each kvp As KeyValuePair(Of String, SourcePage) In alDic_proxys
                If kvp.Value.proxy_key = thisProxy AndAlso kvp.Value.proc_status = ProcessStatus.Processing Then thisProxyKey = String.Empty : Exit For
             Next
             If thisProxyKey <> String.Empty Then
@@ -105,7 +105,7 @@ Partial Public Class Form1
             ' time.
             vc_aliveProxys.Remove(thisProxyKey)
             For Each sTmp As String In vc_aliveProxys
-               Dim newProxy As f = New f
+               Dim newProxy As SourcePage = New SourcePage
                With newProxy
                   .thread_No = i_proxy.thread_No
                   .proxy = sTmp
@@ -122,7 +122,7 @@ Partial Public Class Form1
             ' The flag stays True only when no entry left in the queue has this thread_No. The row
             ' is marked Processed only after the last entry from that list leaves the queue.
             thereAreUnprocessedProxys = True
-            For Each kvp As KeyValuePair(Of String, f) In alDic_proxys
+            For Each kvp As KeyValuePair(Of String, SourcePage) In alDic_proxys
                If kvp.Value.thread_No = i_proxy.thread_No Then
                   thereAreUnprocessedProxys = False
                   Exit For
@@ -161,7 +161,7 @@ Partial Public Class Form1
          ' Names ending in .html or .text are loaded in process. Anything else goes to the
          ' external -get.exe helper.
          If p_url.ToLower.EndsWith(".html") Or p_url.ToLower.EndsWith(".text") Then
-            Dim thisWin As New ProxyEasyItnernetBrowser
+            Dim thisWin As New ProxyEasyInternetBrowser
             Dim s_html As String = String.Empty
             thisWin.nav(p_url, _
                         r_output, _
@@ -215,17 +215,17 @@ Partial Public Class Form1
    ''' Scans fetched text for "a.b.c.d:port" matches. It takes the token right after each match as a
    ''' port and records each new ip_port/port pair once.
    ''' </summary>
-   Private Sub thisList_proxylist_SetData(ByVal p_proxy As f, ByVal p_output As String)
+   Private Sub thisList_proxylist_SetData(ByVal p_proxy As SourcePage, ByVal p_output As String)
       Dim vc_proxyParts() As String
       Dim i, ii_, iii_ As Integer
       Dim Matches As MatchCollection
       Dim rgx As Regex
       Dim ip_port As String = String.Empty
       Dim ipChar_atFirst As String
-      Dim country As String = String.Empty
+      Dim s_port As String = String.Empty
       Dim o_match As Object
       Dim iii As String()
-      Dim o_port As pP
+      Dim o_port As ProxyPortPair
       ipChar_atFirst = String.Empty
       rgx = New Regex("\d+\.\d+\.\d+\.\d+\:\d+", RegexOptions.IgnoreCase)
       ' Tries CRLF, then LF, then CR, moving to the next separator whenever a split yields a
@@ -267,11 +267,11 @@ Partial Public Class Form1
                      i += 1
                      Dim i_space As Integer = s_tmp.IndexOf(" ", i)
                      If i_space >= 0 Then
-                        country = s_tmp.Substring(i, i_space - i).Trim
+                        s_port = s_tmp.Substring(i, i_space - i).Trim
                      Else
-                        country = s_tmp.Substring(i, s_tmp.Length - i).Trim
+                        s_port = s_tmp.Substring(i, s_tmp.Length - i).Trim
                      End If
-                     If Not IsNumeric(country) Then
+                     If Not IsNumeric(s_port) Then
                         s_tmp = s_tmp.Replace(":"c, " "c)
                         Do
                            s_tmp = s_tmp.Replace("  ", " ")
@@ -286,7 +286,7 @@ Partial Public Class Form1
                            Next
                            For iii_ = ii_ - 1 To 0 Step -1
                               If IsNumeric(iii(iii_)) AndAlso Convert.ToUInt32(iii(iii_)) >= 80 Then
-                                 country = iii(iii_)
+                                 s_port = iii(iii_)
                                  Exit For
                               End If
                            Next
@@ -294,18 +294,18 @@ Partial Public Class Form1
                      End If
                      ' A pair is stored only if its key is not there yet, so repeated lines add
                      ' nothing and leave the counters unchanged.
-                     If IsNumeric(country) Then
+                     If IsNumeric(s_port) Then
                         SyncLock oSyncLock_proxy_getPort
-                           If Not alDic_proxyPort.ContainsKey(ip_port & ":" & country) Then
-                              o_port = New pP
+                           If Not alDic_proxyPort.ContainsKey(ip_port & ":" & s_port) Then
+                              o_port = New ProxyPortPair
                               With o_port
                                  .ip_port = ip_port
-                                 .port = country
+                                 .port = s_port
                                  .first_proxy = p_proxy.proxy
                                  .proxy_level = EProxyLevel.Unknown
                                  .port_checked = EChecked.WaitForChecking
                               End With
-                              alDic_proxyPort.Add(ip_port & ":" & country, o_port)
+                              alDic_proxyPort.Add(ip_port & ":" & s_port, o_port)
                               p_proxy.count_port_connected += 1
                               thisList_proxyPort_Set(o_port)
                               thisList_proxy_port_connected_SetData(p_proxy)
@@ -343,7 +343,7 @@ Partial Public Class Form1
       End If
    End Sub
 
-   Private Sub thisList_proxyPort_Set(ByVal p_proxy As pP)
+   Private Sub thisList_proxyPort_Set(ByVal p_proxy As ProxyPortPair)
       If dgv_proxyPort.InvokeRequired Then
          Dim d As New dlg_thisList_proxyPort_Set(AddressOf thisList_proxyPort_Set)
          Me.Invoke(d, New Object() {p_proxy})
@@ -356,7 +356,7 @@ Partial Public Class Form1
       End If
    End Sub
 
-   Private Sub thisList_proxyPort_UpdateIP(ByVal p_proxy As pP)
+   Private Sub thisList_proxyPort_UpdateIP(ByVal p_proxy As ProxyPortPair)
       If dgv_proxyPort.InvokeRequired Then
          Dim d As New dlg_thisList_proxyPort_UpdateIP(AddressOf thisList_proxyPort_UpdateIP)
          Me.Invoke(d, New Object() {p_proxy})
@@ -414,7 +414,7 @@ Partial Public Class Form1
    ''' Adds 1 to the connected-port count of the first row whose proxy column equals thread_No. The
    ''' overload below adds an arbitrary amount.
    ''' </summary>
-   Private Sub thisList_proxy_port_connected_SetData(ByVal p_proxy As f)
+   Private Sub thisList_proxy_port_connected_SetData(ByVal p_proxy As SourcePage)
       If dgv_proxyList.InvokeRequired Then
          Dim d As New dlg_thisList_proxy_port_connected_SetData(AddressOf thisList_proxy_port_connected_SetData)
          Me.Invoke(d, New Object() {p_proxy})
@@ -430,7 +430,7 @@ Partial Public Class Form1
       End If
    End Sub
 
-   Private Sub thisList_proxy_port_connected_SetData(ByVal p_proxy As f, ByVal add As Integer)
+   Private Sub thisList_proxy_port_connected_SetData(ByVal p_proxy As SourcePage, ByVal add As Integer)
       If dgv_proxyList.InvokeRequired Then
          Dim d As New dlg_thisList_proxy_port_connected_Add(AddressOf thisList_proxy_port_connected_SetData)
          Me.Invoke(d, New Object() {p_proxy, add})
@@ -446,7 +446,7 @@ Partial Public Class Form1
       End If
    End Sub
 
-   Private Sub thisList_proxy_SetChecked(ByVal p_proxy As f, ByVal proc_status As ProcessStatus)
+   Private Sub thisList_proxy_SetChecked(ByVal p_proxy As SourcePage, ByVal proc_status As ProcessStatus)
       If dgv_proxyList.InvokeRequired Then
          Dim d As New dlg_thisList_proxy_SetChecked(AddressOf thisList_proxy_SetChecked)
          Me.Invoke(d, New Object() {p_proxy, proc_status})
@@ -478,10 +478,10 @@ Partial Public Class Form1
    ''' Reset command. Firefox is closed and the checking threads are aborted before any shared list
    ''' is cleared, so no worker puts entries back into emptied collections.
    ''' </summary>
-   Private Sub cms1_quitThis_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReset.Click
+   Private Sub cmdReset_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdReset.Click
 
       If MsgBox("Take all the settings, reopening and proxy button?", MsgBoxStyle.YesNo, app_name) = MsgBoxResult.Yes Then
-         BigExplorerClose("firefox")
+         CloseBrowserWindows("firefox")
          Try
             ' Abort exceptions are swallowed, so threads that were never started or have already
             ' ended do not stop the reset.
@@ -537,7 +537,7 @@ Partial Public Class Form1
 
          DoStatusText(app_waitingForOperate)
          ' The exception flag is cleared last, after all state is reset.
-         ei_gotException = 0
+         ei_gotException = Exceptions.none
       End If
    End Sub
 

@@ -3,7 +3,7 @@ Imports System.Web
 Imports Microsoft.Win32
 Imports System.Drawing.Text
 Imports ProxyCheckerClass = ProxyEasy.HTTPProxyChecker
-Imports ProxyScraperClass = ProxyEasy.ProxyEasyItnernetBrowser
+Imports ProxyScraperClass = ProxyEasy.ProxyEasyInternetBrowser
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Form1

@@ -1,8 +1,8 @@
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' Records and enums shared by the pieces of Form1. Pieces written at different times name the
-''' same enum differently (aType, EProxyLevel, TYPE_PROXY_ANONYMITY_LEVEL); those pieces map the
+''' Records and enums shared by the files of Form1. Files written at different times name the
+''' same enum differently (aType, EProxyLevel, TYPE_PROXY_ANONYMITY_LEVEL); those files map the
 ''' other names onto the one enum here with Imports aliases.
 ''' </summary>
 Friend Enum TYPE_PROXY_ANONYMITY_LEVEL
@@ -22,7 +22,7 @@ Friend Enum TYPE_PROXY_SPEED_RATING
 End Enum
 
 ''' <summary>
-''' Check state of a proxy (cStatus, EChecked and eProxyStatus in the pieces).
+''' Check state of a proxy (cStatus, EChecked and eProxyStatus in the files).
 ''' </summary>
 Friend Enum TYPE_PROXY_CHECK_STATUS
     WaitForChecking = 0
@@ -113,7 +113,7 @@ End Enum
 ''' Load options of the proxy list: file and typed list together, one of them, typed list first,
 ''' or both shuffled.
 ''' </summary>
-Friend Enum lo
+Friend Enum LoadOption
     Both = 0
     FileOnly = 1
     ListOnly = 2
@@ -132,11 +132,11 @@ Friend Enum eLicenseType
 End Enum
 
 ''' <summary>
-''' Payload of a helper reply sent with WM_COPYDATA (COPYDATASTRUCT): tag is dwData, result the
-''' text that lpData points to.
+''' Payload of a helper reply sent with WM_COPYDATA: tag is dwData, result the text that lpData
+''' points to.
 ''' </summary>
 <StructLayout(LayoutKind.Sequential)> _
-Friend Structure RC
+Friend Structure COPYDATASTRUCT
     Public tag As IntPtr
     Public size As Integer
     <MarshalAs(UnmanagedType.LPStr)> Public result As String
@@ -145,7 +145,7 @@ End Structure
 ''' <summary>
 ''' One proxy-list source page (or a page found on it) queued for the scraper workers.
 ''' </summary>
-Friend Class f
+Friend Class SourcePage
     Public thread_No As String = String.Empty
     Public proxy As String = String.Empty
     Public proxy_key As String = String.Empty
@@ -163,7 +163,7 @@ Friend Class f
         Dim s_check As String = String.Empty
         Dim n_status As EHTML
         Dim n_time As Integer
-        Dim oBrowser As New ProxyEasyItnernetBrowser
+        Dim oBrowser As New ProxyEasyInternetBrowser
         oBrowser.nav(s_url, s_check, n_status, False, String.Empty, System.Text.Encoding.UTF8, True, -1, False, String.Empty, String.Empty, 20000, 60000, n_time)
         If n_status <> EHTML.ok Then Exit Sub
         For Each o_match As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(s_check, "\d+\.\d+\.\d+\.\d+\:\d+")
@@ -177,7 +177,7 @@ End Class
 ''' <summary>
 ''' One ip:port pair extracted from a source page.
 ''' </summary>
-Friend Class pP
+Friend Class ProxyPortPair
     Public ip_port As String = String.Empty
     Public port As String = String.Empty
     Public first_proxy As String = String.Empty

@@ -20,7 +20,7 @@ Friend Enum Proxy
 End Enum
 
 ''' <summary>
-''' Outcome of a source page read by ProxyEasyItnernetBrowser.
+''' Outcome of a source page read by ProxyEasyInternetBrowser.
 ''' </summary>
 Friend Enum EHTML
     none = 0
@@ -69,7 +69,7 @@ Friend Class Util_ProxyEasy
                 oResponse = CType(ex.Response, HttpWebResponse)
             End Try
             Using oResponse
-                nStatus = CType(CInt(oResponse.StatusCode), TYPE_HTTP_STATUS_CODE)
+                nStatus = CType(oResponse.StatusCode, TYPE_HTTP_STATUS_CODE)
                 strHeaders = oResponse.Headers.ToString()
                 Using oReader As New StreamReader(oResponse.GetResponseStream(), oEncoding)
                     strBody = oReader.ReadToEnd()
@@ -105,7 +105,7 @@ End Class
 ''' <summary>
 ''' Reads a proxy-list source page in process.
 ''' </summary>
-Friend Class ProxyEasyItnernetBrowser
+Friend Class ProxyEasyInternetBrowser
     Inherits Util_ProxyEasy
 
     Public Sub nav(ByVal strUrl As String, ByRef strBody As String, ByRef nStatus As EHTML, _

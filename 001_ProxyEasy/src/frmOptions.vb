@@ -65,7 +65,7 @@ Public Class frmOptions
         cboWorkerMaxConcurrent.Items.Add("anonymous")
         cboWorkerMaxConcurrent.Items.Add("transparent")
         ' Light startup mode leaves out the last entry.
-        If g_SettingsFile.SoftwareStartupMode <> APP_STARTUP_DEFAULT.Light Then
+        If g_oAppSettings.SoftwareStartupMode <> APP_STARTUP_DEFAULT.Light Then
             cboWorkerMaxConcurrent.Items.Add("google safe")
         End If
 
@@ -85,8 +85,8 @@ Public Class frmOptions
 
         cboJudgeMaxConcurrent.Items.Clear()
         cboJudgeMaxConcurrent.Items.Add("80")
-        If g_SettingsFile.SoftwareStartupMode <> APP_STARTUP_DEFAULT.Light Then
-            If g_SettingsFile.IsJudgeEnabled = APP_SETTINGS_BOOLEAN.False Then
+        If g_oAppSettings.SoftwareStartupMode <> APP_STARTUP_DEFAULT.Light Then
+            If g_oAppSettings.IsJudgeEnabled = APP_SETTINGS_BOOLEAN.False Then
                 cboJudgeMaxConcurrent.Items.Add("good")
             Else
                 cboJudgeMaxConcurrent.Items.Add("good")
@@ -144,7 +144,7 @@ Public Class frmOptions
         ' order. A value past the last item throws.
         Me.cboProxyDisplayOrder.SelectedIndex = CInt(g_UiProxyDisplayOrder)
 
-        Me.chkFindProxiesInChildPages.Checked = g_bUiFindProxiesInChildPages
+        Me.chkFindProxiesInChildPages.Checked = g_FindProxiesInChildPages
 
         '------------------------------------------------------------------------
         'Scraper and checker settings, read back by the main window on OK
@@ -227,7 +227,7 @@ Public Class frmOptions
             Exit Sub
         End If
 
-        If g_SettingsFile.SoftwareStartupMode = APP_STARTUP_DEFAULT.Light Then
+        If g_oAppSettings.SoftwareStartupMode = APP_STARTUP_DEFAULT.Light Then
 
             If chkJudgeEnabled.Checked Then
                 MsgBox("This computer is running in Light Mode. Judge is automatically disabled due to missing server module.", MsgBoxStyle.Information, g_strAppName)

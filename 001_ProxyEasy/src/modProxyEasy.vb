@@ -1,7 +1,7 @@
 Imports System.Threading
 
 ''' <summary>
-''' Program-wide state, texts and locks that the pieces of Form1 and frmOptions share.
+''' Program-wide state, texts and locks that the files of Form1 and frmOptions share.
 ''' Addresses are not held here: they come from the settings file (AppSettings).
 ''' </summary>
 Friend Module modProxyEasy
@@ -71,7 +71,7 @@ Friend Module modProxyEasy
     Friend Const SYS_STR_CLIENT_CHECK_ARG_USE_PROXY As String = "useproxy"
     Friend Const SYS_STR_CLIENT_CHECK_ARG_PROXY As String = " "
 
-    ' Hidden strings: each holds its own name (see CONVENTIONS), but Jm_18, the Browse dialog's
+    ' Hidden strings: each holds its own name, but Jm_18, the Browse dialog's
     ' filter, holds a blank: its own name is no valid filter, and a blank one lists every file.
     Friend Const Jm_1 As String = "Jm_1"
     Friend Const Jm_2 As String = "Jm_2"
@@ -176,11 +176,6 @@ Friend Module modProxyEasy
 #End Region
 
 #Region " Options dialog values "
-    Friend ReadOnly Property g_SettingsFile As AppSettings
-        Get
-            Return g_oAppSettings
-        End Get
-    End Property
     Friend g_SoftwareRunMode As APP_RUN_MODE = APP_RUN_MODE.Full
     Friend g_strUiScrapeServerUrls As String = String.Empty
     Friend g_iUiWorkerConnectionTimeout As Integer = 60
@@ -198,15 +193,6 @@ Friend Module modProxyEasy
     Friend bsColTransparent As Boolean = True
     Friend bsColAnonymity As Boolean = True
     Friend bsColElite As Boolean = True
-
-    ''' <summary>
-    ''' The dialog reads this name; the main window sets g_FindProxiesInChildPages: one value.
-    ''' </summary>
-    Friend ReadOnly Property g_bUiFindProxiesInChildPages As Boolean
-        Get
-            Return g_FindProxiesInChildPages
-        End Get
-    End Property
 
     ''' <summary>
     ''' The hand-on button reads this name; the options set g_ProxyListTimespan: one value.

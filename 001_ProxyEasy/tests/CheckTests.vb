@@ -18,7 +18,7 @@ Public Class CheckTests
         oProxy.pIP = strProxy.Split(":"c)(0)
         oProxy.pPort = strProxy.Split(":"c)(1)
         colList.Add(strProxy, oProxy)
-        SetPrivate(f, "bVSR", True)
+        SetPrivate(f, "bSocketChecksDone", True)
         CallPrivate(f, "VOpenerWebUrl", 0)
         Return colList(strProxy)
     End Function

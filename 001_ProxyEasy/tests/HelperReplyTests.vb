@@ -8,7 +8,7 @@ Public Class HelperReplyTests
     ''' a helper process would send it.
     ''' </summary>
     Private Shared Sub Reply(ByVal f As ProxyEasy.Form1, ByVal nTag As Integer, ByVal strResult As String)
-        Dim oReply As New RC
+        Dim oReply As New COPYDATASTRUCT
         oReply.tag = New IntPtr(nTag)
         oReply.size = strResult.Length + 1
         oReply.result = strResult

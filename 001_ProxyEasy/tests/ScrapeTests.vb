@@ -76,13 +76,13 @@ Public Class ScrapeTests
     <Fact>
     Public Sub AWorkerWaitsWhileAnotherThreadReadsAPageOfTheSameHost()
         Dim f As ProxyEasy.Form1 = StartedForm()
-        Dim dctQueue As Dictionary(Of String, f) = GetPrivate(f, "alDic_proxys")
+        Dim dctQueue As Dictionary(Of String, SourcePage) = GetPrivate(f, "alDic_proxys")
         Dim oLock As Object = GetPrivate(f, "oSyncLock_getProxyCount")
-        Dim oBusy As New f
+        Dim oBusy As New SourcePage
         oBusy.proxy_key = "127.0.0.1"
         oBusy.proc_status = ProcessStatus.Processing
         Dim strUrl As String = "http://127.0.0.1:18420/list1.html"
-        Dim oNext As New f
+        Dim oNext As New SourcePage
         oNext.thread_No = strUrl
         oNext.proxy = strUrl
         oNext.proxy_key = "127.0.0.1"
@@ -99,7 +99,7 @@ Public Class ScrapeTests
         dctQueue.Remove("busy")
         Threading.Monitor.Exit(oLock)
         Assert.True(WaitFor(Function() Not oWorker.IsAlive, 30000))
-        Assert.Equal(New String() {strUrl}, New List(Of String)(CType(GetPrivate(f, "alDic_proxys_processed"), Dictionary(Of String, f)).Keys).ToArray)
+        Assert.Equal(New String() {strUrl}, New List(Of String)(CType(GetPrivate(f, "alDic_proxys_processed"), Dictionary(Of String, SourcePage)).Keys).ToArray)
         CloseDown(f)
     End Sub
 
@@ -119,7 +119,7 @@ Public Class ScrapeTests
     Public Sub ExtractionTakesIpPortFollowedByANumberOnceEach()
         UseStandIns()
         Dim f As New ProxyEasy.Form1
-        Dim oSource As New f
+        Dim oSource As New SourcePage
         oSource.thread_No = "x"
         oSource.proxy = "x"
         CallPrivate(f, "thisList_proxylist_SetData", oSource, _
@@ -130,7 +130,7 @@ Public Class ScrapeTests
                     "text 10.0.0.1:81 81" & vbLf & _
                     "11.0.0.1:8080:3128 checked 2025" & vbLf & _
                     "12.0.0.1:3128 US")
-        Dim oKeys As New List(Of String)(CType(GetPrivate(f, "alDic_proxyPort"), Dictionary(Of String, pP)).Keys)
+        Dim oKeys As New List(Of String)(CType(GetPrivate(f, "alDic_proxyPort"), Dictionary(Of String, ProxyPortPair)).Keys)
         oKeys.Sort()
         ' Separated by space, tab or colon; the repeated line adds nothing; a pair at the end of a
         ' line (no port column after it) is skipped; a pair followed by a word takes its own port.
