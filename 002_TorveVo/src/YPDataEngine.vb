@@ -21,7 +21,7 @@ Public Class clsYPEngine
     ''' <summary>
     ''' The page number an index-page address names ("1" when it names none).
     ''' </summary>
-    Public Function GetScrapeThreadFromUrl(ByVal szUrl As String) As String
+    Public Function GetPageFromUrl(ByVal szUrl As String) As String
         Dim oMatch As Match = Regex.Match(szUrl, "[&?]page=(\d+)")
         Return IIf(oMatch.Success, oMatch.Groups(1).Value, "1")
     End Function

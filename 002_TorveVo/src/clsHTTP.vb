@@ -34,7 +34,7 @@ Public Class clsHTTP
                 oResponse = CType(ex.Response, HttpWebResponse)
             End Try
             Using oResponse
-                eStatus = CType(CInt(oResponse.StatusCode), HTTPINET_STATUS)
+                eStatus = CType(oResponse.StatusCode, HTTPINET_STATUS)
                 szContentType = oResponse.ContentType
                 szReturnUrl = oResponse.ResponseUri.ToString
                 Using oReader As New StreamReader(oResponse.GetResponseStream(), oEncoding)

@@ -13,8 +13,8 @@ Public Class clsMap
     ''' <summary>
     ''' The page number of an index-page address ("1" when it names none).
     ''' </summary>
-    Public Function BuildCurrentUrl(ByVal szUrl As String) As String
-        Return YPDataEngine.s_oYPEngine.GetScrapeThreadFromUrl(szUrl)
+    Public Function GetPageFromUrl(ByVal szUrl As String) As String
+        Return YPDataEngine.s_oYPEngine.GetPageFromUrl(szUrl)
     End Function
 
     Public Function BuildIndexPageUrl(ByVal szUrlBase As String, ByVal szPage As String) As String
@@ -22,11 +22,11 @@ Public Class clsMap
     End Function
 
     Public Function GetMapUrlIndexPage1stPageResultFound() As String
-        Return "<!-- results -->"
+        Return c_szResultsPageMarker
     End Function
 
     Public Function GetMapUrlIndexPageResultFound() As String
-        Return "<!-- results -->"
+        Return c_szResultsPageMarker
     End Function
 
     Public Function GetMapUrlIndexPage1stPageNoResultFound() As String
@@ -50,7 +50,7 @@ Public Class clsMap
     ''' The listing that starts at or after iChar; iChar moves past it, and -1 when none is left.
     ''' </summary>
     Public Sub GetNextRecord(ByRef oLead As clsLead, ByRef iChar As Integer, ByRef iLine As Integer, ByVal szHtml As String)
-        Dim iStart As Integer = szHtml.IndexOf("<div class=""listing"">", Math.Max(iChar, 0), StringComparison.OrdinalIgnoreCase)
+        Dim iStart As Integer = szHtml.IndexOf(c_szListingsPageMarker, Math.Max(iChar, 0), StringComparison.OrdinalIgnoreCase)
         If iStart < 0 Then
             iChar = -1
             Return

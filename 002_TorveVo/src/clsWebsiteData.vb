@@ -178,7 +178,7 @@ Public Class clsSearchEngine
         Return String.Empty
     End Function
 
-    Public Sub RetreiveWebpageContent(ByVal bHomePage As Boolean, ByVal szHtml As String, ByVal oData As clsWebsiteData)
+    Public Sub RetrieveWebpageContent(ByVal bHomePage As Boolean, ByVal szHtml As String, ByVal oData As clsWebsiteData)
         If bHomePage AndAlso oData.m_szHomePageTitle = String.Empty Then oData.ExtractKeywords(oData.m_szURL, szHtml)
     End Sub
 

@@ -1,7 +1,7 @@
 Partial Class frmMain
 
     ''' <summary>
-    ''' Controls that the extraction pieces name under a second name: each field is set to the
+    ''' Controls that the extraction files name under a second name: each field is set to the
     ''' one control that serves both names in InitializeExtractionComponents.
     ''' </summary>
     Friend WithEvents ButtonStart As System.Windows.Forms.Button
@@ -38,7 +38,7 @@ Partial Class frmMain
     Friend WithEvents cxm_PageRank_Main As System.Windows.Forms.ToolTip
 
     ''' <summary>
-    ''' Controls that only the pieces name: the status box with its counters and search fields,
+    ''' Controls that only the code files name: the status box with its counters and search fields,
     ''' the licence tab, the result lists and the page-rank options button.
     ''' </summary>
     Friend WithEvents grpboxStatus As System.Windows.Forms.GroupBox
@@ -74,8 +74,8 @@ Partial Class frmMain
     Friend WithEvents col_ProgressData_BytesSoFar As System.Windows.Forms.DataGridViewTextBoxColumn
 
     ''' <summary>
-    ''' Creates the extraction controls (frmMain.vb and the pieces) below the screen
-    ''' that InitializeComponent builds, and gives the second names their control.
+    ''' Creates the extraction controls (frmMain.vb and the other files) below the screen that
+    ''' InitializeComponent builds, and gives the second names their control.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeExtractionComponents()

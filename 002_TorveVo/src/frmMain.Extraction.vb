@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Threading
-Imports LanlezaCore
 
 ''' <summary>
 ''' The run of the queued searches, the in-process page reads with the proxy option, the proxy
@@ -109,7 +108,7 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Characters of a lead that the duplicate lookup must not see: none in this directory's
-    ''' pages, so the lead is kept as read.
+    ''' pages, so the lead is only trimmed.
     ''' </summary>
     Private Sub ProcessPageCharacterReplacement(ByVal oLead As clsLead)
         oLead.m_szName = oLead.m_szName.Trim
@@ -198,7 +197,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Shows the list file again: the grid rebuilt from it and the counts.
+    ''' Shows the proxy list (m_dicProxyList) again: the grid rebuilt from it and the counts.
     ''' </summary>
     Private Sub ReloadConfigureProxyList()
         dgvProxy.Rows.Clear()
@@ -253,7 +252,7 @@ Partial Public Class frmMain
         slbProxy.Text = szProxy
     End Sub
 
-    Private Function FindBestProxySuccssRate(ByVal alProxies As ArrayList) As Double
+    Private Function FindBestProxySuccessRate(ByVal alProxies As ArrayList) As Double
         Dim dbBest As Double = 0
         For Each oItem As clsProxyListItem In alProxies
             If oItem.SuccessRate > dbBest Then dbBest = oItem.SuccessRate

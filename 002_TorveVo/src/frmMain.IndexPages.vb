@@ -81,7 +81,7 @@ Partial Public Class frmMain
 
             ' A cache hit is treated as a 200 response so it takes the same path as a download.
             ' bReadIndexPageFromCache keeps it from being written back to the cache.
-            If ReadHtmlPageFromCacheFolder(m_oMap.GetMapUrlIndexPageBase(m_oExtraction.m_szUrlBase), m_oMap.BuildCurrentUrl(m_oExtraction.m_szUrlNext), sHtmlPage) = ErrorCode.SUCCESS Then
+            If ReadHtmlPageFromCacheFolder(m_oMap.GetMapUrlIndexPageBase(m_oExtraction.m_szUrlBase), m_oMap.GetPageFromUrl(m_oExtraction.m_szUrlNext), sHtmlPage) = ErrorCode.SUCCESS Then
                 bReadIndexPageFromCache = True
                 szHttpStatus = HTTPINET_STATUS.HTTPINET_STATUS_200_OK
             Else
@@ -346,7 +346,7 @@ SkipPagingLoop:
         If m_bOptionYPIndexPageTextLog Then
             sRecordLeadItem = "NextUrl:" & m_oExtraction.m_szUrlNext & vbNewLine
             ' Writes one log folder per day and one file per extraction name.
-            DebugMsg(-1, Application.StartupPath & "\yp_indexpage_log_" & Now.ToString("yyyyMMdd"), m_oExtraction.m_szName & ".url", sRecordLeadItem)
+            DebugMsg(-1, Application.StartupPath & "\yp_indexpage_log_" & Now.ToString(CST_DATE_FORMAT_YYYYMMDD), m_oExtraction.m_szName & ".url", sRecordLeadItem)
         End If
 
     End Sub
@@ -430,7 +430,7 @@ SkipPagingLoop:
 
         Else
 
-            Dim KeywordsToScrape As String = String.Empty
+            Dim szMobileFriendly As String = String.Empty
 
             SyncLock m_oSyncLockMainGrid
 
@@ -440,12 +440,12 @@ SkipPagingLoop:
                     ' otherwise it shows the marker value.
                     If m_bLeadsDetectMobileFriendly Then
                         If .m_bIsMobileFriendly Then
-                            KeywordsToScrape = "Yes"
+                            szMobileFriendly = "Yes"
                         Else
-                            KeywordsToScrape = "No"
+                            szMobileFriendly = "No"
                         End If
                     Else
-                        KeywordsToScrape = SEARCH_NO_RESULT_FOUND
+                        szMobileFriendly = SEARCH_NO_RESULT_FOUND
                     End If
 
                     dgvDisplay.Rows.Add( _
@@ -472,7 +472,7 @@ SkipPagingLoop:
                             .m_szAdCode, _
                             .m_szAdScript, _
                             .m_szPaymentOptions, _
-                            KeywordsToScrape, _
+                            szMobileFriendly, _
                             .m_szCategoryFull, _
                             "No", _
                             .m_szBusinessHours, _

@@ -200,14 +200,14 @@ Partial Public Class frmMain
                                                    m_oYPParser.GetSearchLocation(m_oYPResults.m_szUrlNext), _
                                                     szHTML) = ErrorCode.SUCCESS Then
                         ' A cache hit is reported as HTTP 200, the same as a live read.
-                        eHTTPINETStatus = 200
+                        eHTTPINETStatus = HTTPINET_STATUS.HTTPINET_STATUS_200_OK
 
                     Else
                         If (m_bOptionYPIndexPageImageLog = True) Then
                             ' Page images go into one log folder per day, named by the date.
                             szOptionYPIndexPageImageLogFolder = Application.StartupPath & _
                                                         CST_FOLDER_LOGS & _
-                                                        CDate(Now).ToString(CST_DATE_FORMAT_YYYYMMDD)
+                                                        Now.ToString(CST_DATE_FORMAT_YYYYMMDD)
 
                             If Not Directory.Exists(szOptionYPIndexPageImageLogFolder) Then
                                 Directory.CreateDirectory(szOptionYPIndexPageImageLogFolder)
@@ -216,7 +216,7 @@ Partial Public Class frmMain
                             szLOGFile = szOptionYPIndexPageImageLogFolder & CST_BACK_SLASH & _
                                 "MainPageImage-" & _
                                 m_oYPParser.GetSearchTerm(szUrlBase) & "-" & _
-                                CStr(m_oYPParser.GetSearchLocation(szUrlBase)) & _
+                                m_oYPParser.GetSearchLocation(szUrlBase) & _
                                 ".htm"
 
                             szLOGFile = szLOGFile.Replace("|", "<---")
@@ -268,7 +268,7 @@ Partial Public Class frmMain
                     If (m_bOptionYPIndexPageImageLog = True) Then
                         szOptionYPIndexPageImageLogFolder = Application.StartupPath & _
                                                     CST_FOLDER_LOGS & _
-                                                    CDate(Now).ToString(CST_DATE_FORMAT_YYYYMMDD)
+                                                    Now.ToString(CST_DATE_FORMAT_YYYYMMDD)
 
                         If Not Directory.Exists(szOptionYPIndexPageImageLogFolder) Then
                             Directory.CreateDirectory(szOptionYPIndexPageImageLogFolder)
@@ -277,7 +277,7 @@ Partial Public Class frmMain
                         szLOGFile = szOptionYPIndexPageImageLogFolder & CST_BACK_SLASH & _
                             "SRPImage-" & _
                             m_oYPParser.GetSearchTerm(szUrlBase) & "-" & _
-                            CStr(m_oYPParser.GetSearchLocation(szUrlBase)) & _
+                            m_oYPParser.GetSearchLocation(szUrlBase) & _
                             ".htm"
 
                         szLOGFile = szLOGFile.Replace("|", "<---")
@@ -471,7 +471,7 @@ Partial Public Class frmMain
 
                             bFoundProxy = False
 
-                            dbSuccessRateBestProxy = FindBestProxySuccssRate(arrayListProxies)
+                            dbSuccessRateBestProxy = FindBestProxySuccessRate(arrayListProxies)
                             For counterProxiesOnArrayList = 0 To arrayListProxies.Count - 1
                                 oProxyItem = arrayListProxies(counterProxiesOnArrayList)
 

@@ -3,8 +3,6 @@ Imports System.Data.Odbc
 Imports System.Security.Cryptography
 Imports LanlezaCore
 Imports LanlezaCore.modGlobal
-Imports LanlezaCore.modDB
-Imports LanlezaCore.modComponent
 Imports LanlezaCore.modLicense
 Imports LanlezaCore.modEncryption
 Imports System.Runtime.InteropServices
@@ -118,7 +116,7 @@ Partial Public Class frmMain
         frmHelp.Dispose()
     End Sub
 
-    Private Sub tlbrState(ByVal e As Object, ByVal m As EventArgs)
+    Private Sub mnu_ProxyList_ResetState_Click(ByVal e As Object, ByVal m As EventArgs)
         Dim itmTmp As clsProxyListItem
         ' Nothing happens unless the proxy list file exists and the dictionary holds at least
         ' one entry.
@@ -173,7 +171,7 @@ Partial Public Class frmMain
                     Dim itmTmp As clsProxyListItem
 
                     ' Only the first selected row is acted on, even when several are selected.
-                    szSelectedProxy = dgr_ProxyList.SelectedRows(0).Cells("col_ProxyList_ProxyAddress").Value.ToString
+                    szSelectedProxy = dgr_ProxyList.SelectedRows(0).Cells(_COLUMN_PROXY_IP_ADDRESS).Value.ToString
                     ' The state is read before the lock is taken.
                     eProxyState = m_dicProxyList.Item(szSelectedProxy).m_eProxyState
 
@@ -211,8 +209,8 @@ Partial Public Class frmMain
                                 For Each row As DataGridViewRow In dgr_ProxyList.Rows
                                     ' Grid rows are matched on their address text, and only
                                     ' the first matching row is updated.
-                                    If row.Cells("col_ProxyList_ProxyAddress").Value.ToString = szSelectedProxy Then
-                                        row.Cells("col_ProxyList_CurrentStatus").Value = itmTmp.m_eProxyState.ToString.ToUpper
+                                    If row.Cells(_COLUMN_PROXY_IP_ADDRESS).Value.ToString = szSelectedProxy Then
+                                        row.Cells(_COLUMN_PROXY_PROXY_STATUS).Value = itmTmp.m_eProxyState.ToString.ToUpper
                                         row.DefaultCellStyle.BackColor = Color.PeachPuff
                                         Exit For
                                     End If

@@ -1,11 +1,9 @@
 Imports System.IO
 Imports System.Threading
-Imports LanlezaCore
-Imports LanlezaCore.modGlobal
 Imports LanlezaCore.modLicense
 
 ''' <summary>
-''' Routines the frmMain pieces call that no piece holds.
+''' Routines that the other frmMain files call.
 ''' </summary>
 Partial Public Class frmMain
 
@@ -443,7 +441,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' The window text of a helper process's main window: its handle as text.
+    ''' The main window of a helper process, by its process id.
     ''' </summary>
     Private Function InstanceToWnd(ByVal iProcessId As Integer) As IntPtr
         Try

@@ -108,7 +108,7 @@ Partial Public Class frmMain
                     '
                     ' No error in proxy list file. Set the proxy IPs in the DataGridView
                     '
-                    Dim iProxyReadyCount As Integer = 0
+                    Dim iProxyNotReadyCount As Integer = 0
                     '
                     If m_szPrimaryProxyAddress <> String.Empty Then
                         '
@@ -126,7 +126,7 @@ Partial Public Class frmMain
                         Dim oProxyItem As clsProxyListItem = Nothing
                         Dim szArrItems() As String
                         '
-                        iProxyReadyCount = 0
+                        iProxyNotReadyCount = 0
 
                         m_dicProxyList.Keys.CopyTo(szArrProxy, 0)
                         For Each proxy As String In szArrProxy
@@ -141,10 +141,8 @@ Partial Public Class frmMain
                                 dgvConfigureProxyList.Rows(dgvConfigureProxyList.Rows.Count - 1) _
                                         .DefaultCellStyle.BackColor = Color.Yellow
                             End If
-                            ' This counter goes up for NotReady entries and fills the not-ready
-                            ' label.
                             If oProxyItem.m_eProxyState = EProxyStatus.NotReady Then
-                                iProxyReadyCount = iProxyReadyCount + 1
+                                iProxyNotReadyCount = iProxyNotReadyCount + 1
                                 ' If the primary proxy is NotReady, this color replaces its yellow
                                 ' highlight.
                                 dgvConfigureProxyList.Rows(dgvConfigureProxyList.Rows.Count - 1) _
@@ -157,7 +155,7 @@ Partial Public Class frmMain
                         lblConfigureProxyFile.Text = m_szProxyListPath
                         lblConfigureProxyFileCount.Text = CStr(dgvConfigureProxyList.Rows.Count)
                         txtConfigureProxySuccessPercent.Clear()
-                        lblConfigureProxyNotReadyCount.Text = CStr(iProxyReadyCount)
+                        lblConfigureProxyNotReadyCount.Text = CStr(iProxyNotReadyCount)
                         '
                         '
                         cboConfigureProxySuccessRate.Items.Clear()
@@ -234,8 +232,7 @@ Partial Public Class frmMain
         Dim szRelation As String = String.Empty
         Dim iPos As Integer
         '
-        szKeywords = CType(System.IO.File.ReadAllLines(m_oAddScrapeAreasByUserInput.m_szKeywordsFilePath), _
-                                String())
+        szKeywords = System.IO.File.ReadAllLines(m_oAddScrapeAreasByUserInput.m_szKeywordsFilePath)
         ' An empty file returns before m_alExtractionList is cleared.
         If szKeywords.Length <= 0 Then Exit Sub
         '
@@ -290,8 +287,8 @@ Partial Public Class frmMain
                             szDest(1).StartsWith(c_szAtTheRateChar) Then
                         If oHashTable.ContainsKey(szDest(0)) AndAlso _
                                      oHashTable.ContainsKey(szDest(1)) Then
-                            Dim szArrLocation1 As String() = CType(oHashTable.Item(szDest(0)), String())
-                            Dim szArrLocation2 As String() = CType(oHashTable.Item(szDest(1)), String())
+                            Dim szArrLocation1 As String() = oHashTable.Item(szDest(0))
+                            Dim szArrLocation2 As String() = oHashTable.Item(szDest(1))
                             ' Both fields name groups, so every pair is added. For example, groups
                             ' of 3 and 2 entries give 6 calls. Spaces inside group entries become
                             ' "+" instead of being URL encoded.
@@ -299,11 +296,11 @@ Partial Public Class frmMain
                                 szDest(0) = szLocation1.Trim.Replace(" "c, "+"c)
                                 For Each szLocation2 As String In szArrLocation2
                                     szDest(1) = szLocation2.Trim.Replace(" "c, "+"c)
-                                    ' Only a return of -2147479518 stops the whole import. Any
+                                    ' Only a return of InvalidInternalParam stops the whole import. Any
                                     ' other code, such as a page range error, moves on to the next
                                     ' combination.
                                     If AddScrapeAreasByUserInput( _
-                                                szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = -2147479518 Then
+                                                szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = ErrorCode.InvalidInternalParam Then
                                         Exit Sub
                                     End If
                                 Next szLocation2
@@ -311,29 +308,29 @@ Partial Public Class frmMain
                         End If
                     ElseIf szDest(0).StartsWith(c_szAtTheRateChar) Then
                         If oHashTable.ContainsKey(szDest(0)) Then
-                            Dim szArrLocation1 As String() = CType(oHashTable.Item(szDest(0)), String())
+                            Dim szArrLocation1 As String() = oHashTable.Item(szDest(0))
                             For Each szLocation1 As String In szArrLocation1
                                 szDest(0) = szLocation1.Trim.Replace(" "c, "+"c)
                                 If AddScrapeAreasByUserInput( _
-                                                szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = -2147479518 Then
+                                                szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = ErrorCode.InvalidInternalParam Then
                                     Exit Sub
                                 End If
                             Next szLocation1
                         End If
                     ElseIf szDest(1).StartsWith(c_szAtTheRateChar) Then
                         If oHashTable.ContainsKey(szDest(1)) Then
-                            Dim szArrLocation2 As String() = CType(oHashTable.Item(szDest(1)), String())
+                            Dim szArrLocation2 As String() = oHashTable.Item(szDest(1))
                             For Each szLocation2 As String In szArrLocation2
                                 szDest(1) = szLocation2.Trim.Replace(" "c, "+"c)
                                 If AddScrapeAreasByUserInput( _
-                                                szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = -2147479518 Then
+                                                szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = ErrorCode.InvalidInternalParam Then
                                     Exit Sub
                                 End If
                             Next szLocation2
                         End If
                     Else
                         If AddScrapeAreasByUserInput( _
-                                    szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = -2147479518 Then
+                                    szDest, m_oAddScrapeAreasByUserInput.m_bAlphaFilter) = ErrorCode.InvalidInternalParam Then
                             Exit Sub
                         End If
                     End If

@@ -39,7 +39,7 @@ Partial Public Class frmMain
             Me.Invoke(d)
         Else
             ' A fixed en-US culture keeps the "g" dates in the grid the same on every machine.
-            Dim oAppEvents As New System.Globalization.CultureInfo("en-US")
+            Dim dateCulture As New System.Globalization.CultureInfo("en-US")
             Dim szStatus As String = String.Empty
             Dim dr As DataGridViewRow
             Try
@@ -65,7 +65,7 @@ Partial Public Class frmMain
                                 If .m_szUrlNext = "" Then
                                     .m_szIndexPage = ""
                                 Else
-                                    .m_szIndexPage = YPDataEngine.s_oYPEngine.GetScrapeThreadFromUrl(.m_szUrlNext)
+                                    .m_szIndexPage = YPDataEngine.s_oYPEngine.GetPageFromUrl(.m_szUrlNext)
                                 End If
 
                                 ' The expected count is shown only when positive. Otherwise
@@ -73,9 +73,9 @@ Partial Public Class frmMain
                                 If .m_iRecordsExpected > 0 Then
                                     ' The SetValues argument order must follow the grid's
                                     ' column order.
-                                    dr.SetValues(.m_iId.ToString, PageURL(.m_szUrlBase), .m_szName, .m_szPageStart, .m_szPageEnd, .m_dtStart.ToString("g", oAppEvents), .m_iRecordsExpected, .m_iRecordsExtracted, .m_iRecordsExtractedUnique, m_iTotalRecords, .m_szIndexPage, szStatus, Now.ToString("g", oAppEvents))
+                                    dr.SetValues(.m_iId.ToString, PageURL(.m_szUrlBase), .m_szName, .m_szPageStart, .m_szPageEnd, .m_dtStart.ToString("g", dateCulture), .m_iRecordsExpected, .m_iRecordsExtracted, .m_iRecordsExtractedUnique, m_iTotalRecords, .m_szIndexPage, szStatus, Now.ToString("g", dateCulture))
                                 Else
-                                    dr.SetValues(.m_iId.ToString, PageURL(.m_szUrlBase), .m_szName, .m_szPageStart, .m_szPageEnd, .m_dtStart.ToString("g", oAppEvents), "", .m_iRecordsExtracted, .m_iRecordsExtractedUnique, m_iTotalRecords, .m_szIndexPage, szStatus, Now.ToString("g", oAppEvents))
+                                    dr.SetValues(.m_iId.ToString, PageURL(.m_szUrlBase), .m_szName, .m_szPageStart, .m_szPageEnd, .m_dtStart.ToString("g", dateCulture), "", .m_iRecordsExtracted, .m_iRecordsExtractedUnique, m_iTotalRecords, .m_szIndexPage, szStatus, Now.ToString("g", dateCulture))
                                 End If
 
                                 Select Case .m_eState
@@ -404,7 +404,7 @@ Partial Public Class frmMain
 
         ' The index page fetched in the dialog is cached only when the URL points at the
         ' starting page.
-        If YPDataEngine.s_oYPEngine.GetScrapeThreadFromUrl(szUrl) = szPageStart Then
+        If YPDataEngine.s_oYPEngine.GetPageFromUrl(szUrl) = szPageStart Then
             YelloCore.modGlobal.WriteIndexPageToCacheFolder(YPDataEngine.s_oYPEngine.GetCacheName(szUrl), szPageStart, m_oFrmAddSearch.m_szIndexPage)
         End If
 

@@ -1,11 +1,10 @@
 Imports System.IO
 Imports System.Threading
-Imports LanlezaCore
 Imports LanlezaCore.modLicense
 
 ''' <summary>
-''' The members that the frmMain pieces share: the program's state and options, the objects the
-''' runs work with, and the routines the pieces call that no piece holds.
+''' The members that the frmMain files share: the program's state and options, the objects the
+''' runs work with, the start-up work and the joins of the handlers.
 ''' </summary>
 Partial Public Class frmMain
 
@@ -133,7 +132,7 @@ Partial Public Class frmMain
     Private m_szTxtSubProcessIdStatus As String = String.Empty
 
     ''' <summary>
-    ''' The search in progress, under the names the pieces give it (one object).
+    ''' The search in progress, under the names the files give it (one object).
     ''' </summary>
     Private Property m_oExtraction() As clsExtraction
         Get
@@ -193,7 +192,7 @@ Partial Public Class frmMain
     Private Declare Function TerminateProcess Lib "kernel32" (ByVal hProcess As IntPtr, ByVal uExitCode As Integer) As Integer
 
     ''' <summary>
-    ''' Creates the objects the pieces lock and call before anything uses them.
+    ''' Creates the objects the files lock and call before anything uses them.
     ''' </summary>
     Private Sub CreateSharedObjects()
         m_oSyncLockYPIndex = New Object
@@ -257,14 +256,14 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Joins the pieces' handlers to the controls that their names call for.
+    ''' Joins the files' handlers to the controls that their names call for.
     ''' </summary>
     Private Sub JoinHandlers()
         AddHandler cmdKeywordsAdd.Click, AddressOf ButtonAddSearch_Click
         AddHandler cmdKeywordsFileAdd.Click, AddressOf tsmiScrapeNewScrapeArea_Click
         AddHandler cmdResetAll.Click, AddressOf ButtonClear_Click
         AddHandler cmdStart.Click, AddressOf ButtonStart_Click
-        AddHandler tbrStop.Click, AddressOf m_tbrStop_Click
+        AddHandler tbrStop.Click, AddressOf tbrStop_Click
         AddHandler cmdExport.Click, AddressOf ButtonExport_Click
         AddHandler cmdOpenExportFolder.Click, AddressOf tsmiHelpSupportOutputFiles_Click
         AddHandler cmdOptions.Click, AddressOf OptionsToolStripButton_Click
@@ -279,7 +278,7 @@ Partial Public Class frmMain
         AddHandler cmdProxyListRefillProxies.Click, AddressOf btnConfigureProxyRefillList_Click
         AddHandler cmdProxyListRemoveSelectedProxy.Click, AddressOf btnConfigureProxyDeleteSelected_Click
         AddHandler cmdProxyListSetOffline.Click, AddressOf mnu_ProxyList_SetProxyFailed_Click
-        AddHandler cmdProxyListResetStatus.Click, AddressOf tlbrState
+        AddHandler cmdProxyListResetStatus.Click, AddressOf mnu_ProxyList_ResetState_Click
         AddHandler cmdProxyListDelTempFiles.Click, AddressOf mnu_Tools_ClearCookies_Click
         AddHandler nud_ProxyCheckerCONFIG_PROXIES_OFFLINED_FOR_SR_BELOW.SelectionChangeCommitted, AddressOf btn_ProxyCheckerCONFIG_UPDATE_Click
     End Sub

@@ -5,7 +5,6 @@ Imports System.IO
 Imports YelloCore
 Imports YelloCore.modGlobal
 Imports System.Threading
-Imports SHDocVw
 Imports System.Web
 
 Partial Public Class frmMain
@@ -14,10 +13,10 @@ Partial Public Class frmMain
     '============================================================================
     ' toolstrip Stop button click
     '============================================================================
-    Private Sub m_tbrStop_Click(ByVal e As System.Object, ByVal m As System.EventArgs)
+    Private Sub tbrStop_Click(ByVal e As System.Object, ByVal m As System.EventArgs)
         Dim oYpProcess() As Process
         Dim szWindowText As String
-        Dim iProcId As Integer
+        Dim iWorker As Integer
         Dim oProcess As Process
         Dim ex As Exception
 
@@ -46,11 +45,11 @@ Partial Public Class frmMain
             If m_threadWorker IsNot Nothing Then
                 ' This walks slots 0 to m_iMaxConcurrentWorker - 1, so m_threadWorker must have at
                 ' least that many elements. Empty slots are skipped.
-                For iProcId = 0 To m_iMaxConcurrentWorker - 1
-                    If m_threadWorker(iProcId) IsNot Nothing Then
-                        m_threadWorker(iProcId).Abort()
+                For iWorker = 0 To m_iMaxConcurrentWorker - 1
+                    If m_threadWorker(iWorker) IsNot Nothing Then
+                        m_threadWorker(iWorker).Abort()
                     End If
-                Next iProcId
+                Next iWorker
             End If
             ' Abort the list feeder thread
             If m_threadListFeeder IsNot Nothing Then

@@ -169,7 +169,7 @@ Partial Public Class frmMain
                         ' status is only logged.
                         If (m_eGetPageResult = HTTPINET_STATUS.HTTP_STATUS_OK) Then
 
-                            m_oSearchEngine.RetreiveWebpageContent(True, m_szHtml, m_oWebsiteData)
+                            m_oSearchEngine.RetrieveWebpageContent(True, m_szHtml, m_oWebsiteData)
 
                         ElseIf (m_eGetPageResult = HTTPINET_STATUS.HTTP_STATUS_REQUEST_TIMEOUT) Then
 
@@ -187,7 +187,7 @@ Partial Public Class frmMain
                             ProcessWorkerItem(CInt(p_oThreadParams), m_szCurrentURL, m_oSearchEngine.GetSearchEngine(), m_szHtml, m_eGetPageResult, False, False)
                             If (m_eGetPageResult = HTTPINET_STATUS.HTTP_STATUS_OK) Then
 
-                                m_oSearchEngine.RetreiveWebpageContent(True, m_szHtml, m_oWebsiteData)
+                                m_oSearchEngine.RetrieveWebpageContent(True, m_szHtml, m_oWebsiteData)
 
                             Else
 
@@ -530,7 +530,7 @@ Partial Public Class frmMain
     ' LEAD LOOK AHEAD MODULES
     '-----------------------------
 
-    Private Function ValidateForSearchEngine_Keywords(ByRef rp_oWebsiteData As clsWebsiteData, ByVal rp_szMessage As String) As ErrorCode
+    Private Function ValidateForSearchEngine_Keywords(ByRef rp_oWebsiteData As clsWebsiteData, ByVal rp_szHtml As String) As ErrorCode
 
         Dim m_iStartIndex As Integer = 0
         Dim m_iEndIndex As Integer = 0
@@ -545,12 +545,12 @@ Partial Public Class frmMain
             Do
                 ' Matching is case-insensitive by searching a lowered copy, while the substrings
                 ' are cut from the original text.
-                m_iStartIndex = rp_szMessage.ToLower().IndexOf(m_cszKeywordQuery, m_iStartIndex)
+                m_iStartIndex = rp_szHtml.ToLower().IndexOf(m_cszKeywordQuery, m_iStartIndex)
                 If (m_iStartIndex >= 0) Then
-                    m_iEndIndex = rp_szMessage.ToLower().IndexOf(m_cszEndTag, m_iStartIndex)
+                    m_iEndIndex = rp_szHtml.ToLower().IndexOf(m_cszEndTag, m_iStartIndex)
                     ' If no end tag follows, the length is negative, Substring throws, and the
                     ' Catch returns ERROR_SEARCHENGINE_DOMAIN_NOT_FOUND.
-                    m_szResult = rp_szMessage.Substring(m_iStartIndex, m_iEndIndex - m_iStartIndex)
+                    m_szResult = rp_szHtml.Substring(m_iStartIndex, m_iEndIndex - m_iStartIndex)
                     m_oResults.Add(m_szResult)
                     ' The next search starts at this end tag, so fragments never overlap.
                     m_iStartIndex = m_iEndIndex

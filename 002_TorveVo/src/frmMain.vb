@@ -150,7 +150,7 @@ Private Declare Function InternetSetOption Lib "wininet.dll" Alias "InternetSetO
 
 #End Region
 
-#Region "Modual Variables"
+#Region "Module Variables"
 
 ''' <summary>
 ''' These are five separate lock objects. Code that must hold more than one of them should always

@@ -88,7 +88,7 @@ Public Class ProxyTests
         CallM(f, "mnu_ProxyList_SetProxyFailed_Click", Nothing, EventArgs.Empty)
         Assert.Equal(EProxyStatus.ONLINE, Item(f, "1.2.3.4:80").m_eProxyState)
         ' Reset: every proxy back to new, the counts cleared, the file rewritten.
-        CallM(f, "tlbrState", Nothing, EventArgs.Empty)
+        CallM(f, "mnu_ProxyList_ResetState_Click", Nothing, EventArgs.Empty)
         t.Stop()
         Assert.Equal(EProxyStatus.Unknown, Item(f, "1.2.3.4:80").m_eProxyState)
         Assert.Equal(0, Item(f, "1.2.3.4:80").m_iSuccessCount)

@@ -239,7 +239,7 @@ Namespace Global.YelloCore
 
     ''' <summary>
     ''' Classes under hidden names that frmMain.vb holds fields of (m_Dialog, m_Helper1, m_Helper2);
-    ''' no piece calls a member of them.
+    ''' no code calls a member of them.
     ''' </summary>
     Public Class i
     End Class
