@@ -15,7 +15,6 @@ Partial Public Class Form1
 
 
 
-    Private m_HttpClientCheck As frmOptions
     '!PI: 2.
 
     'PI: 4. APP_EVENTS:
@@ -161,21 +160,21 @@ Partial Public Class Form1
     Private Sub btn_ClickOptions(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOptions.Click
 
         ' The dialog is built once and reused, so its fields keep their values between openings.
-        If m_HttpClientCheck Is Nothing Then
-            m_HttpClientCheck = New frmOptions
+        If optionsForm Is Nothing Then
+            optionsForm = New frmOptions
         End If
-        m_HttpClientCheck.ShowDialog()
+        optionsForm.ShowDialog()
 
-        If m_HttpClientCheck.m_bOkay Then
+        If optionsForm.m_bOkay Then
 
             Dim dctParsedUniqueUrls As New Dictionary(Of String, String)
             Dim strProxySourceUrls As String
-            strProxySourceUrls = m_HttpClientCheck.txtProxySourceUrls.Text.Trim
-            ' Replace does one pass, so repeat until no SYS_STR_COMA_SPACES sequence is left.
+            strProxySourceUrls = optionsForm.txtProxySourceUrls.Text.Trim
+            ' Replace does one pass, so repeat until no SYS_STR_COMMA_SPACES sequence is left.
             Do
-                strProxySourceUrls = strProxySourceUrls.Replace(SYS_STR_COMA_SPACES, SYS_STR_COMA)
-            Loop While strProxySourceUrls.IndexOf(SYS_STR_COMA_SPACES) >= 0
-            strProxySourceUrls = strProxySourceUrls.Replace(vbCrLf, SYS_STR_COMA)
+                strProxySourceUrls = strProxySourceUrls.Replace(SYS_STR_COMMA_SPACES, SYS_STR_COMMA)
+            Loop While strProxySourceUrls.IndexOf(SYS_STR_COMMA_SPACES) >= 0
+            strProxySourceUrls = strProxySourceUrls.Replace(vbCrLf, SYS_STR_COMMA)
 
             Dim astrUrls As String()
             astrUrls = strProxySourceUrls.Split(","c)
@@ -209,23 +208,23 @@ Partial Public Class Form1
             Next
             ' Stored as one space-separated string in dictionary enumeration order.
             g_SourceProxyListUrls = strProxySourceUrls
-            g_TypeListDownloadUrlForProxyServers = m_HttpClientCheck.cmbDownloadProxyListFrom.SelectedIndex
+            g_TypeListDownloadUrlForProxyServers = optionsForm.cmbDownloadProxyListFrom.SelectedIndex
 
             UpdateDownloadUrlToStartPage()
             ' CInt throws on text that is not a number, and nothing here catches it, so these
             ' fields must hold integers whenever m_bOkay is set.
-            g_MaximumNumberOfDownloadThreads = CInt(m_HttpClientCheck.txtNumberOfThreads.Text)
-            g_MaximumNumberOfCheckThreads = CInt(m_HttpClientCheck.txtNumberOfThreadsToCheckProxyServers.Text)
-            g_ClientCheckTimeoutMS = CInt(m_HttpClientCheck.txtProxyCheckTimeout.Text)
-            g_ValidateClientCheck = m_HttpClientCheck.chkValidateProxyServersUsingClientCheck.Checked
-            g_QCT_IncludeRetries = CInt(m_HttpClientCheck.txtNumberOfRetriesOnFailure.Text)
-            g_QCT_ReadWriteTimeoutMS = CInt(m_HttpClientCheck.txtReadWriteTimeout.Text)
-            g_QCT_ConnectTimeoutMS = CInt(m_HttpClientCheck.txtConnectTimeout.Text)
-            If m_HttpClientCheck.chbDownloadAllProxyListsUpdates.Checked Then
+            g_MaximumNumberOfDownloadThreads = CInt(optionsForm.txtNumberOfThreads.Text)
+            g_MaximumNumberOfCheckThreads = CInt(optionsForm.txtNumberOfThreadsToCheckProxyServers.Text)
+            g_ClientCheckTimeoutMS = CInt(optionsForm.txtProxyCheckTimeout.Text)
+            g_ValidateClientCheck = optionsForm.chkValidateProxyServersUsingClientCheck.Checked
+            g_QCT_IncludeRetries = CInt(optionsForm.txtNumberOfRetriesOnFailure.Text)
+            g_QCT_ReadWriteTimeoutMS = CInt(optionsForm.txtReadWriteTimeout.Text)
+            g_QCT_ConnectTimeoutMS = CInt(optionsForm.txtConnectTimeout.Text)
+            If optionsForm.chbDownloadAllProxyListsUpdates.Checked Then
                 ' -1 means download every list update instead of using an interval.
                 g_ProxyListTimespan = -1
             Else
-                g_ProxyListTimespan = CInt(m_HttpClientCheck.txtAutoUpdateInterval.Text)
+                g_ProxyListTimespan = CInt(optionsForm.txtAutoUpdateInterval.Text)
             End If
             ' This must come after the checkbox value is read, so Free accounts end with
             ' validation off whatever was checked.
@@ -233,10 +232,10 @@ Partial Public Class Form1
                 g_ValidateClientCheck = False
             End If
 
-            g_CheckProxiesForAnonymityLevel = m_HttpClientCheck.chkCheckProxiesForAnonymityLevel.Checked
-            g_CheckProxiesForSpeedRating = m_HttpClientCheck.chkCheckProxiesForSpeedRating.Checked
-            g_RemoveDuplicateIpAddressInResultsList = m_HttpClientCheck.chkRemoveDuplicateIpAddressInResultsList.Checked
-            g_FindProxiesInChildPages = m_HttpClientCheck.chkFindProxiesInChildPages.Checked
+            g_CheckProxiesForAnonymityLevel = optionsForm.chkCheckProxiesForAnonymityLevel.Checked
+            g_CheckProxiesForSpeedRating = optionsForm.chkCheckProxiesForSpeedRating.Checked
+            g_RemoveDuplicateIpAddressInResultsList = optionsForm.chkRemoveDuplicateIpAddressInResultsList.Checked
+            g_FindProxiesInChildPages = optionsForm.chkFindProxiesInChildPages.Checked
 
             SaveAppSettings()
             UpdateUI()
@@ -363,7 +362,7 @@ Partial Public Class Form1
             htmlBody = HttpUtility.HtmlDecode(htmlBody)
             ' Commas become SYS_STR_LINE_BREAK, which later ends the value. CR, LF and tab become
             ' spaces.
-            htmlBody = htmlBody.Replace(SYS_STR_COMA, SYS_STR_LINE_BREAK).Replace(ControlChars.Cr, " "c).Replace(ControlChars.Lf, " "c).Replace(ControlChars.Tab, " "c)
+            htmlBody = htmlBody.Replace(SYS_STR_COMMA, SYS_STR_LINE_BREAK).Replace(ControlChars.Cr, " "c).Replace(ControlChars.Lf, " "c).Replace(ControlChars.Tab, " "c)
 
             ' One Replace pass does not catch runs longer than the pattern, so repeat until none
             ' remain.
@@ -437,10 +436,10 @@ Partial Public Class Form1
             For Each strLine As String In astrLines
                 nDownloadUrlKeywordPosition = strLine.ToLower.IndexOf(strPartialUrlKeyword.ToLower)
                 If nDownloadUrlKeywordPosition >= 0 Then
-                    ' The value starts after the first SYS_STR_COLUMN that follows the keyword. If
+                    ' The value starts after the first SYS_STR_COLON that follows the keyword. If
                     ' there is none, IndexOf gives -1, the start becomes 0 and the whole line is
                     ' taken.
-                    nDownloadUrlKeywordPosition = strLine.IndexOf(SYS_STR_COLUMN, nDownloadUrlKeywordPosition)
+                    nDownloadUrlKeywordPosition = strLine.IndexOf(SYS_STR_COLON, nDownloadUrlKeywordPosition)
                     nDownloadUrlKeywordPosition = nDownloadUrlKeywordPosition + 1
                     g_DownloadUrlForProxyServers = strLine.Substring(nDownloadUrlKeywordPosition, strLine.Length - nDownloadUrlKeywordPosition).Trim
 
@@ -630,7 +629,7 @@ Partial Public Class Form1
 
                     End If
 
-                    writer.WriteLine(proxyServer.IpAddress & SYS_STR_COLUMN & proxyServer.Port)
+                    writer.WriteLine(proxyServer.IpAddress & SYS_STR_COLON & proxyServer.Port)
 
                     proxyServerNumberOfData = proxyServerNumberOfData + 1
                     ' Only written lines count toward the limit, and skipped rows do not. With a limit
@@ -799,11 +798,11 @@ Partial Public Class Form1
                             End Select
                         End If
 
-                        ' Keys are joined with SYS_STR_COMA, and no row limit applies here.
+                        ' Keys are joined with SYS_STR_COMMA, and no row limit applies here.
                         If strIpList = String.Empty Then
                             strIpList = kvpProxyServer.Key
                         Else
-                            strIpList = strIpList & SYS_STR_COMA & kvpProxyServer.Key
+                            strIpList = strIpList & SYS_STR_COMMA & kvpProxyServer.Key
                         End If
                     Next
                 End SyncLock

@@ -203,9 +203,9 @@ Partial Public Class Form1
         SyncLock All_PIs_Lock
             Dim oKeys As New List(Of String)
             For Each p As PI In All_PIs.Values
-                oKeys.Add(p.IP & SYS_STR_COLUMN & p.Port)
+                oKeys.Add(p.IP & SYS_STR_COLON & p.Port)
             Next
-            strListProxyInput = String.Join(SYS_STR_COMA, oKeys.ToArray)
+            strListProxyInput = String.Join(SYS_STR_COMMA, oKeys.ToArray)
         End SyncLock
         FMClearListProxy()
     End Sub
@@ -292,7 +292,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub FSetStatusText(ByVal b1 As Boolean, ByVal bModeText As Boolean, ByVal bTotals As Boolean, ByVal b4 As Boolean)
         If bModeText Then DoModeText()
-        If bTotals Then DoStatusText(c_TransparentProxy & SYS_STR_COLUMN & intTransparentProxy & SYS_STR_SPACE & c_AnonymityProxy & SYS_STR_COLUMN & intAnonymityProxy & SYS_STR_SPACE & c_EliteProxy & SYS_STR_COLUMN & intEliteProxy & SYS_STR_SPACE & c_DeadProxy & SYS_STR_COLUMN & intDeadProxy)
+        If bTotals Then DoStatusText(c_TransparentProxy & SYS_STR_COLON & intTransparentProxy & SYS_STR_SPACE & c_AnonymityProxy & SYS_STR_COLON & intAnonymityProxy & SYS_STR_SPACE & c_EliteProxy & SYS_STR_COLON & intEliteProxy & SYS_STR_SPACE & c_DeadProxy & SYS_STR_COLON & intDeadProxy)
     End Sub
 
     ''' <summary>
@@ -343,7 +343,7 @@ Partial Public Class Form1
             oServer.Port = p.pPort
             oServer.Anonymity = p.pAnonymity
             oServer.speed = p.pSpeed
-            dctResults(p.pIP & SYS_STR_COLUMN & p.pPort) = oServer
+            dctResults(p.pIP & SYS_STR_COLON & p.pPort) = oServer
         End SyncLock
     End Sub
 #End Region
